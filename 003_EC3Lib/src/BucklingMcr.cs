@@ -15,7 +15,7 @@ namespace EC3Lib
         /// <summary>
         /// Stored by reference, not cloned, unlike Material and Inertia.
         /// </summary>
-        private SectionSymmetry m_symmetry = null;
+        private SectionSymmetry m_symmetry;
 
         private double m_C1 = 1;
         private double m_C2 = 1;

@@ -1375,7 +1375,7 @@ SectionClass == EC3_Class.Unclassified))
 return result;
 double n = Math.Abs (Loads.N) / Nplrd;
 if ( Member.Section is SectionGeometryIRolled )
-result = Math.Min (5 * n, 1);
+result = Math.Max (5 * n, 1);
 else if ( Member.Section is SectionGeometryIWelded)
 result = 1;
 else if ( Member.Section is SectionGeometryHollow )
@@ -2808,9 +2808,7 @@ BucklingResistanceBendingAxial_Ratio23;}
 					
 					res += string.Format ("\r\n	Mz,v,rd = {0:F2}", vMzvRd);
 
-					// The ratio is computed against Mzcrd, while the displayed value is the capped
-					// Mzvrd.
-					double vRatio = Math.Abs (Loads.Mz) / Mzcrd;
+					double vRatio = Math.Abs (Loads.Mz) / vMzvRd;
 					res += string.Format ("\r\n	Ratio = {0:F2}", vRatio);
 
 					if ( vRatio <= 1.0 )

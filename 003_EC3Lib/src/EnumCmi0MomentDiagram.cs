@@ -9,6 +9,8 @@ namespace EC3Lib
         Diagram1  = 0,
         Diagram2  = 1,
         Diagram3a = 2,
-        Diagram3b = 3
+        Diagram3b = 3,
+        Two_MomentDiagrams = Diagram1,
+        Simple = Diagram3a
     };
 }

@@ -7,6 +7,8 @@ namespace EC3Lib
     {
         X = 0,
         Y = 1,
-        Z = 2
+        Z = 2,
+        Invalid = -1,
+        None = -2
     };
 }

@@ -11,6 +11,7 @@ namespace EC3Lib
         Hollow  = 3,
         Angle   = 4,
         HollowCircular 
-                = 5
+                = 5,
+        Unknown = Invalid
     };
 }
