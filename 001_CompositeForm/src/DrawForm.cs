@@ -85,7 +85,7 @@ namespace CompositeForm
                 
                 if(j!=0)
                 {
-                    distance += beam.StationLengths[j]; 
+                    distance += beam.StationLengths[j - 1]; 
                 }
                
 

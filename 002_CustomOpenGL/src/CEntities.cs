@@ -9,8 +9,7 @@ using openglFramework.Iges;
 
 namespace CustomOpenGL
 {
-    [Serializable()]
-    internal class Section : EntityProfessional
+    internal partial class Section : EntityProfessional
     {
         public override void FlipNormal()
         {

@@ -5,7 +5,6 @@ using System.Runtime.Serialization.Formatters.Binary;
 using ModelDB;
 using OpenGL;
 using openglFramework.Labels;
-using openglFramework.OpenGLControl;
 using ZalneLix;
 
 namespace CustomOpenGL
@@ -827,11 +826,11 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                 }
                 else if (((LinearMember)Model.LinearMemberList[i]).CompositeBeam.Beam.HasFailed)
                 {
-                    oglControl.AddEntity(new Bar(new float[] { LIX, LIY, LIZ }, new float[] { LJX, LJY, LJZ }, barRadius, System.Drawing.Color.Red));
+                    oglControl.AddEntity(new Bar(new float[] { LIY, LIX, LIZ }, new float[] { LJY, LJX, LJZ }, barRadius, System.Drawing.Color.Red));
                 }
                 else
                 {
-                    oglControl.AddEntity(new Bar(new float[] { LIX, LIY, LIZ }, new float[] { LJX, LJY, LJZ }, barRadius, System.Drawing.Color.Yellow));
+                    oglControl.AddEntity(new Bar(new float[] { LIY, LIX, LIZ }, new float[] { LJY, LJX, LJZ }, barRadius, System.Drawing.Color.Yellow));
                 }
             }
             else if (LIY + 0.01f >= Yelev[0] && LIY -0.01f <= Yelev[1] && LJY + 0.01f >= Yelev[0] && LJY-0.01f <= Yelev[1] && Math.Abs(Yelev[0]-Yelev[1]) <= 0.01f && Math.Abs(LIY - LJY) < 0.01f)
@@ -856,7 +855,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
             }
         }
 
-        if (oglControl.ShadingMode == Functions.ShadingMode.Wireframe)
+        if (oglControl.ShadingMode != Functions.ShadingMode.Wireframe)
         {
             ////draw areas
             for (int i = 0; i < Model.AreaElementList.Count; i++)

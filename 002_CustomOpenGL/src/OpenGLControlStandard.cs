@@ -477,7 +477,6 @@ keepPrevSel = true;
                         {
                             case projectionType.Parallel:
                                 SceneSetupOrtho3D();
-                                SceneSetupPerispective3D();
                                 break;
                             case projectionType.Perspective:
                                 SceneSetupPerispective3D();
@@ -594,7 +593,6 @@ keepPrevSel = true;
                         {
                             case projectionType.Parallel:
                                 SceneSetupOrtho3D();
-                                SceneSetupPerispective3D();
                                 break;
                             case projectionType.Perspective:
                                 SceneSetupPerispective3D();
@@ -820,7 +818,6 @@ keepPrevSel = true;
                         {
                             case projectionType.Parallel:
                                 SceneSetupOrtho3D();
-                                SceneSetupPerispective3D();
                                 break;
                             case projectionType.Perspective:
                                 SceneSetupPerispective3D();
@@ -1017,7 +1014,7 @@ keepPrevSel = true;
             gl.End();
             gl.Disable(gl.BLEND);
 
-            if (backgroundMode == BackgroundMode.Black)
+            if (backgroundMode == backgroundType.Black)
                 gl.Color3ub(0, 0, 0);
             else
                 gl.Color3ub(255, 255, 255);

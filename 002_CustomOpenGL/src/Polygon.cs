@@ -134,8 +134,8 @@ namespace CustomOpenGL
 				OpenGL.gl.Color4ub(selectedColor.R, selectedColor.G, selectedColor.B, 127);
 			else
 				OpenGL.gl.Color4ub(defaultColor.R, defaultColor.G, defaultColor.B, 127);
-			OpenGL.gl.Enable (OpenGL.GL_LIGHTING);
-			OpenGL.gl.Begin (OpenGL.GL_POLYGON);
+			OpenGL.gl.Enable (GlConstants.GL_LIGHTING);
+			OpenGL.gl.Begin (GlConstants.GL_POLYGON);
 				// Set once before the vertices, so all of them share this one normal.
 				OpenGL.gl.Normal3fv (normal);
 				for (int i=0; i<points.Count; i++)
@@ -146,8 +146,8 @@ namespace CustomOpenGL
 		/// <summary> draws the shape without setting its color</summary>
 		public override void DrawWithoutColor()
 		{
-			OpenGL.gl.Enable (OpenGL.GL_LIGHTING);
-			OpenGL.gl.Begin (OpenGL.GL_POLYGON);
+			OpenGL.gl.Enable (GlConstants.GL_LIGHTING);
+			OpenGL.gl.Begin (GlConstants.GL_POLYGON);
 				OpenGL.gl.Normal3fv (normal);
 				for (int i=0; i<points.Count; i++)
 					OpenGL.gl.Vertex3f(vertices[i,0],vertices[i,1],vertices[i,2]);
@@ -158,7 +158,7 @@ namespace CustomOpenGL
 		{
 			this.SetOpenGLColor();
 
-			OpenGL.gl.Begin (OpenGL.GL_POLYGON);
+			OpenGL.gl.Begin (GlConstants.GL_POLYGON);
 			for (int i=0; i<points.Count; i++)
 				OpenGL.gl.Vertex3f(vertices[i,0],vertices[i,1],vertices[i,2]);
 			OpenGL.gl.End();
@@ -171,7 +171,7 @@ namespace CustomOpenGL
 		{
 			this.SetOpenGLColor();
 
-			OpenGL.gl.Begin (OpenGL.GL_POLYGON);
+			OpenGL.gl.Begin (GlConstants.GL_POLYGON);
 			for (int i=0; i<points.Count; i++)
 				OpenGL.gl.Vertex3f(vertices[i,0],vertices[i,1],vertices[i,2]);
 			OpenGL.gl.End();
@@ -180,7 +180,7 @@ namespace CustomOpenGL
 		/// <summary> called when the shape is drawn for a shadow</summary>
 		public override void DrawForShadow()
 		{
-			OpenGL.gl.Begin (OpenGL.GL_POLYGON);
+			OpenGL.gl.Begin (GlConstants.GL_POLYGON);
 			for (int i=0; i<points.Count; i++)
 				OpenGL.gl.Vertex3f(vertices[i,0],vertices[i,1],vertices[i,2]);
 			OpenGL.gl.End();
@@ -226,7 +226,7 @@ namespace CustomOpenGL
 		public override void DrawForSelection(Color indexMappedColor)
 		{
 			OpenGL.gl.Color3ub(indexMappedColor.R, indexMappedColor.G, indexMappedColor.B);
-			OpenGL.gl.Begin (OpenGL.GL_POLYGON);
+			OpenGL.gl.Begin (GlConstants.GL_POLYGON);
 			for (int i=0; i<points.Count; i++)
 				OpenGL.gl.Vertex3f(vertices[i,0],vertices[i,1],vertices[i,2]);
 			OpenGL.gl.End();

@@ -10,11 +10,8 @@ using System.ComponentModel.Design;
 using System.Windows.Forms.Design;
 
 using OpenGL;
-using openglFramework.Forms;
 using openglFramework.Geometry;
-using openglFramework.Serialization;
 using openglFramework.Standard;
-using openglFramework.Memento;
 using openglFramework.Iges;
 using openglFramework;
 
@@ -273,10 +270,10 @@ namespace CustomOpenGL
 		{
 			// Both edges run in the same direction, 0→1 and 3→2, so the ruled surface between them
 			// does not twist.
-			Line line1 = new Line(vertices[0,0],vertices[0,1],vertices[0,2], vertices[1,0],vertices[1,1],vertices[1,2], "01010000");
+			openglFramework.Iges.Line line1 = new openglFramework.Iges.Line(vertices[0,0],vertices[0,1],vertices[0,2], vertices[1,0],vertices[1,1],vertices[1,2], "01010000");
 			line1.AssignID(ref index); line1.AddToTheList(igesEntities);
 
-			Line line2 = new Line(vertices[3,0],vertices[3,1],vertices[3,2], vertices[2,0],vertices[2,1],vertices[2,2], "01010000");
+			openglFramework.Iges.Line line2 = new openglFramework.Iges.Line(vertices[3,0],vertices[3,1],vertices[3,2], vertices[2,0],vertices[2,1],vertices[2,2], "01010000");
 			line2.AssignID(ref index); line2.AddToTheList(igesEntities);
 
 			// The lines need their IDs before the surface refers to them, and the children are

@@ -251,7 +251,7 @@ namespace CustomOpenGL
 		#endregion
 
 		#region Copying
-		public CustomEntity Duplicate()
+		public override openglFramework.Standard.EntityStandard Duplicate()
 		{
 			// The normal is recomputed from the corners, so one set through Normal is not carried
 			// over.

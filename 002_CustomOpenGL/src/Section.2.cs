@@ -1,5 +1,5 @@
 using System;
-using openglFramework.OpenGL;
+using OpenGL;
 using openglFramework.Standard;
 using openglFramework;
 
@@ -11,7 +11,7 @@ namespace CustomOpenGL
     /// project that holds one throw.
     /// </summary>
     [Serializable()] // NOTE that you need the Serializable statement if you want ECP3 to be able to save/restore the objects (it uses bindary serialization to save project infos)
-    class Section: EntityProfessional
+    partial class Section: EntityProfessional
     {
         /// <summary>
         /// Every face is drawn as a four-point line loop with two corners at z = 0 and two at z =

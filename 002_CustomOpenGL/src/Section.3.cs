@@ -11,8 +11,7 @@ using openglFramework.Standard;
 
 namespace CustomOpenGL
 {
-    [Serializable]
-    class Section : EntityProfessional
+    partial class Section : EntityProfessional
     {
         #region Methods
 

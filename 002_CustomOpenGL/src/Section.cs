@@ -1,16 +1,12 @@
 using System;
 using System.Windows.Forms;
 using System.Drawing;
-using GL = openglFramework.Gl;
-using GLU = openglFramework.Glu;
-using Graphics = openglFramework.Graphics;
 using openglFramework;
 using openglFramework.Standard;
 
 
 namespace CustomOpenGL
 {
-    [Serializable()]
     partial class Section:EntityProfessional
     {
         protected float[] normal;
