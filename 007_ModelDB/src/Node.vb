@@ -125,7 +125,7 @@ Public Class Node
                     Else
                         Me.Z = currentDbStory.Z - dZBelow
                         If containsSupports Then res = GetRestraintsData(cn, currentDbStory)
-                        Me.Story = nextStory
+                        Me.Story = currentDbStory
                     End If
                 End If
 
