@@ -162,9 +162,9 @@
         Dim g As Integer
 
 
-        If Me.OvverideBeff = True Then
+        If Me.Section.BeffFromUser > 0 Then
             For g = 1 To Me.beff.GetLength(0)
-                Me.beff(g - 1) = Me.BeffFromUser
+                Me.beff(g - 1) = Me.Section.BeffFromUser
             Next
         End If
         Me.NetLength = 0
@@ -599,7 +599,7 @@
             Dim Mrd1 As Double
             Mnd = Me.Section.Aa - Me.Section.Av
             If Me.AnalysisParams.ElasticAnalysis Then
-                GeneralMethods.ElasticAnalysis(Nothing, Me.SlabSection.CompositeSlab, Me.LongTermLoading, Me.Section, MEd < 0, MEd, NEd, Me.mat, Me.Saf_factors, Mrd1, True)
+                GeneralMethods.ElasticAnalysis(Nothing, Me.SlabSection.CompositeSlab, Me.LongTermLoading, Me.Section, MEd < 0, NEd, MEd, Me.mat, Me.Saf_factors, Mrd1, True)
             Else
                 GeneralMethods.PlasticAnalysis(Nothing, Me.SlabSection.CompositeSlab, Me.Section, MEd, NEd, Me.mat, Me.Saf_factors, Mrd1, True)
             End If
