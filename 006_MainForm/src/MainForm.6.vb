@@ -645,7 +645,7 @@ Partial Public Class MainForm
             .It = (mySectionI.b * mySectionI.tf * mySectionI.tf * mySectionI.tf + mySectionI.b * mySectionI.tf * mySectionI.tf * mySectionI.tf + tempk * mySectionI.tw * mySectionI.tw * mySectionI.tw) / 3.0
 
             .Wely = member.Section.I33 / (member.Section.h / 2.0#) * 1000000000.0#
-            .Welz = member.Section.I22 / (member.Section.h / 2.0#) * 1000000000.0#
+            .Welz = member.Section.I22 / (member.Section.bfo / 2.0#) * 1000000000.0#
             .Wply = member.Section.Z33 * 1000000000.0#
             .Wplz = member.Section.Z22 * 1000000000.0#
 
@@ -664,9 +664,9 @@ Partial Public Class MainForm
             .Member.Section = mySectionI
             .StressParams = mySectionStress
 
-            .L = member.Length
+            .L = member.Length * 1000.0#
             ' The buckling length equals the member length, so the effective length factor is 1.
-            .Lcr = member.Length
+            .Lcr = member.Length * 1000.0#
             If member.Type = "Column" Then  'Columns assume two moment diagrams
                 .Cmi0MomentDiagram = EC3Lib.EnumCmi0MomentDiagram.Two_MomentDiagrams
             Else
