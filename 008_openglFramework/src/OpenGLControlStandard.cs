@@ -758,7 +758,7 @@ namespace openglFramework
 
 			gl.Disable(gl.BLEND);
 			// The outline colour is chosen to contrast with the background.
-			if(backgroundMode == BackColorPresets.Black)
+			if(backgroundMode == backgroundType.Black)
 				gl.Color3ub(0, 0,0);
 			else 
 				gl.Color3ub(255,255,255);

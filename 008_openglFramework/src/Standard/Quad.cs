@@ -2,7 +2,7 @@ using System;
 using System.Collections;
 using System.Drawing;
 using System.IO;
-using openglFramework.OpenGL;
+using OpenGL;
 
 namespace openglFramework.Standard
 {
