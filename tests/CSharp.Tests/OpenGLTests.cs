@@ -5,9 +5,6 @@ using openglFramework.Standard;
 using OpenGL;
 using Xunit;
 
-// The viewers share one X display and GL state; tests run one at a time.
-[assembly: CollectionBehavior(DisableTestParallelization = true)]
-
 namespace CSharp.Tests
 {
     public class OpenGLTests
