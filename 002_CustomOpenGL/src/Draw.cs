@@ -187,7 +187,7 @@ namespace CustomOpenGL
             }
 
             ////draw areas
-            if (oglControl.ShadingMode != Functions.ShadingMode.Wireframe)
+            if (oglControl.ShadingMode != OpenGLControl.shadingType.Wireframe)
             {
                 for (int t = 0; t < Model.AreaElementList.Count; t++)
                 {
@@ -421,7 +421,7 @@ namespace CustomOpenGL
                     }
                 }
 
-                if (oglControl.ShadingMode != Functions.ShadingMode.Wireframe)
+                if (oglControl.ShadingMode != OpenGLControl.shadingType.Wireframe)
                 {
                     ////draw areas
                     for (int i = 0; i < Model.AreaElementList.Count; i++)
@@ -855,7 +855,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
             }
         }
 
-        if (oglControl.ShadingMode != Functions.ShadingMode.Wireframe)
+        if (oglControl.ShadingMode != OpenGLControl.shadingType.Wireframe)
         {
             ////draw areas
             for (int i = 0; i < Model.AreaElementList.Count; i++)
