@@ -43,7 +43,7 @@ namespace ADODB
         public Recordset OpenSchema(SchemaEnum Schema)
         {
             var rs = new Recordset();
-            rs.Run("SELECT name AS TABLE_NAME, CASE WHEN name LIKE 'sqlite%' THEN 'SYSTEM TABLE' ELSE upper(type) END AS TABLE_TYPE " +
+            rs.Run("SELECT name AS TABLE_NAME, CASE WHEN name LIKE 'sqlite\\_%' ESCAPE '\\' THEN 'SYSTEM TABLE' ELSE upper(type) END AS TABLE_TYPE " +
                    "FROM sqlite_master WHERE type IN ('table','view')", this);
             return rs;
         }
@@ -78,7 +78,6 @@ namespace ADODB
     public class Fields
     {
         internal readonly List<Field> List = new List<Field>();
-        public int Count { get { return List.Count; } }
 
         // A field by position or by name (without case, as in ADO).
         public Field this[object Index]

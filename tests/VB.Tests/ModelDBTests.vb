@@ -111,6 +111,19 @@ Public Class ModelDBTests
         Assert.Equal(0, m.AreaElementList.Count)
     End Sub
 
+    ''' <summary>
+    ''' As the report form lists a database's tables, with a path joined by a backslash.
+    ''' </summary>
+    <Fact> Public Sub GetTableNamesListsTheTablesInTheirCase()
+        Dim dbPath As String = TestModel.CreateDatabase()
+        Dim cn As New ADODB.Connection
+        cn.Open("DRIVER={Microsoft Access Driver (*.mdb)};DBQ=" + Path.GetDirectoryName(dbPath) & "\" & Path.GetFileName(dbPath))
+        Dim names As ArrayList = New Model().GetTableNames(cn, "SELECT COUNT(*) FROM [Developed Elevations]")
+        cn.Close()
+        Assert.Equal(21, names.Count)
+        Assert.Contains("Supports (Restraints)", names.ToArray())
+    End Sub
+
     <Fact> Public Sub SelectionQueriesReturnTheSelectedObjectsOfEachType()
         Dim m As Model = TestModel.Import()
         Dim b12 As LinearMember = TestModel.Member(m, "STORY1", "B12"), c1 As LinearMember = TestModel.Member(m, "STORY2", "C1")
