@@ -44,7 +44,8 @@ Partial Class BeamSectionResults
         Dim zt As Double = s.d + dk.hp
         g.FillPolygon(Brushes.SteelBlue, {At(-s.bfo / 2, zt), At(s.bfo / 2, zt), At(s.bfo / 2, zt + s.tfo), At(s.tw / 2, zt + s.tfo), At(s.tw / 2, zt + s.h - s.tfu), At(s.bfu / 2, zt + s.h - s.tfu), _
                                           At(s.bfu / 2, zt + s.h), At(-s.bfu / 2, zt + s.h), At(-s.bfu / 2, zt + s.h - s.tfu), At(-s.tw / 2, zt + s.h - s.tfu), At(-s.tw / 2, zt + s.tfo), At(-s.bfo / 2, zt + s.tfo)})
-        ' The diagram: σ across from a vertical axis at 80% of the width, to the same depth scale.
+        ' The diagram: σ across a vertical axis at 80% of the width, compression to the right as in
+        ' the chart, to the same depth scale.
         If PointsToPlot IsNot Nothing AndAlso PointsToPlot.Count > 1 Then
             Dim smax As Double = 0
             For Each p As PointF In PointsToPlot
@@ -56,7 +57,7 @@ Partial Class BeamSectionResults
             Dim line(PointsToPlot.Count - 1) As PointF
             For i As Integer = 0 To PointsToPlot.Count - 1
                 Dim p As PointF = CType(PointsToPlot(i), PointF)
-                line(i) = New PointF(CSng(x0 + p.Y * ss), CSng(_z0 + p.X * sy))
+                line(i) = New PointF(CSng(x0 - p.Y * ss), CSng(_z0 + p.X * sy))
                 g.DrawLine(Pens.LightBlue, x0, line(i).Y, line(i).X, line(i).Y)
             Next
             g.DrawLines(Pens.Blue, line)

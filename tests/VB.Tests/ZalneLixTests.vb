@@ -110,6 +110,11 @@ Public Class ZalneLixTests
     <Fact> Public Sub PropertyGridsFillWithEveryKey()
         Dim b As Beam = NewBeam("C25", True)
         Localization.rm = ResourceManager.CreateFileBasedResourceManager("Properties", AppDomain.CurrentDomain.BaseDirectory, Nothing)
+        ' Greek has every key of the neutral file, so no name falls back to English.
+        Dim greek As ResourceSet = Localization.rm.GetResourceSet(New CultureInfo("el"), True, False)
+        For Each entry As DictionaryEntry In Localization.rm.GetResourceSet(CultureInfo.InvariantCulture, True, False)
+            Assert.True(greek.GetString(entry.Key) IsNot Nothing, entry.Key)
+        Next
         For Each lang As String In {"en", "el"}
             Localization.language = New CultureInfo(lang)
             For Each key As String In {"Yes", "No", "Automatic", "ElasticBoolStud", "PlasticBoolStud", "LongTerm", "ShortTerm", "SlabParallel", "SlabPerpendicular", "Roof", "Floor", "FloorSensitive"}
@@ -126,6 +131,12 @@ Public Class ZalneLixTests
             End Using
         Next
         Assert.Equal("Δάπεδο", b.Section.DeckSection.TypeStr)
+        ' The effective width set in the grid is the one the check uses.
+        Dim props As PropertyDescriptorCollection = TypeDescriptor.GetProperties(b.Section)
+        props("OverrideBeff").SetValue(b.Section, "Ναι")
+        props("BeffFromUser").SetValue(b.Section, 30.0)
+        b.CheckBeam()
+        Assert.Equal({30.0, 30.0, 30.0}, b.beff)
     End Sub
 
     Private Shared Sub AssertNamed(ByVal o As Object)
