@@ -45,6 +45,8 @@ Public Class Stud
                 Dim b0 As Double = Math.Min(.bo, (.bo + .bb) / 2)
                 Dim k As Double = b0 / .hp * (Math.Min(h_stud, .hp + 7.5) / .hp - 1)
                 If Section.SlabDirectionParallelToSecBeam Then Return PRd * Math.Max(Math.Min(0.6 * k, 1), 0)
+                ' kt,max of Table 6.2 by studs per rib and sheet thickness (1 mm); no cap where the
+                ' studs are neither welded through the sheet nor set in its holes.
                 Dim kt_max As Double = 1
                 If WeldedThroughDeck Then kt_max = If(nr < 2, If(.t > 0.1, 1, 0.85), If(.t > 0.1, 0.8, 0.7))
                 If SheetingWithHoles Then kt_max = If(nr < 2, 0.75, 0.6)
