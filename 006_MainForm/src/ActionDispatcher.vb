@@ -196,17 +196,17 @@ Public Class ActionDispatcher
         OpenGLControlProfessional1.InitZoomRect()
 
         If type = 1 Then
-            Draw.DrawStory(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
+            CustomOpenGL.Draw.DrawStory(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
         ElseIf type = 2 Then
-            Draw.DrawElev(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
+            CustomOpenGL.Draw.DrawElev(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
         ElseIf type = 3 Then
-            Draw.Draw3D(OpenGLControlProfessional1, MainForm.Model)
+            CustomOpenGL.Draw.Draw3D(OpenGLControlProfessional1, MainForm.Model)
             If j = 1 Then
-                Draw.Story(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
+                CustomOpenGL.Draw.Story(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
             ElseIf j = 2 Then
                 ' Only a valid index into DevelopedElevations is drawn; -1 is rejected.
                 If MainForm.story < MainForm.Model.DevelopedElevations.Count And MainForm.story <> -1 Then
-                    Draw.Elevation(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
+                    CustomOpenGL.Draw.Elevation(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
                 End If
             End If
         End If
