@@ -280,6 +280,21 @@ namespace openglFramework.Iges  {
 		}
 
 		/// <summary>
+		/// The one-argument forms add the parameter with the default delimiter ','.
+		/// </summary>
+		protected void AddIntegerParameter(int value) {
+			AddIntegerParameter(value,',');
+		}
+
+		protected void AddIntegerParameter(bool value) {
+			AddIntegerParameter(value,',');
+		}
+
+		protected void AddFloatingPointParameter(float value) {
+			AddFloatingPointParameter(value,',');
+		}
+
+		/// <summary>
 		/// parameterLineIndex is this entity's first P line, and the shared counter moves past its
 		/// lines. The line count is final only after BuildParameterString has run.
 		/// </summary>

@@ -127,10 +127,10 @@ namespace openglFramework.Nurbs
 				knots[(knots.Length - 1) - i] = 1;
 			}
 
-			t = 0;
 			for (i = order; i < knots.Length - order; i++)
 			{
-				for (k = 1; k < U.Length - 1; k++)
+				t = 0;
+				for (k = i - order + 1; k < i; k++)
 				{
 					t = t + U[k];
 				}
@@ -1303,7 +1303,7 @@ namespace openglFramework.Nurbs
 		}//Duplicate
 
 		//Transform only the globe coordinates
-		public override void ApplyTransform(Transformation t)
+		public override void ApplyTransform(Geometry.Transformation t)
 		{
 			for (int i = 0; i < ctrlPoints.GetLength(0); i++)
 			{

@@ -212,7 +212,7 @@ namespace openglFramework.Standard
 			return returnEntity;
 		}
 		
-		public override void ApplyTransform(Transformation t)
+		public override void ApplyTransform(Geometry.Transformation t)
 		{
 			foreach (EntityStandard en in entities)
 			{
