@@ -4,6 +4,7 @@ using openglFramework;
 using openglFramework.Standard;
 using OpenGL;
 using Xunit;
+using Point = System.Drawing.Point;
 
 namespace CSharp.Tests
 {
