@@ -481,17 +481,19 @@ namespace openglFramework.Standard
 
         /// <summary>
         /// Emits pairs of points, the vertex and the tip one normal length away, inside whatever
-        /// primitive the caller has begun. AveragedByAngle mode emits nothing.
+        /// primitive the caller has begun. In None mode each face normal starts at the triangle's
+        /// first vertex. AveragedByAngle mode emits nothing.
         /// </summary>
         public override void DrawNormals()
         {
             switch (normalAveragingMode)
             {
                 case normalAveragingType.None:
-                    for (int i = 0; i < numVertices; i++)
+                    for (int i = 0; i < numTriangles; i++)
                     {
-                        OpenGL.gl.Vertex3f(vertices[i, 0], vertices[i, 1], vertices[i, 2]);                      
-                        OpenGL.gl.Vertex3f(vertices[i, 0] + faceNormals[i, 0], vertices[i, 1] + faceNormals[i, 1], vertices[i, 2] + faceNormals[i, 2]);
+                        int v = vIndices[i, 0];
+                        OpenGL.gl.Vertex3f(vertices[v, 0], vertices[v, 1], vertices[v, 2]);                      
+                        OpenGL.gl.Vertex3f(vertices[v, 0] + faceNormals[i, 0], vertices[v, 1] + faceNormals[i, 1], vertices[v, 2] + faceNormals[i, 2]);
                     }
                     break;
                 case normalAveragingType.Averaged:
