@@ -427,7 +427,7 @@ Public Class AutomaticAnalysis
                             'Now find forces
                             HaveAlready = True
                             FirstBracing.Forces1.InsertRange(FirstBracing.Forces1.Count, SecondBracing.Forces1)
-                            FirstBracing.Forces2.InsertRange(FirstBracing.Forces2.Count, SecondBracing.Forces1)
+                            FirstBracing.Forces2.InsertRange(FirstBracing.Forces2.Count, SecondBracing.Forces2)
                         End If
                     End If
                 End If
@@ -621,7 +621,7 @@ Public Class AutomaticAnalysis
             If Braces.Type = "1b" And Braces.Brace2Section Is Nothing Then
                 ddd = d
             Else
-                ddd = Geometry.FindAMember(Model, "Brace", Braces.Brace1Section, False)
+                ddd = Geometry.FindAMember(Model, "Brace", Braces.Brace2Section, False)
             End If
             c = Geometry.FindAMember(Model, "Column", Braces.ColumnSection, False)
             b = Geometry.FindAMember(Model, "Beam", Braces.BeamSection, True)
@@ -1309,11 +1309,11 @@ Public Class AutomaticAnalysis
 
                     Case Connection.BeamOnBeam
 
-                        Dim beam1 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam1, Node.Label, NodeBeam1.Story.Name, False)
+                        Dim mainBeam1 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam1, Node.Label, NodeBeam1.Story.Name, False)
                         ' A beam-on-beam joint is recorded only when a main beam is returned for
                         ' the secondary beam. Otherwise the joint is skipped with no message.
-                        If Not beam1 Is Nothing Then
-                            STLconnections.BeamOnBeam(True, beam1, NodeBeam1, JointForces.GetForces(NodeBeam1, Node.Label, NodeBeam1.Story), Node.Story.Name, Nothing)
+                        If Not mainBeam1 Is Nothing Then
+                            STLconnections.BeamOnBeam(True, mainBeam1, NodeBeam1, JointForces.GetForces(NodeBeam1, Node.Label, NodeBeam1.Story), Node.Story.Name, Nothing)
                         End If
 
                     Case Connection.EndPlateBeamColumn
@@ -1383,9 +1383,9 @@ Public Class AutomaticAnalysis
 
                         Case Connection.BeamOnBeam
 
-                            Dim beam1 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam3, Node.Label, NodeBeam3.Story.Name, False)
-                            If Not beam1 Is Nothing Then
-                                STLconnections.BeamOnBeam(True, beam1, NodeBeam3, JointForces.GetForces(NodeBeam3, Node.Label, NodeBeam3.Story), Node.Story.Name, Nothing)
+                            Dim mainBeam1 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam3, Node.Label, NodeBeam3.Story.Name, False)
+                            If Not mainBeam1 Is Nothing Then
+                                STLconnections.BeamOnBeam(True, mainBeam1, NodeBeam3, JointForces.GetForces(NodeBeam3, Node.Label, NodeBeam3.Story), Node.Story.Name, Nothing)
                             End If
 
                         Case Connection.EndPlateBeamColumn
@@ -1417,16 +1417,16 @@ Public Class AutomaticAnalysis
                             End If
 
                             Dim beam4Label As String = ""
-                            Dim NodeBeam4Story As ModelDB.Story = Nothing
+                            Dim NodeBeam4StoryObj As ModelDB.Story = Nothing
                             ' NodeBeam4 may be missing, for example with three beams at the node.
                             ' Its story is then passed as Nothing instead of being read from a
                             ' null member.
                             If Not NodeBeam4 Is Nothing Then
                                 beam4Label = NodeBeam4.Label
-                                NodeBeam4Story = NodeBeam4.Story
+                                NodeBeam4StoryObj = NodeBeam4.Story
                             End If
 
-                            STLconnections.EndPlateBeamColumn(True, Column, NodeBeam3, NodeBeam4, JointForces.GetForces(NodeBeam3, Node.Label, NodeBeam3.Story), JointForces.GetForces(NodeBeam4, Node.Label, NodeBeam4Story), ForcesBeam2, ForcesBeam1, Node.Story.Name, False, False)
+                            STLconnections.EndPlateBeamColumn(True, Column, NodeBeam3, NodeBeam4, JointForces.GetForces(NodeBeam3, Node.Label, NodeBeam3.Story), JointForces.GetForces(NodeBeam4, Node.Label, NodeBeam4StoryObj), ForcesBeam2, ForcesBeam1, Node.Story.Name, False, False)
 
                         Case Connection.EndPlateSplices
                             STLconnections.EndPlateBeamSplices(True, NodeBeam3, JointForces.GetForces(NodeBeam3, Node.Label, NodeBeam3.Story), Node.Story.Name, Nothing)

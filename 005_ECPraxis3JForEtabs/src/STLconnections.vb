@@ -935,7 +935,7 @@ Public Class STLconnections
                 connection.Data.Haunch_left = EndPlateBeamColumn_cont_h_over > 0.7 * connection.Data.BeamLeft.h And Params.UserOptions.UseHaunch
                 If connection.Data.Haunch_left Then
                     connection.Data.BeamLeft.CopyTo(connection.Data.HaunchLeft)
-                    If EndPlateBeamColumn_cont_h_over <> connection.Data.HaunchRight.h Then
+                    If EndPlateBeamColumn_cont_h_over <> connection.Data.HaunchLeft.h Then
                         connection.Data.HaunchLeft.Welded = True
                         connection.Data.HaunchLeft.h = EndPlateBeamColumn_cont_h_over
                     End If
@@ -1051,7 +1051,7 @@ Public Class STLconnections
             End If
 
             connection.Data.Beam = ConvertToIXLATOTypes.ConvertToMembervalues(member, Params.Sections)
-            connection.Data.HollowRectSection = (member.Label.StartsWith("TUBO") And Not member.Label.StartsWith("TUBO-D"))
+            connection.Data.HollowRectSection = (member.Section.Name.StartsWith("TUBO") And Not member.Section.Name.StartsWith("TUBO-D"))
 
             Dim force As JointForces.Force
             ' The -1e10 seed lets the first |M3| win. With an empty list, that seed is what
@@ -1485,7 +1485,7 @@ Public Class STLconnections
             For Each force In Forces1
 
                 If Math.Abs(force.P) > traccion_critica Then
-                    traccion_critica = force.P
+                    traccion_critica = Math.Abs(force.P)
                 End If
                 ECC_LoadCases.Add(New UILibrary.LoadCaseV(force.LoadCase, Math.Round(force.P, 1)))
             Next
@@ -1504,7 +1504,7 @@ Public Class STLconnections
 
 
                     If Math.Abs(force.P) > traccion_critica2 Then
-                        traccion_critica2 = force.P
+                        traccion_critica2 = Math.Abs(force.P)
                     End If
                     ECV_LoadCases.Add(New UILibrary.LoadCaseV(force.LoadCase, Math.Round(force.P, 1)))
                 Next

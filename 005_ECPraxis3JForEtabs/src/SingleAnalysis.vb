@@ -84,6 +84,7 @@ Public Class SingleAnalysis
         ' At least one node must be selected, and only the first is used.
         Node = (CType(Model.GetSelectedNodes.Item(0), ModelDB.Node)).Label
         _nodestory = (CType(Model.GetSelectedNodes.Item(0), ModelDB.Node)).Story
+        NodeStory = _nodestory.Name
         Dim beams As ArrayList = Model.GetSelectedBeams
         Dim columns As ArrayList = Model.GetSelectedColumns
         Dim braces As ArrayList = Model.GetSelectedBraces
@@ -434,7 +435,7 @@ Public Class SingleAnalysis
 
                 If isbeambracing = True Then
                     ' Each mode string passed to IXLATO.Bracing must stay paired with its case.
-                    IXLATO.Bracing(True, _column1, _beam1, _brace1, _brace2, Forces.GetForces(_brace1, Node, _nodestory), Forces.GetForces(_brace2, Node, _nodestory), NodeStory, "1b", file)
+                    IXLATO.Bracing(False, _column1, _beam1, _brace1, _brace2, Forces.GetForces(_brace1, Node, _nodestory), Forces.GetForces(_brace2, Node, _nodestory), NodeStory, "1b", file)
                 ElseIf isbracedcolumn = True Then
                     ' One call is made per brace, and the second brace is paired with _beam2. The
                     ' launch uses file as it stands after the last call.
@@ -443,7 +444,7 @@ Public Class SingleAnalysis
                         IXLATO.Bracing(False, _column1, _beam2, _brace2, Nothing, Forces.GetForces(_brace2, Node, _nodestory), Nothing, NodeStory, "1", file)
                     End If
                 ElseIf isbracedtowercolumn = True Then
-                    IXLATO.Bracing(False, _column1, _beam1, _brace1, _brace2, Forces.GetForces(_brace1, Node, _nodestory), Forces.GetForces(_brace1, Node, _nodestory), NodeStory, "2", file)
+                    IXLATO.Bracing(False, _column1, _beam1, _brace1, _brace2, Forces.GetForces(_brace1, Node, _nodestory), Forces.GetForces(_brace2, Node, _nodestory), NodeStory, "2", file)
                 ElseIf isbracingonly = True Then
                     IXLATO.Bracing(False, _column1, _beam1, _brace1, _brace2, Forces.GetForces(_brace1, Node, _nodestory), Forces.GetForces(_brace2, Node, _nodestory), NodeStory, "3", file)
                 End If
