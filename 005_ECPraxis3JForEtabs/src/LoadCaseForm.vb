@@ -109,6 +109,8 @@ Public Class LoadCaseForm
                 LoadCases.Add(CheckedListBox1.Items(count).ToString)
             End If
         Next
+        ' Set here, after the list is filled: Mono closes a dialog as soon as its DialogResult is set.
+        Me.DialogResult = DialogResult.OK
 
     End Sub
 
