@@ -65,7 +65,6 @@ Partial Class LoadCaseForm
         '
         'cmdCancel
         '
-        Me.cmdCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.cmdCancel.Location = New System.Drawing.Point(197, 307)
         Me.cmdCancel.Name = "cmdCancel"
         Me.cmdCancel.Size = New System.Drawing.Size(75, 23)

@@ -30,12 +30,14 @@ Public Class ConnectionTests
     End Function
 
     ''' <summary>
-    ''' Answers the dialogs as a user would: every load case chosen, then OK; the selected
-    ''' connection's design program started.
+    ''' Answers the dialogs as a user would: the load cases with the given buttons (by default
+    ''' every one chosen, then OK); the selected connection's design program started; a message
+    ''' closed and counted in the timer's Tag.
     ''' </summary>
-    Private Shared Function AnswerDialogs() As Timer
+    Private Shared Function AnswerDialogs(ByVal ParamArray loadCaseButtons As String()) As Timer
+        If loadCaseButtons.Length = 0 Then loadCaseButtons = {"cmdSelectAll", "cmdOK"}
         Dim answered As New List(Of Form)
-        Dim t As New Timer With {.Interval = 50}
+        Dim t As New Timer With {.Interval = 50, .Tag = 0}
         AddHandler t.Tick, Sub()
                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
                                    If answered.Contains(f) Then Continue For
@@ -43,9 +45,12 @@ Public Class ConnectionTests
                                    ' Clicked from the form's message loop, so that a dialog it opens is
                                    ' answered by a later tick.
                                    If TypeOf f Is LoadCaseForm Then
-                                       f.BeginInvoke(Sub() Click(f, "cmdSelectAll", "cmdOK"))
+                                       f.BeginInvoke(Sub() Click(f, loadCaseButtons))
                                    ElseIf TypeOf f Is SingleAnalysis Then
                                        f.BeginInvoke(Sub() Click(f, "cmdStartECPraxis3J"))
+                                   ElseIf f.Modal Then
+                                       t.Tag += 1
+                                       f.BeginInvoke(Sub() f.Close())
                                    End If
                                Next
                            End Sub
@@ -100,6 +105,18 @@ Public Class ConnectionTests
         Dim cleat As Integer = row("HEB240 - IPE300 [double cleat]"), endplate As Integer = row("HEB240 - IPE300 - IPE300 [endplate beam column]")
         Assert.Equal({"-3. COMB1-6. COMB1-9. COMB1", "6"}, {params.Connections(cleat, 2), params.Connections(cleat, 4)})
         Assert.Equal({"", "14"}, {params.Connections(endplate, 2), params.Connections(endplate, 4)})
+    End Sub
+
+    <Fact> Public Sub CancellingTheLoadCasesStopsTheDesign()
+        Dim params As DesignParameters = NewParams()
+        Dim auto As New AutomaticAnalysis(TestModel.Import(), params)
+        auto.CountConnections()
+        Dim t As Timer = AnswerDialogs("cmdSelectAll", "cmdCancel")
+        auto.AutoSolve()
+        t.Stop()
+        Assert.True(params.StopAction)
+        Assert.Null(params.Connections)
+        Assert.Equal(0, t.Tag)
     End Sub
 
     <Fact> Public Sub SingleAnalysisWritesTheConnectionAndStartsItsProgram()
