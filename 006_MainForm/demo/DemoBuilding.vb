@@ -166,6 +166,14 @@ Module DemoBuilding
         Return 2 * b * tf + (h - 2 * tf) * tw
     End Function
 
+    ''' <summary>
+    ''' Length of a member on a story of the given height.
+    ''' </summary>
+    Private Function Length(ByVal m As Member, ByVal height As Double) As Double
+        If m.Type = "Column" Then Return height
+        Return Math.Sqrt((m.X2 - m.X1) ^ 2 + (m.Y2 - m.Y1) ^ 2 + If(m.Type = "Brace", height ^ 2, 0))
+    End Function
+
     Private Function SectionOf(ByVal m As Member, ByVal level As Integer) As String
         If m.Type = "Column" Then Return ColumnSections(level)
         Return m.Section
@@ -299,9 +307,8 @@ Module DemoBuilding
             Dim r(1, NX, NY), ex(1, NX, NY), ey(1, NX, NY) As Double
             Dim f As New Dictionary(Of Member, Double(,,))
             For Each m As Member In members
-                Dim L As Double = Math.Sqrt((m.X2 - m.X1) ^ 2 + (m.Y2 - m.Y1) ^ 2)
-                Dim sw As Double = SectionArea(SectionOf(m, k)) * SteelWeight
                 If m.Type <> "Beam" Then Continue For
+                Dim L As Double = Length(m, height), sw As Double = SectionArea(m.Section) * SteelWeight
                 Dim w() As Double = {sw, 0}, a As New List(Of Double), p As New List(Of Double())
                 Dim ix As Integer = CInt(Math.Floor(Math.Min(m.X1, m.X2) / BayX)), iy As Integer = CInt(Math.Floor(Math.Min(m.Y1, m.Y2) / BayY))
                 Dim spacing As Double = BayX / (Secondaries + 1)
@@ -357,7 +364,7 @@ Module DemoBuilding
                 Next
             Next
             For Each m As Member In members
-                Dim L As Double = Math.Sqrt((m.X2 - m.X1) ^ 2 + (m.Y2 - m.Y1) ^ 2)
+                Dim L As Double = Length(m, height)
                 Dim ix As Integer = CInt(m.X1 / BayX), iy As Integer = CInt(m.Y1 / BayY)
                 Dim sw As Double = SectionArea(SectionOf(m, k)) * SteelWeight
                 If m.Type = "Column" Then
@@ -367,7 +374,7 @@ Module DemoBuilding
                         Dim top As Double = above(c, ix, iy) + r(c, ix, iy)
                         Dim m3 As Double = e * If(m.Angle = 0, ex(c, ix, iy), ey(c, ix, iy)), m2 As Double = e * If(m.Angle = 0, ey(c, ix, iy), ex(c, ix, iy))
                         For st As Integer = 0 To 2
-                            Dim x As Double = height * st / 2
+                            Dim x As Double = L * st / 2
                             v(c, st, 0) = -(top + If(c = 0, sw * (height - x), 0))
                             v(c, st, 1) = -m3 / height : v(c, st, 2) = m2 / height
                             v(c, st, 4) = m2 * x / height : v(c, st, 5) = m3 * x / height
@@ -377,14 +384,14 @@ Module DemoBuilding
                     f(m) = v
                 ElseIf m.Type = "Brace" Then
                     ' Two braces in each direction; each in tension, bent by its own weight.
-                    Dim lb As Double = Math.Sqrt(L ^ 2 + height ^ 2), cosA As Double = L / lb
+                    Dim cosA As Double = Math.Sqrt(L ^ 2 - height ^ 2) / L
                     Dim v(1, 2, 5) As Double
                     For c As Integer = 0 To 1
                         Dim wb As Double = If(c = 0, sw * cosA, 0)
                         For st As Integer = 0 To 2
-                            Dim x As Double = lb * st / 2
+                            Dim x As Double = L * st / 2
                             v(c, st, 0) = horizontal(c) / (2 * cosA)
-                            v(c, st, 1) = wb * (x - lb / 2) : v(c, st, 5) = wb * x * (lb - x) / 2
+                            v(c, st, 1) = wb * (x - L / 2) : v(c, st, 5) = wb * x * (L - x) / 2
                         Next
                     Next
                     f(m) = v
@@ -392,8 +399,7 @@ Module DemoBuilding
             Next
             ' Rows per member: one block of stations per load, in the order of the loads.
             For Each m As Member In members
-                Dim v(,,) As Double = f(m), n As Integer = v.GetLength(1)
-                Dim L As Double = If(m.Type = "Beam", Math.Sqrt((m.X2 - m.X1) ^ 2 + (m.Y2 - m.Y1) ^ 2), If(m.Type = "Column", Elevations(k) - Elevations(k + 1), Math.Sqrt((m.X2 - m.X1) ^ 2 + (m.Y2 - m.Y1) ^ 2 + (Elevations(k) - Elevations(k + 1)) ^ 2)))
+                Dim v(,,) As Double = f(m), n As Integer = v.GetLength(1), L As Double = Length(m, height)
                 For lc As Integer = 0 To loads.Count - 1
                     Dim fd As Double = If(lc = 0, 1, If(lc = 1, 0, gG((lc - 2) \ 8))), fl As Double = If(lc = 0, 0, If(lc = 1, 1, 1.5 * psi((lc - 2) Mod 8)))
                     For st As Integer = 0 To n - 1
