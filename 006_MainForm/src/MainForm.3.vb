@@ -388,7 +388,7 @@ Partial Public Class MainForm
         ECPFileChanged = True
     End Sub
 
-    Private Sub mnuItemAutoConnDesign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemAutoConnDesign.Click
+    Private Sub mnuItemAutoConnDesign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemAutoConnDesign.Click, tsbAutoConnDesign.Click
         SetProgramMode(False)
         If Demo_3J AndAlso Not DemoBuildingIsOpen() Then
             If MessageBox.Show(resMan.GetString("SteelConnectionDemoMode", language), resMan.GetString("Warning", language), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
@@ -452,7 +452,7 @@ Partial Public Class MainForm
         ClearSelection()
     End Sub
 
-    Private Sub mnuItemSelectedConnDesign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemSelectedConnDesign.Click
+    Private Sub mnuItemSelectedConnDesign_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemSelectedConnDesign.Click, tsbSelectedConnDesign.Click
         If Demo_3J AndAlso Not DemoBuildingIsOpen() Then
             If MessageBox.Show(resMan.GetString("SteelConnectionDemoMode", language), resMan.GetString("Warning", language), MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then
                 Exit Sub

@@ -18,7 +18,7 @@ Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
 #Region "Handles"
-    Private Sub mnuItemDesignResults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemDesignResults.Click
+    Private Sub mnuItemDesignResults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemDesignResults.Click, tsbDesignResults.Click
         Dim resultsForm As ECPraxis3JForEtabs.Results = New ECPraxis3JForEtabs.Results
         ' The results form gets its own copy of the connection table, and its copy is written back
         ' afterwards.
@@ -29,7 +29,7 @@ Partial Public Class MainForm
         resultsForm.Show()
         params.Connections = CType(resultsForm.Connections, String(,)).Clone
     End Sub
-    Private Sub mnuItemSteelConnAutoAnalysis_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemSteelConnAutoAnalysis.Click
+    Private Sub mnuItemSteelConnAutoAnalysis_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemSteelConnAutoAnalysis.Click, tsbPrint.Click
         OutputLine(resMan.GetString("DocFilesCreating", language))
 
         Dim printForm As ECPraxis3JForEtabs.PrintForm1 = New ECPraxis3JForEtabs.PrintForm1
@@ -189,7 +189,7 @@ Partial Public Class MainForm
         frmCompositeBeamPref.ShowDialog()
         ECPFileChanged = True
     End Sub
-    Private Sub mnuItemCompBeamDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuItemCompBeamDesign_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemCompBeamDesign.Click, tsbItemCompBeamDesign.Click
         'Prepei na pernei ws orisma ena 2D array me ta kormoi kai ta
         'fortia, xwris na epir8eazei apeu8eias to modelDB.
         SetProgramMode(False)
@@ -573,7 +573,7 @@ Partial Public Class MainForm
         End If
         ECPFileChanged = True
     End Sub
-    Private Sub mnuItemRemoveCompBeam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub mnuItemRemoveCompBeam_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemRemoveCompBeam.Click
         For i As Integer = 0 To Model.LinearMemberList.Count - 1
             Dim lm As ModelDB.LinearMember
             lm = Model.LinearMemberList(i)
@@ -645,7 +645,7 @@ Partial Public Class MainForm
 
 #End Region
 
-    Private Sub tsbImport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemImport.Click
+    Private Sub tsbImport_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemImport.Click, tsbImport.Click
         Me.Cursor = Cursors.WaitCursor
         ' Connection results belong to the previous model, so they are cleared before any import.
         If params IsNot Nothing Then
@@ -810,14 +810,14 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub tsbOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemOpen.Click
+    Private Sub tsbOpen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemOpen.Click, tsbOpen.Click
         If ECPraxisOpen.ShowDialog() = Windows.Forms.DialogResult.OK Then
             OpenECPFile(ECPraxisOpen.FileName)
         End If
 
     End Sub
 
-    Private Sub tsbSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemSave.Click
+    Private Sub tsbSave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemSave.Click, tsbSave.Click
 
         SaveECPFile(True)
 

@@ -53,7 +53,7 @@ Partial Public Class MainForm
     End Sub
 #End Region
 
-    Private Sub tsbZoom_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbZoom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbZoom.Click
         ' Zoom and pan apply to both windows at once; the other navigation and selection buttons
         ' are unchecked so only one tool stays active.
         If tsbZoom.Checked Then
@@ -72,7 +72,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbPan_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbPan_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbPan.Click
         If tsbPan.Checked Then
             Form1.DrawControl1.Pan()
             Form2.DrawControl1.Pan()
@@ -89,7 +89,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbRotate_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbRotate_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbRotate.Click
         ' Rotate is applied only to the active window, but selection is stopped in both.
         If tsbRotate.Checked Then
             If ActiveForm = 1 Then
@@ -114,7 +114,7 @@ Partial Public Class MainForm
     ''' ActiveForm is only ever set to 1 or 2 by the Activated handlers; any other value does
     ''' nothing here.
     ''' </summary>
-    Private Sub tsbZoomFit_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbZoomFit_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbZoomFit.Click
         If ActiveForm = 1 Then
             Form1.DrawControl1.ZoomFit()
         ElseIf ActiveForm = 2 Then
@@ -122,7 +122,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbZoomWindow_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbZoomWindow_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbZoomWindow.Click
         If tsbZoomWindow.Checked Then
             Form1.DrawControl1.ZoomWindow()
             Form2.DrawControl1.ZoomWindow()
@@ -137,14 +137,14 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbIsometric_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbIsometric_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbIsometric.Click
         ' Isometric view is offered only for the first window.
         If ActiveForm = 1 Then
             Form1.DrawControl1.IsoView()
         End If
     End Sub
 
-    Private Sub tsbFrontView_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbFrontView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbFrontView.Click
         If ActiveForm = 1 Then
             Form1.DrawControl1.FrontView()
         ElseIf ActiveForm = 2 Then
@@ -152,7 +152,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbSideView_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbSideView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbSideView.Click
         If ActiveForm = 1 Then
             Form1.DrawControl1.SideView()
         ElseIf ActiveForm = 2 Then
@@ -160,7 +160,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbTopView_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbTopView_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbTopView.Click
         If ActiveForm = 1 Then
             Form1.DrawControl1.TopView()
         ElseIf ActiveForm = 2 Then
@@ -168,7 +168,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbWireFrame_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbWireFrame_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbWireFrame.Click
         ' set the fill style to wireframe.. this is the default
         If tsbWireFrame.Checked Then
             ' reload takes this window's mode first and the other window's mode second, so the
@@ -186,7 +186,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbShaded_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbShaded_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbShaded.Click
         ' set the fill style to shaded
         If tsbShaded.Checked Then
             If ActiveForm = 1 Then
@@ -202,7 +202,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbShadedEdges_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbShadedEdges_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbShadedEdges.Click
         ' set the fill style to shaded and edges
         If tsbShadedEdges.Checked Then
             If ActiveForm = 1 Then
@@ -218,11 +218,11 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbParallel_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbParallel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbParallel.Click
         ParallelClick()
     End Sub
 
-    Private Sub tsbPerspective_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbPerspective_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbPerspective.Click
         PerspectiveClick()
     End Sub
 
@@ -231,7 +231,7 @@ Partial Public Class MainForm
     ''' Exactly one of node, line and area selection is left checked, and the navigation tools are
     ''' released.
     ''' </summary>
-    Private Sub tsbSelectNode_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbSelectNode_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbSelectNode.Click
 
         VisibleByBoxClick()
 
@@ -246,7 +246,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub tsbSelectLine_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbSelectLine_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbSelectLine.Click
 
         VisibleByBoxClick()
 
@@ -261,7 +261,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub tsbSelectArea_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbSelectArea_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbSelectArea.Click
 
         VisibleByBoxClick()
 
@@ -277,34 +277,34 @@ Partial Public Class MainForm
 #End Region
 
 #Region "Selection methods"
-    Private Sub tsbClearSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbClearSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbClearSelection.Click
         ClearSelection()
         OutputLine(resMan.GetString("ClearSelection", language))
     End Sub
 
-    Private Sub tsbInvertSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbInvertSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbInvertSelection.Click
         Form1.DrawControl1.InvertSelection()
         Form2.DrawControl1.InvertSelection()
     End Sub
 #End Region
 
-    Private Sub tsbUp_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbUp_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbUp.Click
         UpDownClick(True)
     End Sub
 
-    Private Sub tsbDown_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbDown_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbDown.Click
         UpDownClick(False)
     End Sub
 
-    Private Sub tsbStory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemStories.Click
+    Private Sub tsbStory_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemStories.Click, tsbStory.Click
         StoryClick()
     End Sub
 
-    Private Sub tsbElev_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemElevation.Click
+    Private Sub tsbElev_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemElevation.Click, tsbElev.Click
         ElevClick()
     End Sub
 
-    Private Sub tsb3D_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItem3D.Click
+    Private Sub tsb3D_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItem3D.Click, tsb3D.Click
         Click3D()
     End Sub
 
@@ -349,7 +349,7 @@ Partial Public Class MainForm
         Next
     End Sub
 
-    Private Sub tsbLockModel_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbLockModel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbLockModel.Click
         If tsbLockModel.Checked Then
             UnlockModel(True)
         Else
@@ -357,11 +357,11 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub tsbBeamForm_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbBeamForm_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbBeamForm.Click, mnuItemCompBeamResults.Click
         ShowCompositeBeamDesignResults()
     End Sub
 
-    Private Sub tsbCompBeamPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub tsbCompBeamPrint_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbCompBeamPrint.Click, mnuItemPrintCompBeam.Click
         Dim exporter As New ZalneLix.MDBExporter(Model.DesignedCompositeBeams)
         exporter.CreateMDB()
 

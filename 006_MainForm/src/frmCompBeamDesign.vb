@@ -285,7 +285,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Green
                     counter += inter.Length
                     ' The class numbers are printed as absolute values.
-                    inter = Math.Abs(Math.Round(Math.Max(lm.CompositeBeam.Beam.Class_web(j, i), lm.CompositeBeam.Beam.Class_web(j, i)), 0))
+                    inter = Math.Abs(Math.Round(Math.Max(lm.CompositeBeam.Beam.Class_web(j, i), lm.CompositeBeam.Beam.Class_flange(j, i)), 0))
                     .AppendText(inter)
                     .Select(counter, inter.Length)
                     .SelectionFont = New Font("Tahoma", 10, FontStyle.Bold)

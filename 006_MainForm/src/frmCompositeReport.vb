@@ -192,8 +192,8 @@ Public Class frmCompositeReport
                 .Add("", OleDbType.LongVarChar).Value = TextBox4.Text
                 .Add("", OleDbType.LongVarChar).Value = TextBox5.Text
 
-                .Add("", OleDbType.Boolean).Value = chbProjectElements.Checked
                 .Add("", OleDbType.Boolean).Value = chbGeneralData.Checked
+                .Add("", OleDbType.Boolean).Value = chbProjectElements.Checked
                 .Add("", OleDbType.Boolean).Value = chbAnalysisDescription.Checked
                 .Add("", OleDbType.Boolean).Value = chbResultsCompBeams.Checked
             End With

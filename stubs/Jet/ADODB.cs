@@ -79,6 +79,8 @@ namespace ADODB
     {
         internal readonly List<Field> List = new List<Field>();
 
+        public int Count { get { return List.Count; } }
+
         // A field by position or by name (without case, as in ADO).
         public Field this[object Index]
         {
