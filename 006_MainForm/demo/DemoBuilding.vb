@@ -66,10 +66,26 @@ Module DemoBuilding
         model.dbCount = 0
         model.Read(dbPath, False, Nothing)
 
+        ' Then, as there, the beams are placed on their floors (MainForm.BeamOnArea), which composite
+        ' design reads; MainForm's own method runs on a bare instance, which holds only the model.
+        Dim form As MainForm.MainForm = CType(FormatterServices.GetUninitializedObject(GetType(MainForm.MainForm)), MainForm.MainForm)
+        GC.SuppressFinalize(form)
+        form.Model = model
+        GetType(MainForm.MainForm).GetMethod("BeamOnArea", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(form, Nothing)
+        form.Model = Nothing
+
         ' What MainForm's DemoBuildingIsOpen requires of the demo building.
         Dim node33 As ModelDB.Node = model.Nodes(33)
         Console.WriteLine("{0}: {1} members, {2} areas, {3} loads, node 33 at Y = {4}", ecpPath, model.LinearMemberList.Count, model.AreaElementList.Count, model.Loads.Count, node33.Y)
         If model.LinearMemberList.Count <> 264 Or model.AreaElementList.Count <> 33 Or model.Loads.Count <> 34 Or node33.Y <> 18 Then Return 1
+
+        ' Saved with the design parameters MainForm makes at its start, named after the database.
+        Dim project As New MainForm.SaveOpen
+        project.Model = model
+        project.Params = New ECPraxis3JForEtabs.DesignParameters()
+        project.Params.ECPraxis3JFolder = GetSetting("ECPraxis3J", "Info", "IXLATOFolder", "")
+        project.Params.projectName = Path.GetFileNameWithoutExtension(dbPath)
+        project.Save(ecpPath)
         Return 0
     End Function
 
