@@ -13,7 +13,10 @@ display=()
 [ -n "${DISPLAY:-}" ] || display=(xvfb-run -a -s "-screen 0 1280x1024x24")
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
-  out=$(cd "$(dirname "$dll")" && "${display[@]}" mono "$runner" "$(basename "$dll")" -noshadow -noappdomain 2>&1)
+  # The runner runs from beside the tests: Mono takes the program's folder (Application.StartupPath,
+  # My.Application.Info.DirectoryPath), where MainForm reads its files, from the program started.
+  cp "$(dirname "$runner")"/xunit.console.exe* "$(dirname "$runner")"/xunit.runner.*.dll "$(dirname "$dll")"/
+  out=$(cd "$(dirname "$dll")" && "${display[@]}" mono xunit.console.exe "$(basename "$dll")" -noshadow -noappdomain 2>&1)
   rc=$?
   echo "$out"
   summary=$(echo "$out" | grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -1)

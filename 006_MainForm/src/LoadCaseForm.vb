@@ -69,6 +69,9 @@ Public Class LoadCaseForm
             If CheckedListBox1.CheckedIndices.IndexOf(i) >= 0 Then LoadCases.Add(CStr(AllLoadCases(i)))
             If CheckedListBox2.CheckedItems.Contains(CStr(AllLoadCases(i))) Then LongTermCases.Add(CStr(AllLoadCases(i)))
         Next
+        ' The dialog result is set once the lists are filled: Mono runs FormClosing, which checks
+        ' LoadCases, as soon as a button's DialogResult is set, before the button's Click.
+        Me.DialogResult = Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click

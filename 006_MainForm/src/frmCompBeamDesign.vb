@@ -113,10 +113,10 @@ Public Class frmCompBeamDesign
                 .SelectionColor = Color.DarkViolet
                 counter += inter.Length
 
-                .AppendText(vbNewLine & vbNewLine)
-                ' A line break counts as one character each, because RichTextBox stores a line
-                ' break as a single LF. Counting vbNewLine as two would shift every later
-                ' selection.
+                .AppendText(vbLf & vbLf)
+                ' A line break counts as one character each, so it is appended as a single LF
+                ' (Mono's RichTextBox keeps a CRLF as two). Counting it as two would shift every
+                ' later selection.
                 counter += 2
                 inter = vbTab _
                             & MainForm.resMan.GetString("TorsionalnonConstructionStage", MainForm.language)
@@ -137,7 +137,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                 End If
                 counter += inter.Length
-                .AppendText(vbNewLine)
+                .AppendText(vbLf)
                 counter += 1
                 inter = vbTab _
                             & MainForm.resMan.GetString("TorsionalConstructionStage", MainForm.language)
@@ -157,7 +157,7 @@ Public Class frmCompBeamDesign
                 End If
                 counter += inter.Length
 
-                .AppendText(vbNewLine & vbNewLine)
+                .AppendText(vbLf & vbLf)
                 counter += 2
                 starting = lm.CompositeBeam.Beam.StartingLoc
                 ' starting is the station location in cm. For example, StartingLoc 0 with
@@ -177,7 +177,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Blue
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & "N = "
                     .AppendText(inter)
@@ -192,7 +192,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & "V = "
                     .AppendText(inter)
@@ -207,7 +207,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & "M = "
                     .AppendText(inter)
@@ -222,7 +222,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine & vbNewLine)
+                    .AppendText(vbLf & vbLf)
                     counter += 2
                     inter = vbTab & MainForm.resMan.GetString("beff", MainForm.language)
                     .AppendText(inter)
@@ -237,7 +237,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine & vbNewLine)
+                    .AppendText(vbLf & vbLf)
                     counter += 2
                     inter = vbTab & MainForm.resMan.GetString("SectionClassification", MainForm.language)
                     .AppendText(inter)
@@ -246,7 +246,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Blue
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & MainForm.resMan.GetString("FlangeClass", MainForm.language)
                     .AppendText(inter)
@@ -261,7 +261,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & MainForm.resMan.GetString("WebClass", MainForm.language)
                     .AppendText(inter)
@@ -276,7 +276,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & MainForm.resMan.GetString("SectionClass", MainForm.language)
                     .AppendText(inter)
@@ -292,7 +292,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine & vbNewLine)
+                    .AppendText(vbLf & vbLf)
                     counter += 2
                     inter = vbTab & MainForm.resMan.GetString("BeamResults", MainForm.language)
                     .AppendText(inter)
@@ -301,7 +301,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Blue
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & MainForm.resMan.GetString("MomRes", MainForm.language)
                     .AppendText(inter)
@@ -316,7 +316,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & MainForm.resMan.GetString("BendingCapacityRatio", MainForm.language)
                     .AppendText(inter)
@@ -337,7 +337,7 @@ Public Class frmCompBeamDesign
                     End If
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & MainForm.resMan.GetString("ShearRes", MainForm.language)
                     .AppendText(inter)
@@ -352,7 +352,7 @@ Public Class frmCompBeamDesign
                     .SelectionColor = Color.Black
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     inter = vbTab & MainForm.resMan.GetString("ShearMomentInter", MainForm.language)
                     .AppendText(inter)
@@ -371,7 +371,7 @@ Public Class frmCompBeamDesign
                     End If
                     counter += inter.Length
 
-                    .AppendText(vbNewLine)
+                    .AppendText(vbLf)
                     counter += 1
                     ' The guard stops starting from advancing past the last station length when
                     ' StationLengths holds fewer entries than there are stations.
@@ -383,7 +383,7 @@ Public Class frmCompBeamDesign
                 counter += 90
                 .Select(counter, 90)
                 .SelectionColor = Color.Black
-                .AppendText(vbNewLine & vbNewLine)
+                .AppendText(vbLf & vbLf)
                 counter += 2
             End With
         Next
