@@ -283,8 +283,16 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub tsbInvertSelection_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles tsbInvertSelection.Click
-        Form1.DrawControl1.InvertSelection()
-        Form2.DrawControl1.InvertSelection()
+        ' Inverted through SelectObjects, so the model's selection, which the commands read,
+        ' follows the views.
+        Dim selected As New ArrayList, unselected As New ArrayList
+        For i As Integer = 0 To entities.Count - 1
+            If CType(entities(i), EntityStandard).Selected Then selected.Add(i) Else unselected.Add(i)
+        Next
+        SelectObjects(True, selected)
+        SelectObjects(False, unselected)
+        Form1.Refresh()
+        Form2.Refresh()
     End Sub
 #End Region
 

@@ -150,8 +150,7 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' Select → Beams twice, Frame Section through frmSection, then the invert and clear buttons
-    ''' (invert acts on the views' drawing).
+    ''' Select → Beams twice, Frame Section through frmSection, then the invert and clear buttons.
     ''' </summary>
     <Fact> Public Sub SelectionCommandsSelectByTypeAndSection()
         Answer = Sub(d)
@@ -169,7 +168,8 @@ Public Class MainFormTests
                 Click("mnuItemFrameSection")
                 Assert.True(members.All(Function(lm) lm.IsSelected = (lm.Section.Name = "IPE400")))
                 Click("tsbInvertSelection")
-                Assert.True(members.All(Function(lm) CType(view(Main.Model.Nodes.Count + members.IndexOf(lm)), CustomOpenGL.CustomEntity).Selected = (lm.Section.Name <> "IPE400")))
+                Assert.True(members.All(Function(lm) lm.IsSelected = (lm.Section.Name <> "IPE400")))
+                Assert.True(members.All(Function(lm) CType(view(Main.Model.Nodes.Count + members.IndexOf(lm)), CustomOpenGL.CustomEntity).Selected = lm.IsSelected))
                 Click("tsbClearSelection")
                 Assert.DoesNotContain(members, Function(lm) lm.IsSelected)
                 Assert.DoesNotContain(view.Cast(Of CustomOpenGL.CustomEntity)(), Function(en) en.Selected)
