@@ -8,12 +8,14 @@ if ! dotnet build Build.sln -nologo -clp:ErrorsOnly; then
   echo "0 passed, 1 failed"
   exit 1
 fi
-runner=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net452/xunit.console.exe
+runner=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net452
 display=()
 [ -n "${DISPLAY:-}" ] || display=(xvfb-run -a -s "-screen 0 1280x1024x24")
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
-  out=$(cd "$(dirname "$dll")" && "${display[@]}" mono "$runner" "$(basename "$dll")" -noshadow -noappdomain 2>&1)
+  # The runner runs from beside the tests, so that Application.StartupPath is the folder the program's files are copied to.
+  cp -u "$runner"/xunit.console.exe "$runner"/xunit.console.exe.config "$runner"/xunit.runner.*.dll "$(dirname "$dll")"/
+  out=$(cd "$(dirname "$dll")" && "${display[@]}" mono xunit.console.exe "$(basename "$dll")" -noshadow -noappdomain 2>&1)
   rc=$?
   echo "$out"
   summary=$(echo "$out" | grep -E "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" | tail -1)

@@ -206,7 +206,7 @@ Public Class Results
             ' row is used.
             Dim file As String = Directory.GetFiles(UserOptions.OutputFolder & "\mdb")(i)
             ' "...\mdb\C12 [BeamOnBeam].mdb" becomes "C12 [BeamOnBeam]".
-            Dim name As String = Replace(file.Remove(0, file.LastIndexOf("\") + 1), ".mdb", "")
+            Dim name As String = Replace(Path.GetFileName(file), ".mdb", "")
             Dim name_found_in_ListView As Boolean = False
             Dim index As Integer
             For i_list = 0 To Connections.GetLength(0) - 1

@@ -15,7 +15,7 @@ Public Class ZalneLixTests
     ''' across the beam, built in the order 007 LinearMember builds it. The narrow slab (beff 18)
     ''' puts the plastic neutral axis in the web.
     ''' </summary>
-    Private Shared Function NewBeam(ByVal concrete As String, ByVal compositeSlab As Boolean) As Beam
+    Friend Shared Function NewBeam(ByVal concrete As String, ByVal compositeSlab As Boolean) As Beam
         Dim asp As New AnalysisParameters(True, 300, False)
         Dim sfs As New SafetyFactors
         Dim mat As New Material("S235", "S235", "S500", concrete)
