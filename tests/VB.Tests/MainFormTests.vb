@@ -107,6 +107,18 @@ Public Class MainFormTests
     End Function
 
     ''' <summary>
+    ''' Without a licence the program opens the demo building and draws it in the 3D and Stories windows.
+    ''' </summary>
+    <Fact> Public Sub StartsOnTheDemoBuildingAndDrawsIt()
+        Run(Sub()
+                Assert.True(CBool(GetType(Global.MainForm.MainForm).GetMethod("DemoBuildingIsOpen", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, Nothing)))
+                For Each window As String In {"Form1", "Form2"}
+                    Assert.NotEmpty(CType(Member(Member(Item(window), "DrawControl1"), "OpenGLControlProfessional1"), CustomOpenGL.OpenGLControl).entities)
+                Next
+            End Sub)
+    End Sub
+
+    ''' <summary>
     ''' Design → Composite Beam Design on the demo building: the chosen load cases reach every
     ''' composite beam, each is checked and drawn red or green, the model is locked and the results
     ''' window lists the beams. Unlocking clears the results and draws the failed beams yellow.
