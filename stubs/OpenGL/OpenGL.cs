@@ -128,6 +128,9 @@ namespace OpenGL
 	public class Windows
 	{
 		internal static IntPtr display;
+		/// <summary>The lock Mono's X11 driver holds around its own calls on the display; GLX calls on it
+		/// from the window threads take it too, as Xlib may not be entered from two threads at once.</summary>
+		internal static object xlibLock;
 		internal static int screen;
 		internal static readonly List<IntPtr> visuals = new List<IntPtr>();
 		internal static readonly Dictionary<int, IntPtr> formats = new Dictionary<int, IntPtr>();
@@ -143,6 +146,7 @@ namespace OpenGL
 					const System.Reflection.BindingFlags f = System.Reflection.BindingFlags.Static | System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Public;
 					display = (IntPtr)x11.GetField("DisplayHandle", f).GetValue(null);
 					screen = (int)x11.GetField("ScreenNo", f).GetValue(null);
+					xlibLock = x11.GetField("XlibLock", f).GetValue(null);
 				}
 				return display;
 			}
@@ -153,31 +157,34 @@ namespace OpenGL
 		public static int ChoosePixelFormat(int hdc, PixelFormatDescriptor pfd)
 		{
 			IntPtr dpy = Display, vi = IntPtr.Zero;
-			IntPtr attrs = Marshal.AllocHGlobal(256);
-			try
+			lock (xlibLock)
 			{
-				if (XGetWindowAttributes(dpy, (IntPtr)hdc, attrs) != 0)
+				IntPtr attrs = Marshal.AllocHGlobal(256);
+				try
 				{
-					// XWindowAttributes: six ints, then the Visual*
-					IntPtr templ = Marshal.AllocHGlobal(64);
-					Marshal.WriteInt64(templ, 8, (long)XVisualIDFromVisual(Marshal.ReadIntPtr(attrs, 24)));
-					int n;
-					vi = XGetVisualInfo(dpy, 1 /* VisualIDMask */, templ, out n);
-					Marshal.FreeHGlobal(templ);
-					if (vi != IntPtr.Zero && !Suits(dpy, vi, pfd)) { XFree(vi); vi = IntPtr.Zero; }
+					if (XGetWindowAttributes(dpy, (IntPtr)hdc, attrs) != 0)
+					{
+						// XWindowAttributes: six ints, then the Visual*
+						IntPtr templ = Marshal.AllocHGlobal(64);
+						Marshal.WriteInt64(templ, 8, (long)XVisualIDFromVisual(Marshal.ReadIntPtr(attrs, 24)));
+						int n;
+						vi = XGetVisualInfo(dpy, 1 /* VisualIDMask */, templ, out n);
+						Marshal.FreeHGlobal(templ);
+						if (vi != IntPtr.Zero && !Suits(dpy, vi, pfd)) { XFree(vi); vi = IntPtr.Zero; }
+					}
 				}
+				finally { Marshal.FreeHGlobal(attrs); }
+				if (vi == IntPtr.Zero)
+				{
+					List<int> a = new List<int> { 4 /* GLX_RGBA */, 8, 8, 9, 8, 10, 8, 12, pfd.DepthBits, 13, pfd.StencilBits };
+					if ((pfd.dwFlags & gl.PFD_DOUBLEBUFFER) != 0) a.Add(5);
+					a.Add(0);
+					vi = glXChooseVisual(dpy, screen, a.ToArray());
+					if (vi == IntPtr.Zero) return 0;
+				}
+				visuals.Add(vi);
+				return visuals.Count;
 			}
-			finally { Marshal.FreeHGlobal(attrs); }
-			if (vi == IntPtr.Zero)
-			{
-				List<int> a = new List<int> { 4 /* GLX_RGBA */, 8, 8, 9, 8, 10, 8, 12, pfd.DepthBits, 13, pfd.StencilBits };
-				if ((pfd.dwFlags & gl.PFD_DOUBLEBUFFER) != 0) a.Add(5);
-				a.Add(0);
-				vi = glXChooseVisual(dpy, screen, a.ToArray());
-				if (vi == IntPtr.Zero) return 0;
-			}
-			visuals.Add(vi);
-			return visuals.Count;
 		}
 
 		static bool Suits(IntPtr dpy, IntPtr vi, PixelFormatDescriptor pfd)
@@ -198,7 +205,7 @@ namespace OpenGL
 
 		public static bool SwapBuffers(int hdc)
 		{
-			glXSwapBuffers(Display, (IntPtr)hdc);
+			lock (xlibLock) glXSwapBuffers(Display, (IntPtr)hdc);
 			return true;
 		}
 
@@ -224,7 +231,8 @@ namespace OpenGL
 			if (!Windows.formats.TryGetValue(hdc, out vi)) return 0;
 			IntPtr share = IntPtr.Zero;
 			foreach (IntPtr c in contexts) if (c != IntPtr.Zero) { share = c; break; }
-			IntPtr ctx = glXCreateContext(Windows.Display, vi, share, true);
+			IntPtr ctx;
+			lock (Windows.xlibLock) ctx = glXCreateContext(Windows.Display, vi, share, true);
 			if (ctx == IntPtr.Zero) return 0;
 			contexts.Add(ctx);
 			return contexts.Count - 1;
@@ -232,16 +240,22 @@ namespace OpenGL
 
 		public static bool MakeCurrent(int hdc, int hglrc)
 		{
-			if (hglrc <= 0 || hglrc >= contexts.Count || contexts[hglrc] == IntPtr.Zero)
-				return glXMakeCurrent(Windows.Display, IntPtr.Zero, IntPtr.Zero);
-			return glXMakeCurrent(Windows.Display, (IntPtr)hdc, contexts[hglrc]);
+			lock (Windows.xlibLock)
+			{
+				if (hglrc <= 0 || hglrc >= contexts.Count || contexts[hglrc] == IntPtr.Zero)
+					return glXMakeCurrent(Windows.Display, IntPtr.Zero, IntPtr.Zero);
+				return glXMakeCurrent(Windows.Display, (IntPtr)hdc, contexts[hglrc]);
+			}
 		}
 
 		public static bool DeleteContext(int hglrc)
 		{
 			if (hglrc <= 0 || hglrc >= contexts.Count || contexts[hglrc] == IntPtr.Zero) return false;
-			if (glXGetCurrentContext() == contexts[hglrc]) glXMakeCurrent(Windows.Display, IntPtr.Zero, IntPtr.Zero);
-			glXDestroyContext(Windows.Display, contexts[hglrc]);
+			lock (Windows.xlibLock)
+			{
+				if (glXGetCurrentContext() == contexts[hglrc]) glXMakeCurrent(Windows.Display, IntPtr.Zero, IntPtr.Zero);
+				glXDestroyContext(Windows.Display, contexts[hglrc]);
+			}
 			contexts[hglrc] = IntPtr.Zero;
 			return true;
 		}
