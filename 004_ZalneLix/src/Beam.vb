@@ -162,6 +162,9 @@
         Dim g As Integer
 
 
+        ' The stud designs with the objects this beam designs with, which the preferences and the
+        ' area's slab may have replaced.
+        Me.Stud.Slab = Me.SlabSection : Me.Stud.Section = Me.Section : Me.Stud.mat = Me.mat : Me.Stud.Saf_factors = Me.Saf_factors
         If Me.Section.BeffFromUser > 0 Then
             For g = 1 To Me.beff.GetLength(0)
                 Me.beff(g - 1) = Me.Section.BeffFromUser
@@ -407,6 +410,7 @@
 
 
     Private Sub Calculate_Ac_and_zc(ByVal beff As Double)
+        Me.Section.beff = beff
         If Me.SlabSection.CompositeSlab Then
             Me.Section.Ac = beff * Me.Section.d
             Me.Section.zc = Me.Section.d / 2

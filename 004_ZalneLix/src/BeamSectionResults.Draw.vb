@@ -4,8 +4,8 @@
 ''' </summary>
 Partial Class BeamSectionResults
     ''' <summary>
-    ''' Draws into PictureBox1 the slab at the effective width of station CurrentBeff, the ribs of
-    ''' deckType under it, the steel section, and the stress diagram of the last CreateGraph.
+    ''' Draws into PictureBox1 the slab at the effective width of station CurrentBeff, the deck's ribs
+    ''' under a composite slab, the steel section, and the stress diagram of the last CreateGraph.
     ''' Depth z runs down from the slab top, as in the PlotData points (z, σ).
     ''' </summary>
     Public Sub Draw(ByVal deckType As String)
@@ -31,7 +31,7 @@ Partial Class BeamSectionResults
         ' One rib of concrete: top opening bo at the slab, bottom width bb on the flange.
         DeckSectionPoints = New PointF() {New PointF(-dk.bo / 2, s.d), New PointF(dk.bo / 2, s.d), New PointF(dk.bb / 2, s.d + dk.hp), New PointF(-dk.bb / 2, s.d + dk.hp)}
         Dim pitch As Double = dk.bo + dk.ba
-        If pitch > 0 Then
+        If pitch > 0 And beam.Beam.SlabSection.CompositeSlab Then
             For x As Double = -Math.Floor(beff / 2 / pitch) * pitch To beff / 2 Step pitch
                 Dim rib(3) As PointF
                 For i As Integer = 0 To 3

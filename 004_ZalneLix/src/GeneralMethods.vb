@@ -692,7 +692,7 @@ Public Class GeneralMethods
         End If
 
         'Υπολογισμός της αντοχής της διατομής σε κάμψη.
-        MRd = (sigma_s1 * (section.zs1 - zi)) + (sigma_s2 * (section.zs2 - zi)) + (sigma_c * (section.zc - zi)) + (sigma_fba_o * z_fba_o) + (sigma_fba * z_fba) + (P3_web * (section.dp - zi))
+        MRd = (sigma_s1 * (section.zs1 - zi)) + (sigma_s2 * (section.zs2 - zi)) + (sigma_c * (Math.Min(section.zc, zi / 2) - zi)) + (sigma_fba_o * z_fba_o) + (sigma_fba * z_fba) + (P3_web * (section.dp - zi))
 
         If IgnoreWeb Then
             section.tw += tw_removed

@@ -316,6 +316,7 @@ Partial Public Class MainForm
 
 
                 lm.CompositeBeam.Beam.SetData(lm.Label & "/" & lm.Story.Name, lcf.LoadCases, lm.LocsToDesign.Count)
+                lm.CompositeBeam.Beam.LongTermLoads = lcf.LongTermCases
 
                 For m = 0 To Model.Loads.Count - 1
                     For n = 0 To lm.Forces.Count / Model.Loads.Count - 1

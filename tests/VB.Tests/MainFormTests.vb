@@ -119,7 +119,7 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' Design → Composite Beam Design on the demo building: the chosen load cases reach every
+    ''' Design → Composite Beam Design on the demo building: the chosen (and long-term) load cases reach every
     ''' composite beam, each is checked and drawn red or green, the model is locked and the results
     ''' window lists the beams. Unlocking clears the results and draws the failed beams yellow.
     ''' </summary>
@@ -131,6 +131,7 @@ Public Class MainFormTests
                          For Each name As String In {"DEAD", "LIVE", "COMB1"}
                              cases.SetItemChecked(cases.Items.IndexOf(name), True)
                          Next
+                         Find(Of CheckedListBox)(d, "CheckedListBox2").Items.Add("DEAD", True)
                          Find(Of Button)(d, "cmdOK").PerformClick()
                      ElseIf TypeOf d Is Global.MainForm.frmCompBeamDesign Then
                          listed = Find(Of ComboBox)(d, "ComboBox1").Items.Count
@@ -148,6 +149,7 @@ Public Class MainFormTests
                 Dim failed = composite.Where(Function(lm) lm.CompositeBeam.Beam.HasFailed).ToList()
                 For Each lm As LinearMember In composite
                     Assert.Equal(New ArrayList({"DEAD", "LIVE", "COMB1"}), lm.CompositeBeam.Beam.Loads)
+                    Assert.Equal(New ArrayList({"DEAD"}), lm.CompositeBeam.Beam.LongTermLoads)
                     Dim bar As CustomOpenGL.Bar = Main.entities(Main.Model.Nodes.Count + Main.Model.LinearMemberList.IndexOf(lm))
                     Assert.Equal(If(failed.Contains(lm), Drawing.Color.Red, Drawing.Color.DarkGreen), bar.defaultColor)
                 Next

@@ -43,6 +43,10 @@ Public Class ZalneLixTests
     ''' = 1.05 capped at 0.85 (welded through a 1 mm deck): 55.53. Shear flow 384.3·13500/MRd ≈ 254
     ''' per half span, so 254/(0.95·55.53) = 4.8 → 5 studs. Construction stage: 5·0.1·600⁴/(384·
     ''' 21000·7995.9) = 1.005 against 600/300 = 2.
+    ''' Then the objects the preferences and the area hand the beam (C25 for C12, a composite slab for
+    ''' a plain one) and a station width of 150: the stud is again 55.53, and the neutral axis lies in
+    ''' the slab, 150·fcd·zi + 7.5·fsd (top bars) = Aa·fyd 1108.4 + 7.5·fsd (lower bars) at zi = 5.216,
+    ''' so MRd = 1108.4·(32 − zi/2) + 326.1·(8 − 2) = 34535 (the steel at its centroid, 32).
     ''' </summary>
     <Fact> Public Sub CompositeBeamCheck()
         Dim b As Beam = NewBeam("C25", True)
@@ -60,6 +64,13 @@ Public Class ZalneLixTests
         b.CheckBeam()
         Assert.True(b.dmax_ratio > 1)
         Assert.True(b.HasFailed)
+        b = NewBeam("C12", False)
+        b.mat = New Material("S235", "S235", "S500", "C25")
+        b.SlabSection = New SlabSectionGeometry With {.CompositeSlab = True}
+        b.beff = {150, 150, 150}
+        b.CheckBeam()
+        Assert.Equal(55.53, b.Stud.Resistance, 2)
+        Assert.InRange(b.MomentResistances(0, 1), 34535 * 0.99, 34535 * 1.01)
     End Sub
 
     ''' <summary>
@@ -88,7 +99,7 @@ Public Class ZalneLixTests
 
     ''' <summary>
     ''' Forcing elastic analysis on the same class 1 beam gives a lower moment resistance than
-    ''' the plastic one, and the studs take the elastic shear flow.
+    ''' the plastic one, and the studs take the elastic shear flow; a long-term case lowers it.
     ''' </summary>
     <Fact> Public Sub ElasticAnalysisWhenChosen()
         Dim plastic As Beam = NewBeam("C25", True)
@@ -101,6 +112,11 @@ Public Class ZalneLixTests
         Assert.True(elastic.AnalysisParams.ElasticAnalysis)
         Assert.True(elastic.MomentResistances(0, 1) < 0.95 * plastic.MomentResistances(0, 1))
         Assert.NotEqual(plastic.Vl(0), elastic.Vl(0))
+        ' A long-term case takes the long-term modular ratio: less concrete, less resistance.
+        Dim shortTerm As Double = elastic.MomentResistances(0, 1)
+        elastic.LongTermLoads.Add("COMB1")
+        elastic.CheckBeam()
+        Assert.True(elastic.MomentResistances(0, 1) < shortTerm)
     End Sub
 
     ''' <summary>
