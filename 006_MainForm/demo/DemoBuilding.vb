@@ -286,8 +286,8 @@ Module DemoBuilding
         ' One elevation along each grid line.
         Exec("CREATE TABLE [Developed Elevations] (ElevName TEXT, PointOrder INTEGER, X DOUBLE, Y DOUBLE)")
         For iy As Integer = 0 To NY
-            Insert("Developed Elevations", ChrW(AscW("A"c) + iy), 1, 0.0, iy * BayY)
-            Insert("Developed Elevations", ChrW(AscW("A"c) + iy), 2, NX * BayX, iy * BayY)
+            Insert("Developed Elevations", CStr(ChrW(AscW("A"c) + iy)), 1, 0.0, iy * BayY)
+            Insert("Developed Elevations", CStr(ChrW(AscW("A"c) + iy)), 2, NX * BayX, iy * BayY)
         Next
         For ix As Integer = 0 To NX
             Insert("Developed Elevations", CStr(ix + 1), 1, ix * BayX, 0.0)

@@ -90,6 +90,12 @@ Public Class DrawControl
     Private Sub OpenGLControlProfessional1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles OpenGLControlProfessional1.MouseDown
         MyBase.OnMouseDown(e)
     End Sub
+    ''' <summary>
+    ''' Passes an invalidation on to the viewer, which Mono's Refresh of the hosting form does not reach.
+    ''' </summary>
+    Private Sub DrawControl_Invalidated(ByVal sender As Object, ByVal e As System.Windows.Forms.InvalidateEventArgs) Handles Me.Invalidated
+        OpenGLControlProfessional1.Invalidate()
+    End Sub
 
     ''' <summary>
     ''' Flashes the entity at index item in magenta, then restores its saved colour.

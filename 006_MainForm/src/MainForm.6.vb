@@ -62,8 +62,8 @@ Partial Public Class MainForm
             Form2.DrawControl1.FrontView()
             PerspectiveClick()
 
-            Form2.DrawControl1.reload(Form1Mode, Form2Mode)
-            Form2.DrawControl1.reload(Form1Mode, Form2Mode)
+            Form2.DrawControl1.reload(Form2Mode, Form1Mode)
+            Form2.DrawControl1.reload(Form2Mode, Form1Mode)
             CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entitiesStor.Clear()
             CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entitiesElev.Clear()
             Form2.DrawControl1.ZoomFit()

@@ -162,7 +162,8 @@ Public Class MainFormTests
     End Sub
 
     ''' <summary>
-    ''' Select → Beams twice, Frame Section through frmSection, then the invert and clear buttons.
+    ''' Select → Beams twice, Frame Section through frmSection, then the invert and clear buttons;
+    ''' Select → All is drawn at once (dark violet on the screen).
     ''' </summary>
     <Fact> Public Sub SelectionCommandsSelectByTypeAndSection()
         Answer = Sub(d)
@@ -185,6 +186,15 @@ Public Class MainFormTests
                 Click("tsbClearSelection")
                 Assert.DoesNotContain(members, Function(lm) lm.IsSelected)
                 Assert.DoesNotContain(view.Cast(Of CustomOpenGL.CustomEntity)(), Function(en) en.Selected)
+                Dim viewer As Control = CType(Member(Member(Item("Form1"), "DrawControl1"), "OpenGLControlProfessional1"), Control)
+                viewer.Invalidate()
+                Application.DoEvents()
+                Click("mnuItemAll")
+                Application.DoEvents()
+                Dim shown As New Drawing.Bitmap(viewer.Width, viewer.Height)
+                Drawing.Graphics.FromImage(shown).CopyFromScreen(viewer.PointToScreen(Drawing.Point.Empty), Drawing.Point.Empty, viewer.Size)
+                Assert.Contains(Enumerable.Range(0, shown.Width * shown.Height).Select(Function(i) shown.GetPixel(i Mod shown.Width, i \ shown.Width)), Function(c) c.R > c.G + 30 And c.B > c.G + 50)
+                Click("tsbClearSelection")
             End Sub)
     End Sub
 
