@@ -696,7 +696,7 @@ namespace openglFramework
 		//determine the closest Autocad colour id for our color.
 		public int BestMatch (Color originalColor)
 		{
-			// Euclidean RGB distance over all 256 entries. For example, (250,10,10) is
+			// Euclidean RGB distance over entries 1..255. For example, (250,10,10) is
 			// sqrt(25+100+100) = 15 from entry 1.
 			int bestIndex = 0;
 			int i = 0;
@@ -717,7 +717,7 @@ namespace openglFramework
 
 				// A strict less-than means the lowest index wins ties. Pure white returns 7, not
 				// 255, and pure red returns 1, not 10.
-				if (distance < shortestDistance)
+				if (i > 0 && distance < shortestDistance)
 				{
 					//Closer than any of the others.  Record it.
 					shortestDistance = distance;

@@ -529,12 +529,14 @@ namespace openglFramework
 						break;
 				}
 				gl.LineWidth(1);
-				if (showNormals) en.DrawNormals();
+				if (showNormals) { gl.Begin(gl.LINES); en.DrawNormals(); gl.End(); }
 				if (showNodes) en.DrawNodes();
 				if (showControl)
 				{
 					en.DrawControlLines();
+					gl.Begin(gl.POINTS);
 					en.DrawControlPoints();
+					gl.End();
 				}
 			}
 		}

@@ -164,6 +164,13 @@ namespace CSharp.Tests
                 }
                 Assert.InRange(nearest, 0, 0.1f);
             }
+            // revolved, its six control points over degree 4, the surface starts on the curve
+            openglFramework.Nurbs.Surface turned = curve.Revolve(new float[] { 100, 0, 0 }, new float[] { 0, 1, 0 }, 90, 8);
+            for (int k = 0; k <= 20; k++)
+            {
+                float[] c = curve.CurvePoint(k / 20f), s = turned.SurfacePoint(0, k / 20f);
+                Assert.InRange(Vector.Length(Vector.Subtract(new float[] { c[0], c[1], c[2] }, new float[] { s[0], s[1], s[2] })), 0, 1e-3f);
+            }
 
             WithViewer(v => { }, viewer =>
             {

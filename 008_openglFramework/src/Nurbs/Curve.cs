@@ -814,10 +814,10 @@ namespace openglFramework.Nurbs
 			}//for j
 
 			float[] P0 = new float[4];
-			float[,,] vertices = new float[nsize + 1, degree + 1, 4];
+			float[,,] vertices = new float[nsize + 1, ctrlPoints.GetLength(0), 4];
 
 			//Copy control points into the new surface, no change
-			for (int i = 0; i <= degree; i++)
+			for (int i = 0; i < ctrlPoints.GetLength(0); i++)
 			{
 				//Project control point onto rotation axis
 				float w = ctrlPoints[i, 3];
