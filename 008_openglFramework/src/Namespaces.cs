@@ -12,10 +12,3 @@ namespace openglFramework
 	/// <summary>The GL constants under the Gl.GL_X spelling.</summary>
 	public class Gl : global::OpenGL.gl { }
 }
-
-// Namespaces other parts import; nothing in them is used.
-namespace openglFramework.Forms { class Namespace { } }
-namespace openglFramework.Serialization { class Namespace { } }
-namespace openglFramework.Memento { class Namespace { } }
-namespace openglFramework.Glu { class Namespace { } }
-namespace openglFramework.Graphics { class Namespace { } }

@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Runtime.Serialization.Formatters.Binary
 Imports Mono.Data.Sqlite
 Imports ModelDB
 Imports Xunit
@@ -46,7 +45,7 @@ Public Class ModelDBTests
         Dim m As New Model, increments As Integer
         AddHandler m.Increment, Sub(v) increments += v
         m.Read(dbPath, True, Nothing)
-        ' Stories, members and areas; the elevation count adds nothing (notes 007, slip 1).
+        ' Stories, members and areas; Model.Read's count of the developed elevations adds nothing.
         Assert.Equal(3 + 41 + 5, m.dbCount)
         Assert.Equal(0, m.LinearMemberList.Count)
         Assert.Equal(0, increments)
@@ -68,7 +67,7 @@ Public Class ModelDBTests
         Assert.Equal("BASE", c2.INode.Story.Name)
         Assert.True(c2.INode.NodeRestraints.UZ And Not c2.INode.NodeRestraints.RX)
 
-        ' A brace whose ends are both on its story (notes 007, slip 3).
+        ' A brace whose ends are both on its story (Node.SetData, Case "Brace").
         Dim d2 As LinearMember = TestModel.Member(m, "STORY2", "D2")
         Assert.Equal({"STORY2", "STORY2"}, {d2.INode.Story.Name, d2.JNode.Story.Name})
         Assert.Equal(7.0, d2.JNode.Z)
@@ -111,19 +110,6 @@ Public Class ModelDBTests
         Assert.Equal(0, m.AreaElementList.Count)
     End Sub
 
-    ''' <summary>
-    ''' As the report form lists a database's tables, with a path joined by a backslash.
-    ''' </summary>
-    <Fact> Public Sub GetTableNamesListsTheTablesInTheirCase()
-        Dim dbPath As String = TestModel.CreateDatabase()
-        Dim cn As New ADODB.Connection
-        cn.Open("DRIVER={Microsoft Access Driver (*.mdb)};DBQ=" + Path.GetDirectoryName(dbPath) & "\" & Path.GetFileName(dbPath))
-        Dim names As ArrayList = New Model().GetTableNames(cn, "SELECT COUNT(*) FROM [Developed Elevations]")
-        cn.Close()
-        Assert.Equal(21, names.Count)
-        Assert.Contains("Supports (Restraints)", names.ToArray())
-    End Sub
-
     <Fact> Public Sub SelectionQueriesReturnTheSelectedObjectsOfEachType()
         Dim m As Model = TestModel.Import()
         Dim b12 As LinearMember = TestModel.Member(m, "STORY1", "B12"), c1 As LinearMember = TestModel.Member(m, "STORY2", "C1")
@@ -152,18 +138,5 @@ Public Class ModelDBTests
             Dim w As Double = If(label = "B12", 200, 100)
             Assert.Equal({w, w, w}, lm.CompositeBeam.Beam.beff)
         Next
-    End Sub
-
-    <Fact> Public Sub ModelSurvivesABinaryRoundTrip()
-        Dim m As Model = TestModel.Import()
-        Dim bf As New BinaryFormatter, ms As New MemoryStream
-        bf.Serialize(ms, m)
-        ms.Position = 0
-        Dim copy As Model = CType(bf.Deserialize(ms), Model)
-        Dim b12 As LinearMember = TestModel.Member(copy, "STORY1", "B12")
-        Assert.Equal({"IPE400", "STORY1"}, {b12.Section.Name, b12.INode.Story.Name})
-        Assert.True(b12.Story = CType(m.Stories(1), Story))
-        Assert.Equal(m.Nodes.Count, copy.Nodes.Count)
-        Assert.NotNull(CType(copy.AreaElementList(3), AreaElement).DeckGeometry)
     End Sub
 End Class

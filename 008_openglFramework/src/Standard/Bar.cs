@@ -15,15 +15,6 @@ namespace openglFramework.Standard
 			this.radius = 1.0f;
 		}
 
-		/// <summary>Radius of the displayed cylinder.</summary>
-		public float Radius
-		{
-			get{
-				return this.radius;}
-			set{
-				this.radius = value;}
-		}
-
 		public override void Draw()
 		{
 			this.SetOpenGLColor();

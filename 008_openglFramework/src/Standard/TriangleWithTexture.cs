@@ -32,12 +32,6 @@ namespace openglFramework.Standard
 			texture.Load();
 		}
 
-		public override void Draw()
-		{
-			SetOpenGLColor();
-			DrawWithoutColor();
-		}
-
 		public override void DrawWithoutColor()
 		{
 			gl.Enable(gl.GL_LIGHTING);
