@@ -642,14 +642,11 @@ Public Class AutomaticAnalysis
         Next
 
         'Send Data to Results Form
-        ResultsForm.Connections = Params.Connections.Clone
+        ResultsForm.Connections = Params.Connections
         ResultsForm.UserOptions = Params.UserOptions
         ResultsForm.LanguageIsGreek = Params.LanguageIsGreek
         ResultsForm.ECPraxis3JFolder = Params.ECPraxis3JFolder
         ResultsForm.Show()
-        ' Show opens the form modelessly and returns at once, so this copy back takes the table as
-        ' the form holds it right after opening.
-        Params.Connections = ResultsForm.Connections.Clone
 
     End Sub
 

@@ -20,14 +20,12 @@ Partial Public Class MainForm
 #Region "Handles"
     Private Sub mnuItemDesignResults_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemDesignResults.Click, tsbDesignResults.Click
         Dim resultsForm As ECPraxis3JForEtabs.Results = New ECPraxis3JForEtabs.Results
-        ' The results form gets its own copy of the connection table, and its copy is written back
-        ' afterwards.
-        resultsForm.Connections = CType(params.Connections, String(,)).Clone
+        ' The results form works on the connection table itself, so its updates stay in params.
+        resultsForm.Connections = params.Connections
         resultsForm.UserOptions = params.UserOptions
         resultsForm.LanguageIsGreek = params.LanguageIsGreek
         resultsForm.ECPraxis3JFolder = params.ECPraxis3JFolder
         resultsForm.Show()
-        params.Connections = CType(resultsForm.Connections, String(,)).Clone
     End Sub
     Private Sub mnuItemSteelConnAutoAnalysis_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles mnuItemSteelConnAutoAnalysis.Click, tsbPrint.Click
         OutputLine(resMan.GetString("DocFilesCreating", language))

@@ -12,6 +12,7 @@ Public Class frmReport
     Private Sub frmReport_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         GetLocale()
+        chlTables.Items.Clear()
         Dim iConn As New ADODB.Connection
         Dim i As Integer
         Dim strTemplateDb As String = My.Application.Info.DirectoryPath & "\mdb_templates\template_small.mdb"
@@ -53,7 +54,7 @@ Public Class frmReport
             And TablesTemp.Count <> 0 Then
         Else
             MessageBox.Show(MainForm.resMan.GetString("NoEUROCODE", MainForm.language), MainForm.resMan.GetString("Warning", MainForm.language), MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Me.Close()
+            Me.DialogResult = Windows.Forms.DialogResult.Cancel
         End If
 
 

@@ -99,6 +99,12 @@ Public Class ReportTests
         Dim mf As Global.MainForm.MainForm = MainWindow()
         mf.Model = New ModelDB.Model
         mf.dbPath = TestModel.CreateDatabase()
+        ' First without the model's EC3 design tables: the warning is answered and the dialog closes.
+        Dim warning As New Timer With {.Interval = 50}
+        AddHandler warning.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Warning").ToList().ForEach(Sub(f) f.Close())
+        warning.Start()
+        Run(mf, "mnuItemCalculationReport_Click")
+        warning.Stop()
         ' The report needs the model's EC3 design tables.
         Using cn As New SqliteConnection("Data Source=" & mf.dbPath)
             cn.Open()
@@ -117,7 +123,7 @@ Public Class ReportTests
         Run(mf, "mnuItemCalculationReport_Click")
         Dim viewer As Global.MainForm.frmReportViewer = Application.OpenForms.OfType(Of Global.MainForm.frmReportViewer)().Single()
         Try
-            ' The template's tables that the model holds too.
+            ' The template's tables that the model holds too, each once.
             Assert.Equal(13, offered.Length)
             Assert.DoesNotContain("Steel Material Property and Design Data", offered)
             Dim data As DataSet = Find(Of DataGrid)(viewer, "grdReport").DataSource
@@ -139,15 +145,17 @@ Public Class ReportTests
             cn.Open()
             Call New SqliteCommand("INSERT INTO Results (Combination, Fails) VALUES ('1', 0), ('2', 1)", cn).ExecuteNonQuery()
         End Using
-        Dim results As New ECPraxis3JForEtabs.Results
-        results.Connections = New String(,) {{"N5 [BeamColumnPlate]", "BeamColumnPlate", "", "", ""}, {"N6 [BeamColumnPlate]", "BeamColumnPlate", "-1", "", ""}}
-        results.UserOptions = New ECPraxis3JForEtabs.Options With {.OutputFolder = out}
-        results.LanguageIsGreek = False
-        results.Show()
+        Dim params As New ECPraxis3JForEtabs.DesignParameters With {.LanguageIsGreek = False}
+        params.Connections = New String(,) {{"N5 [BeamColumnPlate]", "BeamColumnPlate", "", "", ""}, {"N6 [BeamColumnPlate]", "BeamColumnPlate", "-1", "", ""}}
+        params.UserOptions.OutputFolder = out
+        Dim mf As Global.MainForm.MainForm = MainWindow()
+        GetType(Global.MainForm.MainForm).GetField("params", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(mf, params)
+        Run(mf, "mnuItemDesignResults_Click")
+        Dim results As ECPraxis3JForEtabs.Results = Application.OpenForms.OfType(Of ECPraxis3JForEtabs.Results)().Single()
         Try
             Find(Of Button)(results, "cmdUpdateChanges").PerformClick()
-            ' N6 has no database, so nothing of it fails any more.
-            Assert.Equal({"-2", ""}, {results.Connections(0, 2), results.Connections(1, 2)})
+            ' N6 has no database, so nothing of it fails any more; the program's table holds it.
+            Assert.Equal({"-2", ""}, {params.Connections(0, 2), params.Connections(1, 2)})
             Assert.Equal({Color.Red, Color.Green}, Find(Of ListView)(results, "ListView1").Items.Cast(Of ListViewItem)().Select(Function(i) i.ForeColor))
         Finally
             results.Close()
