@@ -100,11 +100,17 @@ Public Class ReportTests
         mf.Model = New ModelDB.Model
         mf.dbPath = TestModel.CreateDatabase()
         ' First without the model's EC3 design tables: the warning is answered and the dialog closes.
-        Dim warning As New Timer With {.Interval = 50}
-        AddHandler warning.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Text = "Warning").ToList().ForEach(Sub(f) f.Close())
+        Dim warning As New Timer With {.Interval = 50}, box As Form = Nothing
+        AddHandler warning.Tick, Sub()
+                                     box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Text = "Warning")
+                                     If box Is Nothing Then Return
+                                     warning.Stop()
+                                     box.Controls.OfType(Of Button)().Single().PerformClick()
+                                 End Sub
         warning.Start()
         Run(mf, "mnuItemCalculationReport_Click")
-        warning.Stop()
+        ' Mono's message box stays owned by the dialog; disposed here, it is not finalized at exit.
+        box.Dispose()
         ' The report needs the model's EC3 design tables.
         Using cn As New SqliteConnection("Data Source=" & mf.dbPath)
             cn.Open()
