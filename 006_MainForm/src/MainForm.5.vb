@@ -492,6 +492,7 @@ Partial Public Class MainForm
             CurrentECPFileName = ""
             ECPFileChanged = False
 
+            Menu.Enabled = True
             ToolStrip1.Enabled = True
             ToolStrip2.Enabled = False
             StatusProgress.Value = 0
@@ -580,6 +581,8 @@ Partial Public Class MainForm
         ToolStrip2.Enabled = True
         ' One selection flag per drawn entity; with no entities ReDim gives an empty array.
         ReDim sel(entities.Count - 1)
+        ' The views draw nothing selected, so the model's saved selection is cleared with them.
+        ClearSelection()
 
         ' Design menus are first disabled, then enabled only for what the loaded file contains.
         mnuItemCalculationReport.Enabled = False
@@ -798,8 +801,10 @@ Partial Public Class MainForm
             Form2.Width = w - 1
             Form2.DrawControl1.ZoomFit()
         End If
-        ' The cancel button sits 5 pixels to the right of the progress bar on the status strip.
-        cmdCancel.Location = New System.Drawing.Point(Status.Location.X + StatusProgress.Size.Width + 5, Status.Location.Y)
+        ' The cancel button sits 5 pixels to the right of the progress bar, at the foot of the status strip
+        ' (under Mono the strip has no height while the bar is hidden, and is drawn over the button).
+        cmdCancel.Location = New System.Drawing.Point(Status.Location.X + StatusProgress.Size.Width + 5, Status.Bottom - cmdCancel.Height)
+        cmdCancel.BringToFront()
         Try
             Me.Invalidate()
             Form1.Refresh()

@@ -121,12 +121,15 @@ Public Class MainFormTests
     ''' <summary>
     ''' Design → Composite Beam Design on the demo building: the chosen load cases reach every
     ''' composite beam, each is checked and drawn red or green, the model is locked and the results
-    ''' window lists the beams. Unlocking clears the results and draws the failed beams yellow.
+    ''' window lists the beams. Unlocking clears the results and draws the failed beams yellow. While it
+    ''' runs, Cancel is in the window.
     ''' </summary>
     <Fact> Public Sub CompositeBeamDesignRunsAsTheMenuDrivesIt()
-        Dim listed As Integer = -1
+        Dim listed As Integer = -1, cancelShown As Boolean
         Answer = Sub(d)
                      If TypeOf d Is Global.MainForm.LoadCaseForm Then
+                         Dim cancel As Button = CType(Item("cmdCancel"), Button)
+                         cancelShown = cancel.Visible And Main.ClientRectangle.Contains(cancel.Bounds)
                          Dim cases As CheckedListBox = Find(Of CheckedListBox)(d, "CheckedListBox1")
                          For Each name As String In {"DEAD", "LIVE", "COMB1"}
                              cases.SetItemChecked(cases.Items.IndexOf(name), True)
@@ -142,6 +145,7 @@ Public Class MainFormTests
                 Dim composite = Main.Model.LinearMemberList.Cast(Of LinearMember)().Where(Function(lm) lm.IsComposite).ToList()
                 Assert.NotEmpty(composite)
                 Assert.Equal(composite.Count, listed)
+                Assert.True(cancelShown)
                 Assert.Equal(composite.Count, Main.Model.DesignedCompositeBeams.Count)
                 Assert.True(Main.Model.ModelLocked And CType(Item("tsbLockModel"), ToolStripButton).Checked)
                 Assert.False(CType(Item("mnuAssign"), ToolStripMenuItem).Enabled)
@@ -212,7 +216,12 @@ Public Class MainFormTests
             End Sub)
     End Sub
 
+    ''' <summary>
+    ''' The lock button, and a project saved with beams selected opens with nothing selected.
+    ''' </summary>
     <Fact> Public Sub LockButtonLocksAndUnlocksTheModel()
+        Dim fileName As FieldInfo = GetType(Global.MainForm.MainForm).GetField("CurrentECPFileName", BindingFlags.NonPublic Or BindingFlags.Instance)
+        Dim open = Sub(file As String) GetType(Global.MainForm.MainForm).GetMethod("OpenECPFile", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, {file})
         Run(Sub()
                 Dim assignMenu As ToolStripMenuItem = CType(Item("mnuAssign"), ToolStripMenuItem)
                 Click("tsbLockModel")
@@ -221,6 +230,16 @@ Public Class MainFormTests
                 Click("tsbLockModel")
                 Assert.False(Main.Model.ModelLocked)
                 Assert.True(assignMenu.Enabled)
+
+                Dim demo As String = CStr(fileName.GetValue(Main)), saved As String = IO.Path.GetTempFileName()
+                fileName.SetValue(Main, saved)
+                Click("mnuItemBeams")
+                Click("mnuItemSave")
+                Click("mnuItemBeams")
+                open(saved)
+                Assert.DoesNotContain(Main.Model.LinearMemberList.Cast(Of LinearMember)(), Function(lm) lm.IsSelected)
+                open(demo)
+                IO.File.Delete(saved)
             End Sub)
     End Sub
 End Class
