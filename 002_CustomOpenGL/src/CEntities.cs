@@ -329,5 +329,15 @@ namespace CustomOpenGL
             glu.Sphere(OpenGLControl.quadric, radius, 8, 8);
             gl.PopMatrix();
         }
+
+        /// <summary>
+        /// Duplicar una entidad
+        /// </summary>
+        public override EntityStandard Duplicate()
+        {
+            Joint joint = new Joint(vertices[0, 0], vertices[0, 1], vertices[0, 2], radius, color);
+            joint.defaultColor = defaultColor;
+            return joint;
+        }
     }
 }

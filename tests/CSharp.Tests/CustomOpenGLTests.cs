@@ -99,6 +99,11 @@ namespace CSharp.Tests
                 // four fixed and two pinned bases, each restrained about X and about Y
                 Assert.Equal(12, viewer.entitiesBases.Count);
                 Assert.InRange(Drawn(Render(viewer)), 3000, 400 * 300);
+                // D duplicates the selection: a copied joint is still a sphere of its radius
+                Joint joint = viewer.entities.OfType<Joint>().First();
+                joint.Selected = true;
+                viewer.DuplicateSelected();
+                Assert.Equal(joint.Radius, Assert.IsType<Joint>(viewer.entities[viewer.entities.Count - 1]).Radius);
             });
         }
 
