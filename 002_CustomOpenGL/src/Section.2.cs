@@ -201,6 +201,7 @@ namespace CustomOpenGL
                 // ring at each end, with the slice lines running the full length.
                 glu.Cylinder(q, vertices[1, 1], vertices[1, 1], vertices[1, 4], 24, 1); // Draw the outer cylinder
                 glu.Cylinder(q, vertices[1, 1] - vertices[1, 2], vertices[1, 1] - vertices[1, 2], vertices[1, 4], 24, 1); // Draw the inner cylinder
+                glu.DeleteQuadric(q); // Release the quadric
             }
             else if (vertices[1, 8] == 4)
             {

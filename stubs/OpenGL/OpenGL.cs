@@ -107,6 +107,7 @@ namespace OpenGL
 		public const int FILL = 100012, GLU_FILL = 100012, GLU_LINE = 100011;
 
 		[DllImport(L, EntryPoint = "gluNewQuadric")] public static extern IntPtr NewQuadric();
+		[DllImport(L, EntryPoint = "gluDeleteQuadric")] public static extern void DeleteQuadric(IntPtr quad);
 		[DllImport(L, EntryPoint = "gluQuadricDrawStyle")] public static extern void QuadricDrawStyle(IntPtr quad, uint draw);
 		[DllImport(L, EntryPoint = "gluSphere")] public static extern void Sphere(IntPtr quad, double radius, int slices, int stacks);
 		[DllImport(L, EntryPoint = "gluCylinder")] public static extern void Cylinder(IntPtr quad, double baseRadius, double topRadius, double height, int slices, int stacks);
