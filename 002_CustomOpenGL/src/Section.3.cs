@@ -252,6 +252,7 @@ namespace CustomOpenGL
                // the radius gives a zero or negative inner radius.
                glu.Cylinder(c, vertices[1, 1], vertices[1, 1], vertices[1, 4], 24, 1);
                glu.Cylinder(c, vertices[1, 1] - vertices[1, 2], vertices[1, 1] - vertices[1, 2], vertices[1, 4], 24, 1);
+               glu.DeleteQuadric(c);
            }
            else if (vertices[1, 8] == 4.0f)
            {
