@@ -188,6 +188,7 @@ namespace CustomOpenGL
                 // example, 100 and 8 give 92. The wall must be thinner than the radius for this
                 // radius to stay positive.
                 glu.Cylinder(q, this.vertices[1, 1] - vertices[1,2], this.vertices[1, 1] - vertices[1, 2], this.vertices[1, 4], 24, 1);
+                glu.DeleteQuadric(q);
             }
             else if (vertices[1, 8] == 4)
             {
