@@ -65,6 +65,7 @@ namespace CustomOpenGL
             glu.Disk(sphereObject, 0, vertices[1, 5], 24, 1);
             gl.Translatef(0, 0, -vertices[1, 0] + vertices[1, 2]);
             glu.Disk(sphereObject, 0, vertices[1, 4], 24, 1);
+            glu.DeleteQuadric(sphereObject);
             gl.PopMatrix();
         }
 
@@ -93,6 +94,7 @@ namespace CustomOpenGL
             gl.Translatef(0, 0, vertices[1, 0] - vertices[1, 2]);
             // steel square cap
             glu.Cylinder(sphereObject, vertices[1, 5], vertices[1, 5], vertices[1, 2], 24, 1);
+            glu.DeleteQuadric(sphereObject);
             gl.PopMatrix();
 
         }
