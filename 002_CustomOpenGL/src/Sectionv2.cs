@@ -261,6 +261,7 @@ namespace CustomOpenGL {
                 // The inner surface has radius column 1 − column 2, so 50 with a wall of 5 gives
                 // 45. Both calls reuse the same quadric and its fill style.
                 OpenGL.glu.Cylinder(qobj, this.vertices[1, 1]-this.vertices[1,2], this.vertices[1, 1]-this.vertices[1, 2], this.vertices[1, 4], 24, 1);
+                OpenGL.glu.DeleteQuadric(qobj);
 
 
 			}
@@ -297,7 +298,7 @@ namespace CustomOpenGL {
                 OpenGL.gl.End();
 
 
-                OpenGL.gl.Begin(OpenGL.gl.GL_LINE_LOOP);
+                OpenGL.gl.Begin(OpenGL.gl.GL_POLYGON);
 
                 OpenGL.gl.Vertex3f(this.vertices[1, 1] / 2 - this.vertices[1, 3], -this.vertices[1, 0] / 2 + this.vertices[1, 2], 0);
                 OpenGL.gl.Vertex3f(-this.vertices[1, 1] / 2, -this.vertices[1, 0] / 2 + this.vertices[1, 2], 0);
