@@ -9,10 +9,12 @@ namespace EC3Lib
 	{
 		private double m_a;//a imperfection factor
 		/// <summary>
-		/// Defaults to hot formed, and it must be set before construction to matter, because the
-		/// general constructor reads it once.
+		/// Defaults to hot formed. For hollow sections built by the general constructor, setting it
+		/// afterwards recomputes the imperfection factor.
 		/// </summary>
 		bool m_HotFormed = true;
+		private bool m_Hollow;//true when built by the general constructor for a hollow section
+		private double m_fy;//yielding stress kept for the hollow section
 
 		#region constructor
 
@@ -58,7 +60,9 @@ namespace EC3Lib
 			else if ((section is SectionGeometryHollow)|| (section is SectionGeometryHollowCircular))
 			{
 				// dsd.Valid is not checked here, unlike the I-section paths. The field is read
-				// during construction, so only its default value can apply.
+				// during construction, and the HotFormed setter recomputes the factor afterwards.
+				m_Hollow = true;
+				m_fy = dsd.fy;
 				curve = CalculateHollow(m_HotFormed, dsd.fy);
 			}
 
@@ -96,7 +100,7 @@ namespace EC3Lib
 		public bool HotFormed
 		{
 			get { return m_HotFormed; }
-			set { m_HotFormed = value; }
+			set { m_HotFormed = value; if (m_Hollow) { m_a = ImperfectionFactor(CalculateHollow(m_HotFormed, m_fy)); } }
 		}
 		#endregion
 
