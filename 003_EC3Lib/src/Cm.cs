@@ -79,7 +79,7 @@ namespace EC3Lib
             {
                 // Here DeltaX is the member deflection and M the largest moment. The absolute
                 // value of M makes the sign of the moment irrelevant.
-                double r = Math.PI * Math.PI * mp.E * I * DeltaX / (Length * Length * Math.Abs(M));
+                double r = Math.PI * Math.PI * mp.E * I * Math.Abs(DeltaX) / (Length * Length * Math.Abs(M));
                 lret = (1 + (r - 1) * (Nd / lbn.Value));
             }
 
@@ -188,9 +188,9 @@ namespace EC3Lib
             cmy = cmz = cmLT = 0;
             if (lamda0 >= 0 && dld.N != 0 && inertia.Valid() && ineff.Wy > 0 && ineff.A > 0)
             {
-                // Same as the non-Class-4 version, except that e1 uses the effective area. It has
+                // Same as the non-Class-4 version, except that e1 uses the effective area and modulus. It has
                 // no check on a zero Cmi0.
-                double e1 = dld.My / dld.N * (ineff.A / inertia.Wely);
+                double e1 = dld.My / dld.N * (ineff.A / ineff.Wy);
                 double e2 = 1 - inertia.It / inertia.Iy;
                 double Cmi0y = Cmi0Calculator.CalcCmi0(DiagramType, mp, Length, BuckLength, inertia.Iy, M1, M2, DeltaX, dld.N);
                 double Cmi0z = Cmi0Calculator.CalcCmi0(DiagramType, mp, Length, BuckLength, inertia.Iz, M1, M2, DeltaX, dld.N);
