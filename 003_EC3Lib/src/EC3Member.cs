@@ -22,7 +22,8 @@ namespace EC3Lib
         /// </summary>
         public EC3Member(EC3Member m)
         {
-            Section = m.Section;
+            if (m.Section != null)
+                Section = m.Section;
             Inertia = m.Inertia;
             InertiaEff = m.InertiaEff;
         }
