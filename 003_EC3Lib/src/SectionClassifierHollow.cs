@@ -11,6 +11,11 @@ namespace EC3Lib{
         /// </summary>
         private SectionGeometryHollow m_sec_data = new SectionGeometryHollow();
 
+        /// <summary>
+        /// Set while the case-6 web classification runs the case-3 or case-4 web logic
+        /// </summary>
+        private bool m_case6_web = false;
+
 
 
         #endregion
@@ -296,11 +301,11 @@ namespace EC3Lib{
             if (Loads.N <= 0)
                 return;
 
-            // Uses h minus 3 tf over tf against 42 Epsilon, with only Class 1 or Class 4 possible.
+            // Uses h minus 3 tf over tf against the 33, 38 and 42 Epsilon limits.
             // Here the case-1 "flange" check uses the depth h.
             if ((Section.h - 3 * Section.tf) / Section.tf <= 42 * Epsilon)
             {
-                FlangeClass = EC3_Class.Class_1;
+                FlangeClass = FlangeCompressionClass(Section.h);
                 return;
             }
 
@@ -317,7 +322,7 @@ namespace EC3Lib{
         protected override void ClassifyWeb_LCase3()
         {
             WebClass = EC3_Class.Invalid;
-            if (Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdNZ_MysdPN_MzsdZ_3)
+            if (!m_case6_web && Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdNZ_MysdPN_MzsdZ_3)
                 return;
 
             if (this.WebRatio <= 72.0 * Epsilon)            // class 1
@@ -347,18 +352,18 @@ namespace EC3Lib{
 
 
         /// <summary>
-        /// Classifies the flange using the section's width, only when Nsd is positive
+        /// Classifies the flange using the section's width, when Nsd is positive or under loading case 3
         /// </summary>
         protected override void ClassifyFlange_LCase3()
         {
             FlangeClass = EC3_Class.Invalid;
-            if (Loads.N <= 0)
+            if (Loads.N <= 0 && Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdNZ_MysdPN_MzsdZ_3)
                 return;
 
-            // Same two-way test as case 1 but on the width b.
+            // Same test as case 1, on the width b.
             if ((Section.b - 3 * Section.tf) / Section.tf <= 42 * Epsilon)
             {
-                FlangeClass = EC3_Class.Class_1;
+                FlangeClass = FlangeCompressionClass(Section.b);
                 return;
             }
 
@@ -375,7 +380,7 @@ namespace EC3Lib{
         protected override void ClassifyWeb_LCase4()
         {
             WebClass = EC3_Class.Invalid;
-            if (Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdP_MysdPN_MzsdZ_4)
+            if (!m_case6_web && Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdP_MysdPN_MzsdZ_4)
                 return;
 
 
@@ -470,9 +475,11 @@ namespace EC3Lib{
 
         protected override void ClassifyFlange_LCase5()
         {
-            // Reuses the depth-based check from case 1, which returns Invalid unless N is
-            // positive. Case 5 only applies when N is about zero.
-            ClassifyFlange_LCase1();
+            // Case 5 has no axial force, so the depth-based check of case 1 runs without its N test.
+            FlangeClass = EC3_Class.Invalid;
+            if (Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdZ_MysdZ_MzsdPN_5)
+                return;
+            FlangeClass = FlangeCompressionClass(Section.h);
         }
 
 
@@ -482,12 +489,35 @@ namespace EC3Lib{
             if (Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdPN_MysdZ_MzsdPN_6)
                 return;
 
-            // The case-3 and case-4 methods each check the loading case themselves. Under case 6
-            // those checks fail, so the web always ends up Invalid here.
-            if (Loads.N <= 0)
-                ClassifyWeb_LCase3();
-            else
-                ClassifyWeb_LCase4();
+            // The case-3 and case-4 methods skip their own loading-case check while m_case6_web is set.
+            m_case6_web = true;
+            try
+            {
+                if (Loads.N <= 0)
+                    ClassifyWeb_LCase3();
+                else
+                    ClassifyWeb_LCase4();
+            }
+            finally
+            {
+                m_case6_web = false;
+            }
+        }
+
+
+        /// <summary>
+        /// Class of a compressed wall of the given outer width: (width - 3 tf) / tf against 33, 38 and 42 Epsilon
+        /// </summary>
+        private EC3_Class FlangeCompressionClass(double width)
+        {
+            double c_t = (width - 3 * Section.tf) / Section.tf;
+            if (c_t <= 33.0 * Epsilon)
+                return EC3_Class.Class_1;
+            if (c_t <= 38.0 * Epsilon)
+                return EC3_Class.Class_2;
+            if (c_t <= 42.0 * Epsilon)
+                return EC3_Class.Class_3;
+            return EC3_Class.Class_4;
         }
 
 
