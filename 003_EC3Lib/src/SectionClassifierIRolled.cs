@@ -376,9 +376,20 @@ namespace EC3Lib{
         /// </summary>
         protected override void ClassifyFlange_LCase3()
         {
-            // For rolled sections the flange limits in case 3 are the same as in case 1, so this
-            // delegates. Case 1 still rejects N <= 0 on its own, so it can return Invalid here.
-            ClassifyFlange_LCase1();
+            // For rolled sections the flange limits in case 3 are the same as in case 1, but they
+            // are applied here without the N > 0 requirement of case 1.
+            FlangeClass = EC3_Class.Invalid;
+            if (Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdNZ_MysdPN_MzsdZ_3)
+                return;
+
+            if (this.FlangeRatio <= 9.0 * Epsilon)
+                FlangeClass = EC3_Class.Class_1;
+            else if (this.FlangeRatio <= 10.0 * Epsilon)
+                FlangeClass = EC3_Class.Class_2;
+            else if (this.FlangeRatio <= 14.0 * Epsilon)
+                FlangeClass = EC3_Class.Class_3;
+            else
+                FlangeClass = EC3_Class.Class_4;
         }
 
 

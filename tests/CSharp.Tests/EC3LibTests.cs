@@ -76,6 +76,11 @@ namespace CSharp.Tests
             Assert.Equal(EC3_Class.Class_1, Ipe300(0, 50e6, 0, 6000).SectionClass);
             Assert.Equal(EC3_Class.Class_3, Ipe300(100e3, 50e6, 0, 6000).SectionClass);
             Assert.Equal(EC3_Class.Class_4, Ipe300(100e3, 50e6, 0, 6000, 460000).SectionClass);
+            // in bending alone the flange is classified too: a 300 wide one has c/tf = (0.5 (300 - 7.1) - 12) / 10.7
+            // = 12.57, between 10ε = 9.24 and 14ε = 12.94
+            EC3Designer wide = Ipe300(0, 50e6, 0, 6000);
+            wide.Member.Section = new SectionGeometryIRolled { b = 300, h = 300, r = 12, tf = 10.7, tw = 7.1 };
+            Assert.Equal(EC3_Class.Class_3, wide.SectionClass);
         }
 
         [Fact]
