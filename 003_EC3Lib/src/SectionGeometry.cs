@@ -9,7 +9,7 @@ namespace EC3Lib
     public class SectionGeometry : ICloneable
     {
         public SectionGeometry() { }
-        public object Clone() { return new SectionGeometry(); }
+        public virtual object Clone() { return new SectionGeometry(); }
 
         public virtual bool Valid() { return false; }
         public virtual double Avy(SectionInertia inertia, SectionDesignStressParams dsp) { return 0; }
@@ -36,10 +36,10 @@ namespace EC3Lib
         public double d_tw { get { if (m_tw <= 0) return 0; return Get_d() / m_tw; } }
 
         /// <summary>
-        /// Hides ICloneable.Clone with 'new', so a call made through the base type or the interface
-        /// still reaches the base Clone and returns an empty SectionGeometry.
+        /// Overrides the base Clone, so a call made through the base type or the interface
+        /// returns a copy of this section.
         /// </summary>
-        public new object Clone() { return new SectionGeometryI(this); }
+        public override object Clone() { return new SectionGeometryI(this); }
 
         public virtual double Get_d() { return 0; }
         public virtual double Get_d_tw() { return d_tw; }
@@ -318,7 +318,7 @@ namespace EC3Lib
                     else if (bi * ti > lla)
                     {
                         double llanp = lier.A / (2 * bi);
-                        lier.Wply = bs * ts * (h - 0.5 * ts) + hw * tw * 0.5 * (ti + hw) + bi
+                        lier.Wply = bs * ts * (h - 0.5 * ts) + hw * tw * (ti + 0.5 * hw) + bi
                             * (0.5 * ti * ti - llanp * llanp);
                     }
                 }
@@ -351,6 +351,6 @@ namespace EC3Lib
             return ret; 
         }
 
-        public new object Clone() { return new SectionGeometryIWelded(this); }
+        public override object Clone() { return new SectionGeometryIWelded(this); }
     }
 }
