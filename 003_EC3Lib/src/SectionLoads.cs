@@ -227,9 +227,9 @@ namespace EC3Lib
             }
             // Runs after the N-sign branches and overrides them whenever My is about zero and Mz
             // is nonzero. Cases 5 and 6 are checked only here.
-            if (N != 0 && Tools.IsZero(My, tolerance) && Mz != 0)//case 6
+            if (N != 0 && Tools.IsZero(My, tolerance) && !Tools.IsZero(Mz, tolerance))//case 6
                 lc = LoadingCase.NsdPN_MysdZ_MzsdPN_6;
-            else if (Tools.IsZero(N, tolerance) && Tools.IsZero(My, tolerance) && Mz != 0)//case 5
+            else if (Tools.IsZero(N, tolerance) && Tools.IsZero(My, tolerance) && !Tools.IsZero(Mz, tolerance))//case 5
                 lc = LoadingCase.NsdZ_MysdZ_MzsdPN_5;
 
 
