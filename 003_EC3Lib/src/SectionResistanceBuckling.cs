@@ -87,7 +87,7 @@ namespace EC3Lib
             BucklingReductionFactor F = new BucklingReductionFactor();
             F.TorsionalClass4(section, inertia, ineff, dsd, mp, ym, Lcr);
             if(F.Value > 0)
-                NbRd = F.Value * inertia.A * dsd.fy / dsd.gammaM1;
+                NbRd = F.Value * ineff.A * dsd.fy / dsd.gammaM1;
             return NbRd;
         }
         public double TorsionalClass4(SectionGeometryIRolled irolled, SectionInertia inertia,
@@ -98,7 +98,7 @@ namespace EC3Lib
             BucklingReductionFactor F = new BucklingReductionFactor();
             F.TorsionalClass4(irolled, inertia, ineff, dsd, mp, ym, Lcr);
             if(F.Value > 0)
-                NbRd = F.Value * inertia.A * dsd.fy / dsd.gammaM1;
+                NbRd = F.Value * ineff.A * dsd.fy / dsd.gammaM1;
             return NbRd;
         }
 
@@ -132,7 +132,7 @@ namespace EC3Lib
             BucklingReductionFactor F = new BucklingReductionFactor();
             F.TorsionalFlexuralClass4(irolled, inertia, ineff, dsd, mp, ym, Lcr);
             if(F.Value > 0)
-                NbRd = F.Value * inertia.A * dsd.fy / dsd.gammaM1;
+                NbRd = F.Value * ineff.A * dsd.fy / dsd.gammaM1;
             return NbRd;
         }
 
