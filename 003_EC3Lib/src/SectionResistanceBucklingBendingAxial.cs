@@ -290,7 +290,7 @@ namespace EC3Lib
         }
 		/// <summary>
 		/// Zero marks "not yet computed". One CmCalculator call fills Cmy, Cmz and CmLT together.
-		/// The cache is never cleared, so input changes after the first read are not reflected. A
+		/// The cache is cleared at the start of every read, so input changes are always reflected. A
 		/// genuine result of 0, or an Invalid or Unclassified section class, recomputes on every
 		/// read.
 		/// </summary>
@@ -298,6 +298,7 @@ namespace EC3Lib
 		{
 			get
 			{
+                this.m_Cmy = 0;
                 if (this.m_Cmy == 0)
                 {
                     CmCalculator cm1 = new CmCalculator();
@@ -330,6 +331,7 @@ namespace EC3Lib
         {
             get
             {
+                this.m_Cmz = 0;
                 if (this.m_Cmz == 0)
                 {
                     CmCalculator cm1 = new CmCalculator();
@@ -360,6 +362,7 @@ namespace EC3Lib
         {
             get
             {
+                this.m_CmLT = 0;
                 if (this.m_CmLT == 0)
                 {
                     CmCalculator cm1 = new CmCalculator();
