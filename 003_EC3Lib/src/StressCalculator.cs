@@ -35,7 +35,7 @@ namespace EC3Lib
 		{
 			// Goes through the setters, so each field gets a fresh Clone and the copies are
 			// independent of m.
-			this.Section = m.Section;
+			if (m.Section != null) this.Section = m.Section;
 			this.Inertia = m.Inertia;
 			this.Loads = m.Loads;
 		}
@@ -210,7 +210,7 @@ namespace EC3Lib
 
 				Wpy_1 = Inertia.Iy / top_y;
 				Wpy_2 = Wpy_1;
-				Wpy_3 = Inertia.Iy / -bottom_y;
+				Wpy_3 = Inertia.Iy / bottom_y;
 				Wpy_4 = Wpy_3;
 
 				double top_z = iwelded.bs / 2.0;
