@@ -371,7 +371,7 @@ namespace openglFramework
             Surface blade = line.Extrude(0,0,15);
             TrimCurve bt = new TrimCurve(15);
             // There are 15 pieces. They start and end at (0,15).
-            bt.Add(new TrimLine(0,15, 0,3, 2));
+            bt.Add(new TrimLine(0,15, 0,4, 2));
             bt.Add(new TrimLine(0,4, 35,4));
             bt.Add(new TrimLine(35,4, 35,0));
             bt.Add(new TrimLine(35,0, 61,0));
