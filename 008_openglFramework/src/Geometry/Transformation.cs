@@ -145,7 +145,7 @@ namespace openglFramework.Geometry {
 
 		public void ApplyInv(ref float x,ref float y,ref float z) {
 			float[] _array,_array2;
-			float[] _array1 = new float[]{x,y,z};
+			float[] _array1 = new float[]{x-(float)T[0],y-(float)T[1],z-(float)T[2]};
 			_array = _array1;
 			_array2 = new float[3];
 			for (byte i=0;i<3;i++) {
@@ -153,9 +153,9 @@ namespace openglFramework.Geometry {
 					_array2[i] += (float)(_array[j]*R[j,i]);
 				}
 			}
-			x = _array2[0]+(float)T[0];
-			y = _array2[1]+(float)T[1];
-			z = _array2[2]+(float)T[2];
+			x = _array2[0];
+			y = _array2[1];
+			z = _array2[2];
 		}
 
 		public Transformation Duplicate() {
