@@ -258,9 +258,9 @@ namespace openglFramework.Geometry {
             double[] super_diag = new double[N];
             double max = bidiagonalize(super_diag,A);	// Bidiagonalize A.
 
-            // The tolerance is relative. Example: largest row sum 200 gives eps 0.2, so entries of
-            // 0.2 or less count as zero.
-            double eps = 0.001*max;			// Set eps to be a linearized estimate of the machine precision.
+            // The tolerance is relative. Example: largest row sum 200 gives eps about 4.4e-14, so
+            // entries of that size or less count as zero.
+            double eps = 2.220446049250313e-16*max;			// Set eps to be a linearized estimate of the machine precision.
 
             diagonalize(super_diag,eps);
 
