@@ -252,7 +252,7 @@ namespace openglFramework.Iges  {
 		/// <param name="value">the value of the floating point number to be added</param>
 		/// <param name="delimiter">' ' / Comma (',') / Record (';')</param>
 		protected void AddFloatingPointParameter(float value,char delimiter) {
-			string s = value.ToString();
+			string s = value.ToString(System.Globalization.CultureInfo.InvariantCulture);
 			// An integral value such as 3 is written as "3." so it reads as a real.
 			if (s.IndexOf('.') == -1){
 				s = s + ".";
