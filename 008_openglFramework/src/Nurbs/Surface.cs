@@ -73,7 +73,7 @@ namespace openglFramework.Nurbs
 		{
 			get
 			{
-				return trimmingCurves.Count;
+				return trimmingCurves == null ? 0 : trimmingCurves.Count;
 			}
 		}
 
