@@ -40,7 +40,7 @@ namespace openglFramework.Standard
 		{
 			this.SetOpenGLColor();
 			// Lighting is turned on so the sphere is shaded.
-			OpenGL.gl.Enable(OpenGL.GL_LIGHTING);
+			OpenGL.gl.Enable(OpenGL.gl.GL_LIGHTING);
 			// Push and pop keep the translation from affecting later entities.
 			OpenGL.gl.PushMatrix();
 			OpenGL.gl.Translatef(vertices[0,0],vertices[0,1],vertices[0,2]);
@@ -51,7 +51,7 @@ namespace openglFramework.Standard
 
 		public override void DrawWithoutColor()
 		{
-			OpenGL.gl.Enable(OpenGL.GL_LIGHTING);
+			OpenGL.gl.Enable(OpenGL.gl.GL_LIGHTING);
 			OpenGL.gl.PushMatrix();
 			OpenGL.gl.Translatef(vertices[0,0],vertices[0,1],vertices[0,2]);
 			OpenGL.glu.Sphere(OpenGLControl.quadric,this.radius,8,8);
