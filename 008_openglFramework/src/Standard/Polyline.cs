@@ -2,6 +2,7 @@ using System;
 using System.Collections;
 using System.Drawing;
 using System.IO;
+using System.Runtime.Serialization;
 
 namespace openglFramework.Standard
 {
@@ -11,10 +12,15 @@ namespace openglFramework.Standard
 		private int numVertices;
 		private float length;
 		/// <summary>
-		/// vIndex is not serialized, so after deserialization it is 0. Closed then returns false,
-		/// and AddVertex writes from the first row again.
+		/// vIndex is not serialized; after deserialization it is set to numVertices.
 		/// </summary>
 		[NonSerialized]private int vIndex;
+
+		[OnDeserialized]
+		private void RestoreVIndex(StreamingContext context)
+		{
+			this.vIndex = this.numVertices;
+		}
 
 		public Polyline()
 		{
@@ -128,10 +134,12 @@ namespace openglFramework.Standard
 
 		public override EntityStandard Duplicate()
 		{
-			// Only the arrays are copied; the copy's length and vIndex start at 0.
+			// The arrays, length and vIndex are copied.
 			Polyline newPolyline = new Polyline(this.numVertices,this.color);
 			newPolyline.vertices = (float[,]) this.vertices.Clone();
 			newPolyline.vertices2D = (float[,]) this.vertices2D.Clone();
+			newPolyline.length = this.length;
+			newPolyline.vIndex = this.vIndex;
 			return newPolyline;
 		}
 
