@@ -255,7 +255,7 @@ namespace EC3Lib
         protected override void ClassifyFlange_LCase1()
         {
             FlangeClass = EC3_Class.Invalid;
-            if (Loads.N <= 0)
+            if (Loads.N <= 0 && Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdNZ_MysdPN_MzsdZ_3)
             {
                 return;
             }
@@ -388,8 +388,8 @@ namespace EC3Lib
 
         protected override void ClassifyFlange_LCase3()
         {
-            // The flange check for this load case reuses the pure-compression rule, which itself
-            // returns Invalid unless N is positive.
+            // The flange check for this load case reuses the pure-compression rule, which also
+            // applies under this load case, where N is not positive.
             ClassifyFlange_LCase1();
         }
 
