@@ -34,7 +34,7 @@ namespace EC3Lib
            m_ey = data.m_ey; m_ez = data.m_ez; m_r1 = data.m_r1; m_r2 = data.m_r2; }
 
         // CLONING CAPABILITY
-        public new object Clone()
+        public override object Clone()
         {
             object o = new SectionGeometryAngles(this);
             return o;

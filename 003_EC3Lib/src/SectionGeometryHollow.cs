@@ -116,7 +116,7 @@ namespace EC3Lib
 		/// make a clone
 		/// </summary>
 		/// <returns></returns>
-		public object Clone()
+		public override object Clone()
 		{
 			return new SectionGeometryHollow(this);
 		}

@@ -45,7 +45,7 @@ namespace EC3Lib
 		/// make a clone
 		/// </summary>
 		/// <returns></returns>
-		public object Clone()
+		public override object Clone()
 		{
 			return new SectionGeometryHollowCircular(this);
 		}

@@ -106,7 +106,7 @@ namespace EC3Lib
 		/// make a clone
 		/// </summary>
 		/// <returns></returns>
-		public object Clone()
+		public override object Clone()
 		{
 			// Passes values to the five-argument constructor rather than calling the copy
 			// constructor, so only h, b, tw, tf and r are carried over.
