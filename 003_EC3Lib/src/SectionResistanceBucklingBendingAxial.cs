@@ -66,7 +66,8 @@ namespace EC3Lib
             this.Loads = t.m_Loads; 
             this.StressParams = t.m_StressParams; 
 
-            this.Section = t.Section;
+            if (t.Section != null)
+                this.Section = t.Section;
             this.m_MomentDiagram = t.m_MomentDiagram;
             
             
