@@ -92,6 +92,7 @@ namespace CustomOpenGL
 				OpenGL.gl.Translatef(0.0f, 0.0f, -0.3f);
 				OpenGL.gl.Rotatef(90.0f, 1f, 0f, 0f);
 				OpenGL.glu.Disk(quad, 0, 0.3f, 24, 1);
+				OpenGL.glu.DeleteQuadric(quad);
 				OpenGL.gl.Begin(GlConstants.GL_LINE_LOOP);
 					OpenGL.gl.Vertex3f(-0.3f, -0.3f, 0);
 					OpenGL.gl.Vertex3f(0.3f, -0.3f, 0);
@@ -107,6 +108,7 @@ namespace CustomOpenGL
 				// 0) maps to (0, x, -0.3), so it is still tangent 0.6 below the node.
 				OpenGL.gl.Rotatef(90, 0, 1, 0);
 				OpenGL.glu.Disk(quad, 0, 0.3f, 24, 1);
+				OpenGL.glu.DeleteQuadric(quad);
 				OpenGL.gl.Begin(GlConstants.GL_LINE_LOOP);
 					OpenGL.gl.Vertex3f(-0.3f, -0.3f, 0);
 					OpenGL.gl.Vertex3f(0.3f, -0.3f, 0);
@@ -175,6 +177,7 @@ namespace CustomOpenGL
 				OpenGL.gl.Translatef(0.0f, 0.0f, -0.3f);
 				OpenGL.gl.Rotatef(90.0f, 1f, 0f, 0f);
 				OpenGL.glu.Disk(quad, 0, 0.3f, 24, 1);
+				OpenGL.glu.DeleteQuadric(quad);
 				OpenGL.gl.Begin(GlConstants.GL_LINE_LOOP);
 					OpenGL.gl.Vertex3f(-0.3f, -0.3f, 0);
 					OpenGL.gl.Vertex3f(0.3f, -0.3f, 0);
@@ -188,6 +191,7 @@ namespace CustomOpenGL
 				OpenGL.gl.Rotatef(90, 1, 0, 0);
 				OpenGL.gl.Rotatef(90, 0, 1, 0);
 				OpenGL.glu.Disk(quad, 0, 0.3f, 24, 1);
+				OpenGL.glu.DeleteQuadric(quad);
 				OpenGL.gl.Begin(GlConstants.GL_LINE_LOOP);
 					OpenGL.gl.Vertex3f(-0.3f, -0.3f, 0);
 					OpenGL.gl.Vertex3f(0.3f, -0.3f, 0);
@@ -249,6 +253,7 @@ namespace CustomOpenGL
 				OpenGL.gl.Translatef(0.0f, 0.0f, -0.3f);
 				OpenGL.gl.Rotatef(90.0f, 1f, 0f, 0f);
 				OpenGL.glu.Disk(quad, 0, 0.3f, 24, 1);
+				OpenGL.glu.DeleteQuadric(quad);
 				OpenGL.gl.Begin(GlConstants.GL_LINE_LOOP);
 					OpenGL.gl.Vertex3f(-0.3f, -0.3f, 0);
 					OpenGL.gl.Vertex3f(0.3f, -0.3f, 0);
@@ -262,6 +267,7 @@ namespace CustomOpenGL
 				OpenGL.gl.Rotatef(90, 1, 0, 0);
 				OpenGL.gl.Rotatef(90, 0, 1, 0);
 				OpenGL.glu.Disk(quad, 0, 0.3f, 24, 1);
+				OpenGL.glu.DeleteQuadric(quad);
 				OpenGL.gl.Begin(GlConstants.GL_LINE_LOOP);
 					OpenGL.gl.Vertex3f(-0.3f, -0.3f, 0);
 					OpenGL.gl.Vertex3f(0.3f, -0.3f, 0);
