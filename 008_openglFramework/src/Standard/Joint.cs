@@ -78,5 +78,11 @@ namespace openglFramework.Standard
 			OpenGL.glu.Sphere(OpenGLControl.quadric,this.radius,8,8);
 			OpenGL.gl.PopMatrix();
 		}
+
+		public override EntityStandard Duplicate()
+		{
+			// The copy keeps the radius, so it is drawn as the same sphere.
+			return new Joint(vertices[0,0],vertices[0,1],vertices[0,2],this.radius,color);
+		}
 	}
 }
