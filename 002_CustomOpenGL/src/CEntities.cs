@@ -23,10 +23,10 @@ namespace CustomOpenGL
         protected float[] normal;
 
         /// <summary>
-        /// x1 holds the x and y of one corner and y1 the x and y of the opposite corner; both need
-        /// at least two elements. z1 is the level's elevation.
+        /// min holds the x and y of one corner and max the x and y of the opposite corner; both need
+        /// at least two elements. z is the level's elevation.
         /// </summary>
-        public story(float[] x1, float[] y1,float z1,  Color color): base(color)
+        public story(float[] min, float[] max,float z,  Color color): base(color)
         {
   
             // Layout is [z, cornerA.x, cornerA.y, cornerB.x, cornerB.y], and every draw method
@@ -34,22 +34,22 @@ namespace CustomOpenGL
             vertices = new float[1, 5];
             vertices2D = new float[1, 5];
 
-            vertices[0, 0] = z1;
-            vertices[0, 1] = x1[0];
-            vertices[0, 2] = x1[1];
-            vertices[0, 3] = y1[0];
-            vertices[0, 4] = y1[1];
+            vertices[0, 0] = z;
+            vertices[0, 1] = min[0];
+            vertices[0, 2] = min[1];
+            vertices[0, 3] = max[0];
+            vertices[0, 4] = max[1];
         }
 
         
         public override void Draw()
         {
             // Alpha 180 of 255 gives the partial transparency used for floor levels.
-            gl.Color4ub(color.R,color.G,color.B, (byte)180);
+            gl.Color4ub(color.R,color.G,color.B, 180);
             gl.LineWidth(7);
             gl.PushMatrix();
             gl.Begin(gl.LINE_LOOP);
-            // Each corner moves 0.03 outward, if x1 is the lower corner, and 0.03 above the level,
+            // Each corner moves 0.03 outward, if min is the lower corner, and 0.03 above the level,
             // so the outline does not sit on geometry at the same elevation. For a 0..10 by 0..5
             // level at z 3, the loop runs from (-0.03, -0.03) to (10.03, 5.03) at z 3.03.
             gl.Vertex3f(vertices[0, 1]-0.03f, vertices[0, 2]-0.03f, vertices[0, 0]+0.03f );
@@ -69,7 +69,7 @@ namespace CustomOpenGL
         public override void DrawEdges()
         {
             // Same outline as Draw, but with a thinner 3-pixel line.
-            gl.Color4ub(color.R, color.G, color.B, (byte)180);
+            gl.Color4ub(color.R, color.G, color.B, 180);
             gl.LineWidth(3);
             gl.PushMatrix();
             gl.Begin(gl.LINE_LOOP);
@@ -84,7 +84,7 @@ namespace CustomOpenGL
         
         public override void DrawWireframe()
         {
-            gl.Color4ub(color.R, color.G, color.B, (byte)180);
+            gl.Color4ub(color.R, color.G, color.B, 180);
             gl.LineWidth(3);
             gl.PushMatrix();
             gl.Begin(gl.LINE_LOOP);
@@ -210,8 +210,7 @@ namespace CustomOpenGL
         public override EntityStandard Duplicate()
         {
             // The copy keeps only the coordinates and colour.
-            Point punto = new Point(vertices[0, 0], vertices[0, 1], vertices[0, 2], color);
-            return punto;
+            return new Point(vertices[0, 0], vertices[0, 1], vertices[0, 2], color);
         }
 
         public override void AddIgesEntities(ArrayList igesEntities, ref int index)

@@ -36,7 +36,6 @@ namespace CustomOpenGL
             float[] Z = new float[Model.Nodes.Count];
             float[] StoryZ = new float[Model.Stories.Count];
             int MemberCount = Model.LinearMemberList.Count;
-            int AreaCount = Model.LinearMemberList.Count;
             string[] LKType = new string[Model.LinearMemberList.Count];
 
             for (int t = 0; t < Model.Nodes.Count; t++)
@@ -48,7 +47,7 @@ namespace CustomOpenGL
 
             for (int t = 0; t < Model.LinearMemberList.Count; t++)
             {
-                LKType[t] = Convert.ToString(((LinearMember)Model.LinearMemberList[t]).Section.Name);
+                LKType[t] = ((LinearMember)Model.LinearMemberList[t]).Section.Name;
             }
 
             for (int t = 0; t < Model.Stories.Count; t++)
@@ -122,7 +121,6 @@ namespace CustomOpenGL
             float[] Z = new float[Model.Nodes.Count];
             float[] StoryZ = new float[Model.Stories.Count];
             int MemberCount = Model.LinearMemberList.Count;
-            int AreaCount = Model.LinearMemberList.Count;
             string[] LKType = new string[Model.LinearMemberList.Count];
 
             // Nodes, LinearMemberList and Stories must hold Node, LinearMember and Story items;
@@ -138,7 +136,7 @@ namespace CustomOpenGL
             {
                 // Every member must have a non-null Section, since its Name is read before any
                 // filtering.
-                LKType[t] = Convert.ToString(((LinearMember)Model.LinearMemberList[t]).Section.Name);
+                LKType[t] = ((LinearMember)Model.LinearMemberList[t]).Section.Name;
             }
 
             for (int t = 0; t < Model.Stories.Count; t++)
@@ -334,7 +332,7 @@ namespace CustomOpenGL
         /// </summary>
         public static void DrawStory(OpenGLControl oglControl, int story, Model Model)
         {
-            bool TrueArray = false;
+            bool AnythingDrawn = false;
             // -1 means no story is selected and only empty placeholders are added. Any other value
             // must be a valid index into the reversed StoryZ.
             if (story != -1) {
@@ -343,7 +341,6 @@ namespace CustomOpenGL
                 float[] Z = new float[Model.Nodes.Count];
                 float[] StoryZ = new float[Model.Stories.Count];
                 int MemberCount = Model.LinearMemberList.Count;
-                int AreaCount = Model.LinearMemberList.Count;
                 string[] LKType = new string[Model.LinearMemberList.Count];
 
                 for (int i = 0; i < Model.Nodes.Count; i++)
@@ -355,7 +352,7 @@ namespace CustomOpenGL
 
                 for (int i = 0; i < Model.LinearMemberList.Count; i++)
                 {
-                    LKType[i] = Convert.ToString(((LinearMember)Model.LinearMemberList[i]).Section.Name);
+                    LKType[i] = ((LinearMember)Model.LinearMemberList[i]).Section.Name;
                 }
 
                 for (int i = 0; i < Model.Stories.Count; i++)
@@ -374,7 +371,7 @@ namespace CustomOpenGL
                     if (i <= Model.Nodes.Count && Z[i] == StoryZ[story])
                     {
                         oglControl.AddEntity(new Joint(X[i], Y[i], Z[i], jointRadius, System.Drawing.Color.DarkBlue));
-                        TrueArray = true;
+                        AnythingDrawn = true;
                     }
                     else
                     {
@@ -407,7 +404,7 @@ namespace CustomOpenGL
                             oglControl.AddEntity(new Bar(new float[] { LIX, LIY, LIZ }, new float[] { LJX, LJY, LJZ }, barRadius, System.Drawing.Color.Yellow));
                         }
 
-                        TrueArray = true;
+                        AnythingDrawn = true;
 
                         if (LKType[i] != null)
                         {
@@ -426,7 +423,7 @@ namespace CustomOpenGL
                     ////draw areas
                     for (int i = 0; i < Model.AreaElementList.Count; i++)
                     {
-                        bool Ture = true;
+                        bool OnStory = true;
                         AreaElement ae = (AreaElement)Model.AreaElementList[i];
                         int j = 0;
                         // The do-while reads corner 0 before any test, so an area needs NumCorners
@@ -437,16 +434,16 @@ namespace CustomOpenGL
                             Node n = (Node)ae.NodesList[j];
                             if (!(Math.Abs((float)n.Z - StoryZ[story]) < 0.01f))
                             {
-                                Ture = false;
+                                OnStory = false;
                             }
                             j++;
-                        } while (j < ae.NumCorners && Ture != false);
+                        } while (j < ae.NumCorners && OnStory != false);
 
                         int CornersCount = ae.NumCorners;
                         switch (CornersCount)
                         {
                             case 3:
-                                if (Ture)
+                                if (OnStory)
                                 {
                                     switch (ae.AreaType)
                                     {
@@ -460,7 +457,7 @@ namespace CustomOpenGL
                                             oglControl.AddEntity(new Triangle(ae.PointsList, System.Drawing.Color.Gray, System.Drawing.Color.DarkSlateGray));
                                             break;
                                     }
-                                    TrueArray = true;
+                                    AnythingDrawn = true;
                                 }
                                 else {
                                     Triangle t = new Triangle();
@@ -468,7 +465,7 @@ namespace CustomOpenGL
                                 }
                                 break;
                             case 4:
-                                if (Ture)
+                                if (OnStory)
                                 {
                                     switch (ae.AreaType)
                                     {
@@ -482,7 +479,7 @@ namespace CustomOpenGL
                                             oglControl.AddEntity(new Quad(ae.PointsList, System.Drawing.Color.Gray, System.Drawing.Color.DarkSlateGray));
                                             break;
                                     }
-                                    TrueArray = true;
+                                    AnythingDrawn = true;
                                 }
                                 else
                                 {
@@ -491,7 +488,7 @@ namespace CustomOpenGL
                                 }
                                 break;
                             default:
-                                if (Ture)
+                                if (OnStory)
                                 {
                                     switch (ae.AreaType)
                                     {
@@ -505,7 +502,7 @@ namespace CustomOpenGL
                                             oglControl.AddEntity(new Polygon(ae.PointsList, System.Drawing.Color.Gray, System.Drawing.Color.DarkSlateGray));
                                             break;
                                     }
-                                    TrueArray = true;
+                                    AnythingDrawn = true;
                                 }
                                 else
                                 {
@@ -578,7 +575,7 @@ namespace CustomOpenGL
 
             ////this is the function to keep the 3d rendering space alive 
             ////so that area element can load w/out joints making the space null
-            if (TrueArray != true)
+            if (AnythingDrawn != true)
             {
                 // The two 0.001-long lines cross at the origin in the X-Y plane. They are added
                 // only when nothing real was drawn, so a populated view never gets them.
@@ -594,7 +591,7 @@ namespace CustomOpenGL
 /// </summary>
 public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
 {
-    bool TrueArray = false;
+    bool AnythingDrawn = false;
     if (elev != -1)
     {
         float[] X = new float[Model.Nodes.Count];
@@ -602,7 +599,6 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
         float[] Z = new float[Model.Nodes.Count];
         float[] StoryZ = new float[Model.Stories.Count];
         int MemberCount = Model.LinearMemberList.Count;
-        int AreaCount = Model.LinearMemberList.Count;
         string[] LKType = new string[Model.LinearMemberList.Count];
 
         for (int i = 0; i < Model.Nodes.Count; i++)
@@ -614,7 +610,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
 
         for (int i = 0; i < Model.LinearMemberList.Count; i++)
         {
-            LKType[i] = Convert.ToString(((LinearMember)Model.LinearMemberList[i]).Section.Name);
+            LKType[i] = ((LinearMember)Model.LinearMemberList[i]).Section.Name;
         }
 
         for (int i = 0; i < Model.Stories.Count; i++)
@@ -661,7 +657,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                 if (Y[i]+0.01f >= Yelev[0] && Y[i]-0.01f <= Yelev[1])
                 {
                     oglControl.AddEntity(new Joint(X[i], Y[i], Z[i], jointRadius, System.Drawing.Color.DarkBlue));
-                    TrueArray = true;
+                    AnythingDrawn = true;
 
                     ////draw bases
                     var nx = (float)((Node)Model.Nodes[i]).X;
@@ -737,7 +733,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                     // below follow that: the UX, UZ, RY group gives the .1 codes and the UY, UZ,
                     // RX group gives the .0 codes, with ny and nx swapped to match.
                     oglControl.AddEntity(new Joint(Y[i], X[i], Z[i], jointRadius, System.Drawing.Color.DarkBlue));
-                    TrueArray = true;
+                    AnythingDrawn = true;
 
                     ////draw bases
                     var nx = (float)((Node)Model.Nodes[i]).X;
@@ -819,7 +815,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
             // within 0.01, and both of its ends fall inside the line's X range widened by 0.01.
             if (LIX + 0.01f >= Xelev[0] && LIX -0.01f <= Xelev[1] && LJX + 0.01f >= Xelev[0] && LJX-0.01f <= Xelev[1] && Math.Abs(Xelev[0]-Xelev[1]) <= 0.01f && Math.Abs(LIX-LJX) <= 0.01f)
             {
-                TrueArray = true;
+                AnythingDrawn = true;
                 if (((LinearMember)Model.LinearMemberList[i]).Type == "Column")
                 {
                     oglControl.AddEntity(new Bar(new float[] { LIY, LIX, LIZ }, new float[] { LJY, LJX, LJZ }, barRadius, System.Drawing.Color.MediumSeaGreen));
@@ -835,7 +831,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
             }
             else if (LIY + 0.01f >= Yelev[0] && LIY -0.01f <= Yelev[1] && LJY + 0.01f >= Yelev[0] && LJY-0.01f <= Yelev[1] && Math.Abs(Yelev[0]-Yelev[1]) <= 0.01f && Math.Abs(LIY - LJY) < 0.01f)
             {
-                TrueArray = true;
+                AnythingDrawn = true;
                 if (((LinearMember)Model.LinearMemberList[i]).Type == "Column")
                 {
                     oglControl.AddEntity(new Bar(new float[] { LIX, LIY, LIZ }, new float[] { LJX, LJY, LJZ }, barRadius, System.Drawing.Color.MediumSeaGreen));
@@ -860,7 +856,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
             ////draw areas
             for (int i = 0; i < Model.AreaElementList.Count; i++)
             {
-                bool Ture = true;
+                bool OnElevation = true;
                 AreaElement ae = (AreaElement)Model.AreaElementList[i];
                 int j = 0;
                 // The do-while reads corner 0 before any test, so an area needs NumCorners of at
@@ -876,32 +872,32 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                     {
                         if ((nx + 0.01f) >= Xelev[0] && nx <= (Xelev[1] + 0.01f) && (nx2 + 0.01f) >= Xelev[0] && nx2 <= (0.01f + Xelev[1]))
                         {
-                            Ture = true;
+                            OnElevation = true;
                         }
                         else
                         {
-                            Ture = false;
+                            OnElevation = false;
                         }
                     }
                     if (Math.Abs(Yelev[0] - Yelev[1]) <= 0.01f)
                     {
                         if ((ny + 0.01f) >= Yelev[0] && ny <= (Yelev[1] + 0.01f) && (ny2 + 0.01f) >= Yelev[0] && ny2 <= (0.01f + Yelev[1]))
                         {
-                            Ture = true;
+                            OnElevation = true;
                         }
                         else
                         {
-                            Ture = false;
+                            OnElevation = false;
                         }
                     }
                     j++;
-                } while (j < ae.NumCorners && Ture != false);
+                } while (j < ae.NumCorners && OnElevation != false);
 
                 int CornersCount = ae.NumCorners;
                 switch (CornersCount)
                 {
                     case 4:
-                        if (Ture)
+                        if (OnElevation)
                         {
                             switch (ae.AreaType)
                             {
@@ -915,7 +911,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                                     oglControl.AddEntity(new Quad(ae.PointsList, System.Drawing.Color.Gray, System.Drawing.Color.DarkSlateGray));
                                     break;
                             }
-                            TrueArray = true;
+                            AnythingDrawn = true;
                         }
                         else
                         {
@@ -924,7 +920,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                         }
                         break;
                     case 3:
-                        if (Ture)
+                        if (OnElevation)
                         {
                             switch (ae.AreaType)
                             {
@@ -938,7 +934,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                                     oglControl.AddEntity(new Triangle(ae.PointsList, System.Drawing.Color.Gray, System.Drawing.Color.DarkSlateGray));
                                     break;
                             }
-                            TrueArray = true;
+                            AnythingDrawn = true;
                         }
                         else
                         {
@@ -947,7 +943,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                         }
                         break;
                     default:
-                        if (Ture)
+                        if (OnElevation)
                         {
                             switch (ae.AreaType)
                             {
@@ -961,7 +957,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
                                     oglControl.AddEntity(new Polygon(ae.PointsList, System.Drawing.Color.Gray, System.Drawing.Color.DarkSlateGray));
                                     break;
                             }
-                            TrueArray = true;
+                            AnythingDrawn = true;
                         }
                         else
                         {
@@ -1004,7 +1000,7 @@ public static void DrawElev(OpenGLControl oglControl, int elev, Model Model)
 
     ////this is the function to keep the 3d rendering space alive 
     ////so that area element can load w/out joints making the space null
-    if (TrueArray != true)
+    if (AnythingDrawn != true)
     {
         // The two 0.001-long lines cross at the origin in the X-Z plane. They are added only when
         // nothing real was drawn.

@@ -240,9 +240,7 @@ namespace CustomOpenGL
 			v2.y = p[1,1] - p[2,1];
 			v2.z = p[1,2] - p[2,2];
 
-			Vector normal = new Vector(0,0,0);
-
-			normal = Vector.Cross(v1,v2);
+			Vector normal = Vector.Cross(v1,v2);
 			normal.Normalize();
 			dest[0] = normal.x;
 			dest[1] = normal.y;

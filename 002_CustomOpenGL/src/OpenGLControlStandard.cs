@@ -137,19 +137,19 @@ namespace CustomOpenGL
             {
                 //figure out what the Height that keeps the viewportRect
                 //Aspect ratio on the zoom rectangle
-                float temp = zoomRect.Height;
+                float oldHeight = zoomRect.Height;
                 zoomRect.Height = zoomRect.Width / viewportAspect;
                 // Shifts by half the change so the box keeps its centre. A height going from 100
                 // to 160 moves Y down by 30.
-                zoomRect.Y -= (zoomRect.Height - temp) / 2;
+                zoomRect.Y -= (zoomRect.Height - oldHeight) / 2;
             }
             else
             {
                 //figure out what the Width that keeps the viewportRect
                 //Aspect ratio on the zoom rectangle
-                float temp = zoomRect.Width;
+                float oldWidth = zoomRect.Width;
                 zoomRect.Width = zoomRect.Height * viewportAspect;
-                zoomRect.X -= (zoomRect.Width - temp) / 2;
+                zoomRect.X -= (zoomRect.Width - oldWidth) / 2;
 
             }
 
@@ -502,12 +502,12 @@ keepPrevSel = true;
 
                         // Three bytes per pixel. PACK_ALIGNMENT 1 keeps rows unpadded, so this
                         // size is exact for any width. A 6×6 box needs 108 bytes.
-                        byte[] selectedColor = new byte[width * 3 * height];
+                        byte[] pixels = new byte[width * 3 * height];
                         // Reads the back buffer, where DrawBackBufferSelectableEntities has just
                         // drawn the index colours.
                         gl.ReadBuffer(gl.BACK);
                         gl.PixelStorei(gl.PACK_ALIGNMENT, 1);
-                        gl.ReadPixels((int)x1, (int)y1, width, height, gl.RGB, gl.UNSIGNED_BYTE, selectedColor);
+                        gl.ReadPixels((int)x1, (int)y1, width, height, gl.RGB, gl.UNSIGNED_BYTE, pixels);
 
                         int lastColor = -1;
                         for (int i = 0, size = width * height; i < size; i++)
@@ -515,8 +515,8 @@ keepPrevSel = true;
                             int pos = i * 3;
                             // Rebuilds the entity index with R, G and B as the low, middle and
                             // high bytes. Bytes (5, 1, 0) give 5 + 256 = 261.
-                            int color = selectedColor[pos] | (selectedColor[pos + 1] << 8) |
-                                (selectedColor[pos + 2] << 16);
+                            int color = pixels[pos] | (pixels[pos + 1] << 8) |
+                                (pixels[pos + 2] << 16);
                             // Values at or above entities.Count do not name an entity and are
                             // skipped. lastColor skips runs of the same colour so that Contains is
                             // called less often.
@@ -625,11 +625,11 @@ keepPrevSel = true;
                                 // maximum depth and then the name. Offset 3 is therefore the first
                                 // record's name, which is the entity index. The first record is
                                 // taken without comparing depths.
-                                int nwObjectId = selectBuffer[3];
+                                int pickedIndex = selectBuffer[3];
 
-                                CustomEntity nwLine = (CustomEntity)entities[nwObjectId];
-                                if (keepPrevSel) nwLine.Selected = !nwLine.Selected;
-                                else nwLine.Selected = true;
+                                CustomEntity pickedEntity = (CustomEntity)entities[pickedIndex];
+                                if (keepPrevSel) pickedEntity.Selected = !pickedEntity.Selected;
+                                else pickedEntity.Selected = true;
 
                             }
                             else
@@ -638,10 +638,10 @@ keepPrevSel = true;
                                 {
                                     // The stride of 4 holds because DrawSelectableEntities leaves
                                     // exactly one name on the stack.
-                                    int lineIndex = selectBuffer[i * 4 + 3];
-                                    CustomEntity line = (CustomEntity)entities[lineIndex];
-                                    if (keepPrevSel) line.Selected = !line.Selected;
-                                    else line.Selected = true;
+                                    int hitIndex = selectBuffer[i * 4 + 3];
+                                    CustomEntity hitEntity = (CustomEntity)entities[hitIndex];
+                                    if (keepPrevSel) hitEntity.Selected = !hitEntity.Selected;
+                                    else hitEntity.Selected = true;
                                 }
                             }
                         }
@@ -743,19 +743,19 @@ keepPrevSel = true;
                         // replace it.
                         if (!keepPrevSel) foreach (CustomEntity entity in entities) entity.SelectedRight = false;
 
-                        byte[] selectedColor = new byte[width * 3 * height];
+                        byte[] pixels = new byte[width * 3 * height];
                         //init to white background, so unselected items are white
-                        for (int i = 0; i < selectedColor.Length; i++) selectedColor[i] = 255;
+                        for (int i = 0; i < pixels.Length; i++) pixels[i] = 255;
                         gl.ReadBuffer(gl.BACK);
                         gl.PixelStorei(gl.PACK_ALIGNMENT, 1);
-                        gl.ReadPixels((int)x1, (int)y1, width, height, gl.RGB, gl.UNSIGNED_BYTE, selectedColor);
+                        gl.ReadPixels((int)x1, (int)y1, width, height, gl.RGB, gl.UNSIGNED_BYTE, pixels);
 
                         int lastColor = -1;
                         for (int i = 0, size = width * height; i < size; i++)
                         {
                             int pos = i * 3;
-                            int color = selectedColor[pos] | (selectedColor[pos + 1] << 8) | 
-                                (selectedColor[pos + 2] << 16);
+                            int color = pixels[pos] | (pixels[pos + 1] << 8) | 
+                                (pixels[pos + 2] << 16);
                             if (color < entities.Count && color != lastColor)
                             {
                                 if (!colorList.Contains(color)) colorList.Add(color);
@@ -844,21 +844,21 @@ keepPrevSel = true;
                         {
                             if (action == actionType.SelectByPick)
                             {
-                                int nwObjectId = selectBuffer[3];
+                                int pickedIndex = selectBuffer[3];
 
-                                CustomEntity nwLine = (CustomEntity)entities[nwObjectId];
-                                if (keepPrevSel) nwLine.SelectedRight = !nwLine.SelectedRight;
-                                else nwLine.SelectedRight = true;
+                                CustomEntity pickedEntity = (CustomEntity)entities[pickedIndex];
+                                if (keepPrevSel) pickedEntity.SelectedRight = !pickedEntity.SelectedRight;
+                                else pickedEntity.SelectedRight = true;
 
                             }
                             else
                             {
                                 for (int i = 0; i < hits; i++)
                                 {
-                                    int lineIndex = selectBuffer[i * 4 + 3];
-                                    CustomEntity line = (CustomEntity)entities[lineIndex];
-                                    if (keepPrevSel) line.SelectedRight = !line.SelectedRight;
-                                    else line.SelectedRight = true;
+                                    int hitIndex = selectBuffer[i * 4 + 3];
+                                    CustomEntity hitEntity = (CustomEntity)entities[hitIndex];
+                                    if (keepPrevSel) hitEntity.SelectedRight = !hitEntity.SelectedRight;
+                                    else hitEntity.SelectedRight = true;
                                 }
                             }
                         }
@@ -957,10 +957,10 @@ keepPrevSel = true;
             gl.InitNames();
             gl.PushName(0);
             int count = 0;
-            foreach (CustomEntity line in entities)
+            foreach (CustomEntity entity in entities)
             {
                 gl.LoadName((uint)count);
-                line.DrawForSelection(Color.Black);
+                entity.DrawForSelection(Color.Black);
                 count ++;
             }
         }

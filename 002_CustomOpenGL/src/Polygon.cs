@@ -35,14 +35,14 @@ namespace CustomOpenGL
 		{
 			get
 			{
-				float temp = 0f;
+				float area = 0f;
 				// Fans out from vertex 0, so n points give n-2 triangles; 5 points sum (0,1,2),
 				// (0,2,3) and (0,3,4). Fewer than three points return 0.
 				for (int i=2; i<points.Count; i++)
-					temp += Triangle.Area3D(vertices[0,0], vertices[0,1], vertices[0,2],
+					area += Triangle.Area3D(vertices[0,0], vertices[0,1], vertices[0,2],
 						vertices[i-1,0], vertices[i-1,1], vertices[i-1,2],
 						vertices[i,0], vertices[i,1], vertices[i,2]);
-				return temp;
+				return area;
 			}
 		}
 
@@ -52,14 +52,14 @@ namespace CustomOpenGL
 		{
 			get
 			{
-				float temp = 0f;
+				float volume = 0f;
 				// Uses the same fan from vertex 0 as Area, and also returns 0 for fewer than three
 				// points.
 				for (int i=2; i<points.Count; i++)
-					temp += Triangle.VolumeUnder(vertices[0,0], vertices[0,1], vertices[0,2],
+					volume += Triangle.VolumeUnder(vertices[0,0], vertices[0,1], vertices[0,2],
 						vertices[i-1,0], vertices[i-1,1], vertices[i-1,2],
 						vertices[i,0], vertices[i,1], vertices[i,2]);
-				return temp;
+				return volume;
 			}
 		}
 		#endregion
@@ -96,10 +96,9 @@ namespace CustomOpenGL
 			vertices = new float[points.Count,3];
 			vertices2D = new float[points.Count,2];
 
-			float[] tmpArray = new float[3];
 			for (int i=0; i<points.Count; i++)
 			{
-				tmpArray = (float[])points[i];
+				float[] tmpArray = (float[])points[i];
 				vertices[i,0] = tmpArray[0];
 				vertices[i,1] = tmpArray[1];
 				vertices[i,2] = tmpArray[2];
@@ -286,49 +285,49 @@ namespace CustomOpenGL
 		public override void WriteBinaryIXLATO(System.IO.BinaryWriter bw)
 		{
 			//compute normal for quad
-			float[] normal = new float[3];
+			float[] normalVector = new float[3];
 			// Normalizes a copy so the stored normal is left as it is.
-			this.normal.CopyTo(normal,0);
-			openglFramework.Geometry.Vector.Normalize(ref normal);
+			this.normal.CopyTo(normalVector,0);
+			openglFramework.Geometry.Vector.Normalize(ref normalVector);
 
 			// The quad goes out as two facets split on the 0-2 diagonal, (0,1,2) then (0,2,3).
 			// Each is 12 floats plus the 2-byte attribute, 50 bytes. Only the first four vertices
 			// are written.
-			bw.Write((float)normal[0]);
-			bw.Write((float)normal[1]);
-			bw.Write((float)normal[2]);
-			bw.Write((float)vertices[0,0]);
-			bw.Write((float)vertices[0,1]);
-			bw.Write((float)vertices[0,2]);
-			bw.Write((float)vertices[1,0]);
-			bw.Write((float)vertices[1,1]);
-			bw.Write((float)vertices[1,2]);
-			bw.Write((float)vertices[2,0]);
-			bw.Write((float)vertices[2,1]);
-			bw.Write((float)vertices[2,2]);
+			bw.Write(normalVector[0]);
+			bw.Write(normalVector[1]);
+			bw.Write(normalVector[2]);
+			bw.Write(vertices[0,0]);
+			bw.Write(vertices[0,1]);
+			bw.Write(vertices[0,2]);
+			bw.Write(vertices[1,0]);
+			bw.Write(vertices[1,1]);
+			bw.Write(vertices[1,2]);
+			bw.Write(vertices[2,0]);
+			bw.Write(vertices[2,1]);
+			bw.Write(vertices[2,2]);
 
 			// Packs the colour into the 16-bit attribute at 5 bits per channel: blue in bits
 			// 10-14, green in 5-9, red in 0-4. Integer division truncates, so R=255 gives 31 and
 			// G=128 gives 128*31/255 = 15.
-			Int16 color = 0;
-			color = (Int16)((this.color.B * 31 / 255 << 10) +
+			Int16 attribute = 0;
+			attribute = (Int16)((this.color.B * 31 / 255 << 10) +
 				(this.color.G * 31 / 255 << 5) +
 				this.color.R * 31 / 255);
-			bw.Write(color);
+			bw.Write(attribute);
 	
-			bw.Write((float)normal[0]);
-			bw.Write((float)normal[1]);
-			bw.Write((float)normal[2]);
-			bw.Write((float)vertices[0,0]);
-			bw.Write((float)vertices[0,1]);
-			bw.Write((float)vertices[0,2]);
-			bw.Write((float)vertices[2,0]);
-			bw.Write((float)vertices[2,1]);
-			bw.Write((float)vertices[2,2]);
-			bw.Write((float)vertices[3,0]);
-			bw.Write((float)vertices[3,1]);
-			bw.Write((float)vertices[3,2]);
-			bw.Write(color);
+			bw.Write(normalVector[0]);
+			bw.Write(normalVector[1]);
+			bw.Write(normalVector[2]);
+			bw.Write(vertices[0,0]);
+			bw.Write(vertices[0,1]);
+			bw.Write(vertices[0,2]);
+			bw.Write(vertices[2,0]);
+			bw.Write(vertices[2,1]);
+			bw.Write(vertices[2,2]);
+			bw.Write(vertices[3,0]);
+			bw.Write(vertices[3,1]);
+			bw.Write(vertices[3,2]);
+			bw.Write(attribute);
 		}
 
 		/// <summary>

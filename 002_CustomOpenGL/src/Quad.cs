@@ -94,10 +94,9 @@ namespace CustomOpenGL
 			this.vertices = new float[this.points.Count,3];
 			this.vertices2D = new float[this.points.Count,2];
 
-			float[] p = new float[3];
 			for(int i=0; i<this.points.Count; i++)
 			{
-				p = (float[])this.points[i]; 
+				float[] p = (float[])this.points[i]; 
 				vertices[i,0] = p[0];
 				vertices[i,1] = p[1];
 				vertices[i,2] = p[2];
@@ -250,7 +249,7 @@ namespace CustomOpenGL
 		}
 		public override void DrawForSelection(Color indexMappedColor)
 		{
-			gl.Color3ub((byte)indexMappedColor.R, (byte)indexMappedColor.G, (byte)indexMappedColor.B);
+			gl.Color3ub(indexMappedColor.R, indexMappedColor.G, indexMappedColor.B);
 			gl.Begin(gl.QUADS);
 				gl.Vertex3f(vertices[0,0],vertices[0,1],vertices[0,2]);
 				gl.Vertex3f(vertices[1,0],vertices[1,1],vertices[1,2]);

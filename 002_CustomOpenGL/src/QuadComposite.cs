@@ -297,13 +297,13 @@ namespace CustomOpenGL
 		{
 			// A copy is taken so the stored normal is not changed. Each facet is 12 floats plus a
 			// 2-byte attribute, 50 bytes in all, split the same way as Area.
-			float []normal = new float[3];
-			this.normal.CopyTo(normal,0);
-			Vector.Normalize(ref normal);
+			float []normalVector = new float[3];
+			this.normal.CopyTo(normalVector,0);
+			Vector.Normalize(ref normalVector);
 
-			bw.Write(normal[0]);
-			bw.Write(normal[1]);
-			bw.Write(normal[2]);
+			bw.Write(normalVector[0]);
+			bw.Write(normalVector[1]);
+			bw.Write(normalVector[2]);
 
 			bw.Write(vertices[0,0]);
 			bw.Write(vertices[0,1]);
@@ -327,9 +327,9 @@ namespace CustomOpenGL
 			
 			bw.Write(attribute);
 
-			bw.Write(normal[0]);
-			bw.Write(normal[1]);
-			bw.Write(normal[2]);
+			bw.Write(normalVector[0]);
+			bw.Write(normalVector[1]);
+			bw.Write(normalVector[2]);
 			
 			bw.Write(vertices[0,0]);
 			bw.Write(vertices[0,1]);

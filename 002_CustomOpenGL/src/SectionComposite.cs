@@ -50,22 +50,22 @@ namespace CustomOpenGL
             gl.Enable(gl.LIGHTING);
             gl.PushMatrix();
             gl.Translatef(vertices[0, 0], vertices[0, 1], vertices[0, 2]);
-            IntPtr sphereObject = glu.NewQuadric();
-            glu.QuadricDrawStyle(sphereObject, glu.FILL);
+            IntPtr quad = glu.NewQuadric();
+            glu.QuadricDrawStyle(quad, glu.FILL);
             // steel main
-            glu.Cylinder(sphereObject, vertices[1, 3], vertices[1, 3], vertices[1, 0]-vertices[1,2], 24, 1);
+            glu.Cylinder(quad, vertices[1, 3], vertices[1, 3], vertices[1, 0]-vertices[1,2], 24, 1);
             // concrete main
-            glu.Cylinder(sphereObject, vertices[1, 4], vertices[1, 4], vertices[1, 1], 24, 1);
+            glu.Cylinder(quad, vertices[1, 4], vertices[1, 4], vertices[1, 1], 24, 1);
             // concrete square top
             gl.Translatef(0, 0, vertices[1, 0] - vertices[1, 2]);
-            glu.Disk(sphereObject, 0, vertices[1, 5], 24, 1);
+            glu.Disk(quad, 0, vertices[1, 5], 24, 1);
             // steel square cap
-            glu.Cylinder(sphereObject, vertices[1, 5], vertices[1, 5], vertices[1, 2], 24, 1);
+            glu.Cylinder(quad, vertices[1, 5], vertices[1, 5], vertices[1, 2], 24, 1);
             gl.Translatef(0, 0, vertices[1, 2]);
-            glu.Disk(sphereObject, 0, vertices[1, 5], 24, 1);
+            glu.Disk(quad, 0, vertices[1, 5], 24, 1);
             gl.Translatef(0, 0, -vertices[1, 0] + vertices[1, 2]);
-            glu.Disk(sphereObject, 0, vertices[1, 4], 24, 1);
-            glu.DeleteQuadric(sphereObject);
+            glu.Disk(quad, 0, vertices[1, 4], 24, 1);
+            glu.DeleteQuadric(quad);
             gl.PopMatrix();
         }
 
@@ -84,17 +84,17 @@ namespace CustomOpenGL
             this.SetOpenGLColor();
             gl.PushMatrix();
             gl.Translatef(vertices[0, 0], vertices[0, 1], vertices[0, 2]);
-            IntPtr sphereObject = glu.NewQuadric();
-            glu.QuadricDrawStyle(sphereObject, glu.FILL);
+            IntPtr quad = glu.NewQuadric();
+            glu.QuadricDrawStyle(quad, glu.FILL);
             // steel main
-            glu.Cylinder(sphereObject, vertices[1, 3], vertices[1, 3], vertices[1, 0], 24, 1);
+            glu.Cylinder(quad, vertices[1, 3], vertices[1, 3], vertices[1, 0], 24, 1);
             // concrete main
-            glu.Cylinder(sphereObject, vertices[1, 4], vertices[1, 4], vertices[1, 1], 24, 1);
+            glu.Cylinder(quad, vertices[1, 4], vertices[1, 4], vertices[1, 1], 24, 1);
             // concrete square top
             gl.Translatef(0, 0, vertices[1, 0] - vertices[1, 2]);
             // steel square cap
-            glu.Cylinder(sphereObject, vertices[1, 5], vertices[1, 5], vertices[1, 2], 24, 1);
-            glu.DeleteQuadric(sphereObject);
+            glu.Cylinder(quad, vertices[1, 5], vertices[1, 5], vertices[1, 2], 24, 1);
+            glu.DeleteQuadric(quad);
             gl.PopMatrix();
 
         }

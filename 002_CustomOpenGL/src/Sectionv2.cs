@@ -244,12 +244,12 @@ namespace CustomOpenGL {
             }
             else if (this.vertices[1,8] == 3.0f) { // Pipe Section
                 // GLU_FILL makes the quadric draw solid surfaces rather than lines or points.
-                uint curLevelDetail = OpenGL.glu.GLU_FILL;
+                uint drawStyle = OpenGL.glu.GLU_FILL;
 				
 
 				IntPtr qobj;
 				qobj = OpenGL.glu.NewQuadric();
-				OpenGL.glu.QuadricDrawStyle(qobj, curLevelDetail);
+				OpenGL.glu.QuadricDrawStyle(qobj, drawStyle);
 				
 				// gluCylinder draws along +Z from z = 0 to the given height, centred on the local
 				// Z axis, so the pipe lines up with the other profiles. Column 1 is used as the

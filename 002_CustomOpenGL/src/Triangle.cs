@@ -117,12 +117,11 @@ namespace CustomOpenGL
 			points = (ArrayList)pointsList.Clone();
 			vertices = new float[points.Count, 3];
 			vertices2D = new float[points.Count, 2];
-			float[] p = new float[3];
 			for(int i=0; i<points.Count; i++)
 			{
 				// Each element must be a float[] with at least three values, or the cast or the
 				// index throws.
-				p = (float[])points[i];
+				float[] p = (float[])points[i];
 				vertices[i,0] = p[0]; 
 				vertices[i,1] = p[1]; 
 				vertices[i,2] = p[2];
@@ -271,11 +270,11 @@ namespace CustomOpenGL
 			normal[0] = -normal[0];
 			normal[1] = -normal[1];
 			normal[2] = -normal[2];
-			float tmp = vertices[1,0];
-			float tmp1 = vertices[1,1];
-			float tmp2 = vertices[1,2];
+			float tmpX = vertices[1,0];
+			float tmpY = vertices[1,1];
+			float tmpZ = vertices[1,2];
 			vertices[1, 0] = vertices[2,0]; vertices[1,1] = vertices[2,1]; vertices[1,2] = vertices[2,2];
-			vertices[2, 0] = tmp; vertices[2,1] = tmp1; vertices[2,2] = tmp2;
+			vertices[2, 0] = tmpX; vertices[2,1] = tmpY; vertices[2,2] = tmpZ;
 		}
 
 		/// <summary>
@@ -467,12 +466,12 @@ namespace CustomOpenGL
 			bw.Write(vertices[2,2]);
 					
 			// Attribute data
-			short tempShort = 0;
+			short attribute = 0;
 			// Color as defined by Materialise.com
-            tempShort = (short)((color.B * 31 / 255 << 10) + (color.G * 31 / 255 << 5) + (color.R * 31 / 255));
+            attribute = (short)((color.B * 31 / 255 << 10) + (color.G * 31 / 255 << 5) + (color.R * 31 / 255));
 			// Each channel is scaled from 0–255 to 0–31. B goes in bits 10–14, G in bits 5–9 and R
 			// in bits 0–4. Pure red (255, 0, 0) gives 31, and bit 15 stays 0.
-			bw.Write(tempShort);
+			bw.Write(attribute);
 		}
 
 		/// <summary>
