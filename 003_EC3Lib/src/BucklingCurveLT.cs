@@ -70,9 +70,9 @@ namespace EC3Lib
 				return curve;
 			}
 
-			double dummy = h / b;
+			double hbRatio = h / b;
 			// For example h = 300, b = 150 gives a ratio of exactly 2, which stays on curve a.
-			if (dummy <= 2.0)
+			if (hbRatio <= 2.0)
 			{
 				curve = EnumBucklingCurveLT.a;
 			}
@@ -98,8 +98,8 @@ namespace EC3Lib
 				return curve;
 			}
 
-			double dummy = h / b;
-			if (dummy <= 2.0)
+			double hbRatio = h / b;
+			if (hbRatio <= 2.0)
 			{
 				curve = EnumBucklingCurveLT.c;
 			}

@@ -410,9 +410,7 @@ namespace EC3Lib
         {
 			double X = 0;
 			
-			// The X assignment is overwritten at once, so only Z reaches the curve lookup.
-			SectionAxis BucklingAxis = SectionAxis.X;
-			BucklingAxis = SectionAxis.Z;
+			SectionAxis BucklingAxis = SectionAxis.Z;
 			BucklingCurve BuclCurve = new BucklingCurve(BucklingAxis, section, dsd);
 			if (BuclCurve.A >= 0)
             {
@@ -439,8 +437,7 @@ namespace EC3Lib
         {
 			double X = 0;
 			
-			SectionAxis BucklingAxis = SectionAxis.X;
-			BucklingAxis = SectionAxis.Z;
+			SectionAxis BucklingAxis = SectionAxis.Z;
 			BucklingCurve BuclCurve = new BucklingCurve(BucklingAxis, irolled, dsd);
 			if (BuclCurve.A >= 0)
             {
@@ -468,8 +465,7 @@ namespace EC3Lib
         {
 			double X = 0;
 			
-			SectionAxis BucklingAxis = SectionAxis.X;
-			BucklingAxis = SectionAxis.Z;
+			SectionAxis BucklingAxis = SectionAxis.Z;
 			BucklingCurve BuclCurve = new BucklingCurve(BucklingAxis, section, dsd);
 			if (BuclCurve.A >= 0)
             {
@@ -497,8 +493,7 @@ namespace EC3Lib
         {
 			double X = 0;
 			
-			SectionAxis BucklingAxis = SectionAxis.X;
-			BucklingAxis = SectionAxis.Z;
+			SectionAxis BucklingAxis = SectionAxis.Z;
 			BucklingCurve BuclCurve = new BucklingCurve(BucklingAxis, irolled, dsd);
 			if (BuclCurve.A >= 0)
             {
@@ -529,8 +524,7 @@ namespace EC3Lib
         {
 			double X = 0;
 			
-			SectionAxis BucklingAxis = SectionAxis.X;
-			BucklingAxis = SectionAxis.Z;
+			SectionAxis BucklingAxis = SectionAxis.Z;
 			BucklingCurve BuclCurve = new BucklingCurve(BucklingAxis, section, dsd);
 			if (BuclCurve.A >= 0) {
 				BucklingSlenderness BuclSlend = new BucklingSlenderness();
@@ -556,8 +550,7 @@ namespace EC3Lib
         {
 			double X = 0;
 			
-			SectionAxis BucklingAxis = SectionAxis.X;
-			BucklingAxis = SectionAxis.Z;
+			SectionAxis BucklingAxis = SectionAxis.Z;
 			BucklingCurve BuclCurve = new BucklingCurve(BucklingAxis, irolled, dsd);
 			if (BuclCurve.A >= 0)
             {
@@ -585,8 +578,7 @@ namespace EC3Lib
         {
 			double X = 0;
 			
-			SectionAxis BucklingAxis = SectionAxis.X;
-			BucklingAxis = SectionAxis.Z;
+			SectionAxis BucklingAxis = SectionAxis.Z;
 			BucklingCurve BuclCurve = new BucklingCurve(BucklingAxis, section, dsd);
 			if (BuclCurve.A >= 0)
             {
@@ -614,8 +606,7 @@ namespace EC3Lib
         {
 			double X = 0;
 			
-			SectionAxis BucklingAxis = SectionAxis.X;
-			BucklingAxis = SectionAxis.Z;
+			SectionAxis BucklingAxis = SectionAxis.Z;
 			BucklingCurve BuclCurve = new BucklingCurve(BucklingAxis, irolled, dsd);
 			if (BuclCurve.A >= 0)
             {
@@ -1005,13 +996,10 @@ namespace EC3Lib
 		/// </summary>
 		public static double CalcFactor_phi(double a, double Lamda)
 		{
-			double Phi = 0;
-			
 			double Y = Lamda * Lamda;
 			double Z = a * (Lamda - 0.2) + Y;
-			Phi = 0.5 * (1 + Z);
 			
-			return Phi;
+			return 0.5 * (1 + Z);
 		}
 		
 		/// <summary>

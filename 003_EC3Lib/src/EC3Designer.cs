@@ -706,8 +706,7 @@ namespace EC3Lib
 					if ( res != 0 )
 					{
 						double Mycrd = this.Mycrd;
-						double abs = Math.Abs (res);
-						res = abs;
+						res = Math.Abs (res);
 						if ( res > Mycrd )
 							res = Mycrd;
 					}
@@ -752,8 +751,7 @@ namespace EC3Lib
 					if ( res != 0 )
 					{
 						double Mzcrd = this.Mzcrd;
-						double abs = Math.Abs (res);
-						res = abs;
+						res = Math.Abs (res);
 						if ( res > Mzcrd )
 							res = Mzcrd;
 					}
@@ -838,15 +836,15 @@ namespace EC3Lib
 		{
 			get
 			{
-				double mynrd = 0;
+				double mznrd = 0;
 				if ( !Member.Valid () )
-					return mynrd;
+					return mznrd;
 				double Area = Member.Inertia.A;
 				if ( Area <= 0 )
-					return mynrd;
+					return mznrd;
 				if ( !(m_SectionClass== EC3_Class.Class_1 || m_SectionClass== EC3_Class.Class_2 ||
 					m_SectionClass == EC3_Class.Unclassified))
-					return mynrd;
+					return mznrd;
 				double n = Math.Abs (Loads.N) / Nplrd;
 				if ( Member.Section is SectionGeometryIRolled )
 				{
@@ -857,13 +855,13 @@ namespace EC3Lib
 					// is 1 − ((n − a)/(1 − a))². Example: n = 0.5 and a = 0.25 give 1 − (1/3)²,
 					// which is about 0.889·Mzplrd.
 					if ( n <= a )
-						mynrd = Mzplrd;
+						mznrd = Mzplrd;
 					else
 					{
 						double temp = (n - a ) / (1 - a);
 						double temp2 = Math.Pow (temp, 2);
 						double temp3 = 1 - temp2;
-						mynrd = Mzplrd * (temp3);
+						mznrd = Mzplrd * (temp3);
 					}
 				}
 				else if ( Member.Section is SectionGeometryIWelded )
@@ -876,13 +874,13 @@ namespace EC3Lib
 						double t_max = Math.Max (sec.ts, sec.ti);
 						double a = Math.Min ((Area - 2 * b_max * t_max) / Area, 0.5);
 						if ( n <= a )
-							mynrd = Mzplrd;
+							mznrd = Mzplrd;
 						else
 						{
 							double temp = (n - a ) / (1 - a);
 							double temp2 = Math.Pow (temp, 2);
 							double temp3 = 1 - temp2;
-							mynrd = Mzplrd * (temp3);
+							mznrd = Mzplrd * (temp3);
 						}
 					}
 					else		// sections with unequal flanges
@@ -896,7 +894,7 @@ namespace EC3Lib
 						if ( N <= sec.h * sec.tw * fy_by_gamma_m0 )
 						{
 							double temp = N / (2 * sec.h * fy_by_gamma_m0);
-							mynrd = Mzplrd - sec.h * temp * temp * fy_by_gamma_m0;
+							mznrd = Mzplrd - sec.h * temp * temp * fy_by_gamma_m0;
 						}
 						else if ( N <= (sec.hw * sec.tw + (sec.ts + sec.ti) * Math.Min (
 							sec.bs, sec.bi)) * fy_by_gamma_m0 )
@@ -905,7 +903,7 @@ namespace EC3Lib
 								2 * (sec.ts + sec.ti));
 							double temp2 = sec.hw * sec.tw * sec.tw / 4;
 							double temp3 = (sec.ts + sec.ti) * temp1 * temp1;
-							mynrd = Mzplrd - (temp2 + temp3) * fy_by_gamma_m0;
+							mznrd = Mzplrd - (temp2 + temp3) * fy_by_gamma_m0;
 						}
 						else if ( N < sec.A * fy_by_gamma_m0 )
 						{
@@ -936,7 +934,7 @@ namespace EC3Lib
 							double temp2 = sec.hw * sec.tw * sec.tw / 4;
 							double temp3 = t_min * b_min * b_min / 4;
 							double temp4 = t * temp1 * temp1;
-							mynrd = Mzplrd - (temp2 + temp3 + temp4 ) * fy_by_gamma_m0;
+							mznrd = Mzplrd - (temp2 + temp3 + temp4 ) * fy_by_gamma_m0;
 						}
 					}
 				}
@@ -948,16 +946,16 @@ namespace EC3Lib
 					// uses 2·b·tw.
 					double a = Math.Min ((Area - 2 * sec.h * sec.tw) / Area, 0.5);
 					double Mzplrd = this.Mzplrd;
-					mynrd = Math.Min (Mzplrd * (1-n) / (1-0.5 * a), Mzplrd);
+					mznrd = Math.Min (Mzplrd * (1-n) / (1-0.5 * a), Mzplrd);
 				}
 				else if ( Member.Section is SectionGeometryHollowCircular )
 				{
 					SectionGeometryHollowCircular sec = Member.Section as SectionGeometryHollowCircular ;
 					double Mzplrd = this.Mzplrd;
-					mynrd = Math.Min (1.04 * Mzplrd * ( 1 - Math.Pow (n, 1.7)), Mzplrd);
+					mznrd = Math.Min (1.04 * Mzplrd * ( 1 - Math.Pow (n, 1.7)), Mzplrd);
 				}
 
-				return mynrd;
+				return mznrd;
 			}
 		}
 
@@ -1083,14 +1081,14 @@ public double BendingAndAxialClass1And2_BiaxialRatio2
 get 
 {
 double res = 0;
-double a = BendingAndAxialClass1And2_BiaxialCoeff_b;
-if ( a <= 0 )
+double b = BendingAndAxialClass1And2_BiaxialCoeff_b;
+if ( b <= 0 )
 return res;
-double mynrd = BendingAndAxialClass1And2_Mznrd;
-if ( mynrd <= 0 )
+double mznrd = BendingAndAxialClass1And2_Mznrd;
+if ( mznrd <= 0 )
 return res;
 
-res = Math.Pow (Math.Abs (Loads.Mz) / mynrd, a );
+res = Math.Pow (Math.Abs (Loads.Mz) / mznrd, b );
 return res;
 }
 }
@@ -1204,9 +1202,9 @@ else if ( Member.Section is SectionGeometryHollowCircular )
 if ( n < 0 || n > 1 )
 return 0;
 SectionGeometryHollowCircular sec = Member.Section as SectionGeometryHollowCircular ;
-double a = rhoz;
-result = 1.04 * Myplrd * (1 - a - Math.Pow ( n, 1.7) /
-Math.Pow (1 - a, 0.7));
+double rho = rhoz;
+result = 1.04 * Myplrd * (1 - rho - Math.Pow ( n, 1.7) /
+Math.Pow (1 - rho, 0.7));
 }
 
 // Only the magnitude is compared with Mycrd, and a result below the cap keeps its sign.
@@ -1416,14 +1414,14 @@ public double BendingAxialAndShearClass1And2_BiaxialRatio2
 get 
 {
 double res = 0;
-double a = BendingAxialAndShearClass1And2_BiaxialCoeff_b;
-if ( a > 0)
+double b = BendingAxialAndShearClass1And2_BiaxialCoeff_b;
+if ( b > 0)
 {
 double mznvrd = Mznvrd;
 if ( mznvrd <= 0 )
 return res;
 
-res = Math.Pow (Math.Abs (Loads.Mz) / mznvrd, a );
+res = Math.Pow (Math.Abs (Loads.Mz) / mznvrd, b );
 }
 return res;
 }

@@ -440,14 +440,14 @@ namespace EC3Lib
             }
             else
             {
-                double Linear = Designer.StressParams.fy / Designer.StressParams.gammaM0;
+                double fyByGammaM0 = Designer.StressParams.fy / Designer.StressParams.gammaM0;
                 double sigmax = Designer.BendingAndAxialClass3_Stress;
 
                 dt.Rows.Add(new object[] {
 					1,
-					Linear,
+					fyByGammaM0,
 					sigmax,
-					sigmax / Linear,
+					sigmax / fyByGammaM0,
 					""
 				});
             }
@@ -491,11 +491,11 @@ namespace EC3Lib
             }
             else
             {
-                double Mynrd = Designer.Mynvrd;
-                double Mznrd = Designer.Mznvrd;
+                double Mynvrd = Designer.Mynvrd;
+                double Mznvrd = Designer.Mznvrd;
 
-                double RatioY = Math.Abs(Designer.Loads.My) / Mynrd;
-                double RatioZ = Math.Abs(Designer.Loads.Mz) / Mznrd;
+                double RatioY = Math.Abs(Designer.Loads.My) / Mynvrd;
+                double RatioZ = Math.Abs(Designer.Loads.Mz) / Mznvrd;
                 double a = Designer.BendingAxialAndShearClass1And2_BiaxialCoeff_a;
                 double b = Designer.BendingAxialAndShearClass1And2_BiaxialCoeff_b;
                 double BiaxialRatio1 = Designer.BendingAndAxialClass1And2_BiaxialRatio1;
@@ -503,8 +503,8 @@ namespace EC3Lib
 
                 dt.Rows.Add(new object[] {
 					1,
-					Mynrd,
-					Mznrd,
+					Mynvrd,
+					Mznvrd,
 					RatioY,
 					RatioZ,
 					a,
@@ -544,13 +544,13 @@ namespace EC3Lib
             }
             else
             {
-                double Linear = Designer.StressParams.fy / Designer.StressParams.gammaM0;
+                double fyByGammaM0 = Designer.StressParams.fy / Designer.StressParams.gammaM0;
                 double sigmax = Designer.BendingAndAxialClass3_Stress;
                 dt.Rows.Add(new object[] {
 					1,
-					Linear,
+					fyByGammaM0,
 					sigmax,
-					sigmax / Linear,
+					sigmax / fyByGammaM0,
 					""
 				});
             }

@@ -67,12 +67,12 @@ namespace EC3Lib{
         {
             // This copy shares the section, inertia, loads and stress parameters with the source
             // object instead of cloning them.
-            SectionClassifierHollow a = new SectionClassifierHollow();
-            a.m_sec_data = this.m_sec_data;
-            a.Inertia = this.Inertia;
-            a.Loads = this.Loads;
-            a.StressParams = this.StressParams;
-            return a;
+            SectionClassifierHollow ret = new SectionClassifierHollow();
+            ret.m_sec_data = this.m_sec_data;
+            ret.Inertia = this.Inertia;
+            ret.Loads = this.Loads;
+            ret.StressParams = this.StressParams;
+            return ret;
         }
 
 
@@ -534,7 +534,7 @@ namespace EC3Lib{
             Psi = -1000;
             Sigma1 = Sigma2 = 0;
 
-            StressCalculator sc = new StressCalculator(Section, (SectionInertia)Inertia, Loads);
+            StressCalculator sc = new StressCalculator(Section, Inertia, Loads);
             // Stresses are taken at the outer faces, plus and minus h/2, rather than inside the
             // corners.
             if (!sc.StressAtPoint(0, Section.h/2, out Sigma1))

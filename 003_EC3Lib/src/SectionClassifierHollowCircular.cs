@@ -57,12 +57,12 @@ namespace EC3Lib
         {
             // Shares references with the source instead of cloning them, unlike the constructor
             // and the Section setter.
-            SectionClassifierHollowCircular a = new SectionClassifierHollowCircular();
-            a.m_sec_data = this.m_sec_data;
-            a.Inertia = this.Inertia;
-            a.Loads = this.Loads;
-            a.StressParams = this.StressParams;
-            return a;
+            SectionClassifierHollowCircular ret = new SectionClassifierHollowCircular();
+            ret.m_sec_data = this.m_sec_data;
+            ret.Inertia = this.Inertia;
+            ret.Loads = this.Loads;
+            ret.StressParams = this.StressParams;
+            return ret;
         }
 
 
@@ -99,15 +99,15 @@ namespace EC3Lib
         {
             if (Section.Valid())
             {
-                double inner = this.Section.d / this.Section.t;
+                double d_t = this.Section.d / this.Section.t;
                 // The d/t limits scale with Epsilon squared. For example, Epsilon = 0.92 gives a
                 // Class 1 limit of 50*0.8464 = 42.3.
                 double ep = Epsilon * Epsilon;
-                if (inner <= 50.0 * ep)
+                if (d_t <= 50.0 * ep)
                     return EC3_Class.Class_1;
-                if (inner <= 70.0 * ep)
+                if (d_t <= 70.0 * ep)
                     return EC3_Class.Class_2;
-                if (inner <= 90.0 * ep)
+                if (d_t <= 90.0 * ep)
                     return EC3_Class.Class_3;
                 return EC3_Class.Class_4;
             }

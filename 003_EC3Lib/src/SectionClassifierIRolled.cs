@@ -64,12 +64,12 @@ namespace EC3Lib{
         {
             // Unlike the constructor, this copy shares the section, inertia, loads and stress
             // parameters with the source object, so changing one changes both.
-            SectionClassifierIRolled a = new SectionClassifierIRolled();
-            a.m_section = this.m_section;
-            a.Inertia = this.Inertia;
-            a.Loads = this.Loads;
-            a.StressParams = this.StressParams;
-            return a;
+            SectionClassifierIRolled ret = new SectionClassifierIRolled();
+            ret.m_section = this.m_section;
+            ret.Inertia = this.Inertia;
+            ret.Loads = this.Loads;
+            ret.StressParams = this.StressParams;
+            return ret;
         }
 
 
@@ -407,30 +407,30 @@ namespace EC3Lib{
             if (!CalculateZpna_LCase4(out Zpna))
                 return;
 
-            double sigR;
-            // sigR is the compressed depth of the web from the neutral axis, taken as a fraction
+            double alpha;
+            // alpha is the compressed depth of the web from the neutral axis, taken as a fraction
             // of d. The sign of My decides which face is in compression.
             if (My > 0)
-                sigR = Section.tf + (Section.h - 2 * Section.tf + Section.d) / 2 - Zpna;
+                alpha = Section.tf + (Section.h - 2 * Section.tf + Section.d) / 2 - Zpna;
             else
-                sigR = Zpna - Section.tf - (Section.h - 2 * Section.tf - Section.d) / 2;
+                alpha = Zpna - Section.tf - (Section.h - 2 * Section.tf - Section.d) / 2;
 
-            sigR = sigR / Section.d;
+            alpha = alpha / Section.d;
             double d_tw = Section.d_tw;
-            double ep = Epsilon / sigR;
+            double ep = Epsilon / alpha;
 
             // The two ranges choose between the alpha limits for alpha <= 0.5 and for alpha > 0.5.
-            // If sigR falls outside (0, 1], neither holds and the check goes straight to the Class
+            // If alpha falls outside (0, 1], neither holds and the check goes straight to the Class
             // 3 test.
-            bool rightLimit = sigR > 0 && sigR <= (0.5);
-            bool middleLimit = sigR > (0.5) && sigR <= 1.0;
+            bool rightLimit = alpha > 0 && alpha <= (0.5);
+            bool middleLimit = alpha > (0.5) && alpha <= 1.0;
             
             bool con1 = d_tw <= 36.0 * ep;
-            // At sigR = 1 this gives 396*Epsilon/12 = 33*Epsilon, which matches the
+            // At alpha = 1 this gives 396*Epsilon/12 = 33*Epsilon, which matches the
             // pure-compression limit of case 1.
-            bool con2 = d_tw <= 396.0 * Epsilon / (13.0 * sigR - 1.0);
+            bool con2 = d_tw <= 396.0 * Epsilon / (13.0 * alpha - 1.0);
             bool con3 = d_tw <= 41.5 * ep;
-            bool con4 = d_tw <= 456.0 * Epsilon / (13.0 * sigR - 1.0);
+            bool con4 = d_tw <= 456.0 * Epsilon / (13.0 * alpha - 1.0);
 
             if ((rightLimit && con1)||(middleLimit && con2))
             {
@@ -616,7 +616,7 @@ namespace EC3Lib{
             // Stresses are read at the ends of the straight part of the web, inside the flanges
             // and root radii.
             double z = Section.h / 2.0 - Section.tf - Section.r;
-            StressCalculator sc = new StressCalculator(Section, (SectionInertia)Inertia, Loads);
+            StressCalculator sc = new StressCalculator(Section, Inertia, Loads);
             if (!sc.StressAtPoint(y, z, out Sigma1))
                 return false;
 

@@ -319,19 +319,19 @@ namespace EC3Lib
             {
                 return;
             }
-            double CurMy;
+            double Myr;
             // The sign of My picks the edge of the web from which the compressed depth fraction
             // Alpha is measured.
             if (My > 0.0)
             {
-                CurMy = -1.0;
+                Myr = -1.0;
             }
             else
             {
-                CurMy = +1.0;
+                Myr = +1.0;
             }
             double Alpha;
-            if (CurMy < 0)
+            if (Myr < 0)
             {
                 // Alpha is the compressed fraction of the web depth d, taken from the plastic
                 // neutral axis Zpna. For example, ti = 10, hw = 300, d = 280 and Zpna = 150 give
@@ -408,17 +408,17 @@ namespace EC3Lib
             {
                 return;
             }
-            double CurMy;
+            double Myr;
             if (My > 0.0)
             {
-                CurMy = -1.0;
+                Myr = -1.0;
             }
             else
             {
-                CurMy = +1.0;
+                Myr = +1.0;
             }
             double Alpha;
-            if (CurMy < 0)
+            if (Myr < 0)
             {
                 Alpha = (Section.ti + (Section.hw + Section.d) / 2 - Zpna) / Section.d;
             }
@@ -546,10 +546,10 @@ namespace EC3Lib
                 return;
             }
 
-            // With eps fixed at 1.0, eta equals Epsilon, so the Class 1 and 2 limits here match
+            // With sig_b1 fixed at 1.0, eta equals Epsilon, so the Class 1 and 2 limits here match
             // those in case 1 but use strict comparisons.
-            double eps = 1.0;
-            double eta = Epsilon / eps;
+            double sig_b1 = 1.0;
+            double eta = Epsilon / sig_b1;
             EC3_Class UplClass;
             EC3_Class DownClass;
 
@@ -629,13 +629,13 @@ namespace EC3Lib
             double tw = Section.tw;
             double ti = Section.ti;
 
-            SectionInertia Iy = Section.Inertia;
-            if (Iy == null || Iy.Valid() == false)
+            SectionInertia inertia = Section.Inertia;
+            if (inertia == null || inertia.Valid() == false)
             {
                 return false;
             }
 
-            double A = Iy.A;
+            double A = inertia.A;
             // If the upper flange holds more than half the area, the plastic neutral axis lies
             // inside it, and Zpna is measured from the bottom of the section.
             if (bs * ts > A / 2)
@@ -668,14 +668,14 @@ namespace EC3Lib
             Zpna = -1.0;
             if (My == 0) return false;
 
-            double CurMy;
+            double Myr;
             if (My > 0.0)
             {
-                CurMy = -1.0;
+                Myr = -1.0;
             }
             else
             {
-                CurMy = +1.0;
+                Myr = +1.0;
             }
 
             double bs = Section.bs;
@@ -685,17 +685,17 @@ namespace EC3Lib
             double tw = Section.tw;
             double ti = Section.ti;
 
-            SectionInertia Iy = Section.Inertia;
-            if (Iy == null || Iy.Valid() == false)
+            SectionInertia inertia = Section.Inertia;
+            if (inertia == null || inertia.Valid() == false)
             {
                 return false;
             }
 
-            double A = Iy.A;
+            double A = inertia.A;
 
             // The force is sign-flipped to match the My direction convention, so that the same
             // thresholds serve both bending directions.
-            double CurN = CurMy * N;
+            double CurN = Myr * N;
             double FyStar = fy / gammaM0;
             // The axial limits mark where the plastic neutral axis leaves the web and enters the
             // upper or lower flange.
@@ -722,14 +722,14 @@ namespace EC3Lib
         {
             Psi = -1000.0;
             Sigma1 = Sigma2 = 0.0;
-            double cX1 = 0.0;
+            double y = 0.0;
             // Edge points of the web are taken at half the web height less aw, from the flange
             // centre lines, symmetric about the axis used by StressCalculator.
-            double cY1 = 0.5 * (Section.h - Section.ts - Section.ti) - Section.aw;
+            double z = 0.5 * (Section.h - Section.ts - Section.ti) - Section.aw;
 
             StressCalculator stress = new StressCalculator(Section, Inertia, Loads);
-            if (stress.StressAtPoint(cX1, cY1, out Sigma1) &&
-                stress.StressAtPoint(cX1, -cY1, out Sigma2))
+            if (stress.StressAtPoint(y, z, out Sigma1) &&
+                stress.StressAtPoint(y, -z, out Sigma2))
             {
                 // When both edge stresses are negative, no Psi is produced.
                 if (Sigma1 < 0 && Sigma2 < 0)

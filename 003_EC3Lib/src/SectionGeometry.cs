@@ -63,7 +63,7 @@ namespace EC3Lib
             : base(tw) { m_hw = hw; m_bs = bs; m_bi = bi; m_ts = ts; m_ti = ti; m_aw = aw; }
 
         public SectionGeometryIWelded(SectionGeometryIWelded data) : 
-			base((SectionGeometryI)data) { m_hw = data.hw; m_bs = data.bs; m_bi = data.bi; m_ts = data.ts; m_ti = data.ti; m_aw = data.aw; }
+			base(data) { m_hw = data.hw; m_bs = data.bs; m_bi = data.bi; m_ts = data.ts; m_ti = data.ti; m_aw = data.aw; }
 
         public double hw { get { return m_hw; } set { m_hw = value; } }
         public double bs { get { return m_bs; } set { m_bs = value; } }

@@ -149,13 +149,13 @@ namespace EC3Lib
                           L, zg, zj, Class3);
             if(F.Value > 0)
             {
-                double Wpl;
+                double Wy;
                 if (Class3)
-                    Wpl = inertia.Wely;
+                    Wy = inertia.Wely;
                 else
-                    Wpl = inertia.Wply;
+                    Wy = inertia.Wply;
                 // For example chi 0.9, Wply 500000, fy 235 and gammaM1 1.0 give 105750000.
-                Mrd = F.Value * Wpl * dsd.fy / dsd.gammaM1;
+                Mrd = F.Value * Wy * dsd.fy / dsd.gammaM1;
             }
             return Mrd;
         }
@@ -171,12 +171,12 @@ namespace EC3Lib
                           L, zg, zj, Class3);
             if(F.Value > 0)
             {
-                double Wpl;
+                double Wy;
                 if (Class3)
-                    Wpl = inertia.Wely;
+                    Wy = inertia.Wely;
                 else
-                    Wpl = inertia.Wply;
-                Mrd = F.Value * Wpl * dsd.fy / dsd.gammaM1;
+                    Wy = inertia.Wply;
+                Mrd = F.Value * Wy * dsd.fy / dsd.gammaM1;
             }
             return Mrd;
         }

@@ -302,7 +302,7 @@ namespace EC3Lib
                 this.m_Cmy = 0;
                 if (this.m_Cmy == 0)
                 {
-                    CmCalculator cm1 = new CmCalculator();
+                    CmCalculator cm = new CmCalculator();
                     switch (this.SectionClass)
                     {
                         case EC3_Class.Class_1:
@@ -310,16 +310,16 @@ namespace EC3Lib
                         case EC3_Class.Class_3:
                             // Class 1 to 3 use gross properties only. Class 4 below also passes
                             // the effective inertia.
-                            cm1.CmNotClass4(MomentDiagram, l0, Inertia, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
-                            m_Cmy = cm1.Cmy;
-                            m_Cmz = cm1.Cmz;
-                            m_CmLT = cm1.CmLT;
+                            cm.CmNotClass4(MomentDiagram, l0, Inertia, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
+                            m_Cmy = cm.Cmy;
+                            m_Cmz = cm.Cmz;
+                            m_CmLT = cm.CmLT;
                             break;
                         case EC3_Class.Class_4:
-                            cm1.CmClass4(MomentDiagram, l0, Inertia, InertiaEff, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
-                            m_Cmy = cm1.Cmy;
-                            m_Cmz = cm1.Cmz;
-                            m_CmLT = cm1.CmLT;
+                            cm.CmClass4(MomentDiagram, l0, Inertia, InertiaEff, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
+                            m_Cmy = cm.Cmy;
+                            m_Cmz = cm.Cmz;
+                            m_CmLT = cm.CmLT;
                             break;
                         default:
                             break;
@@ -335,22 +335,22 @@ namespace EC3Lib
                 this.m_Cmz = 0;
                 if (this.m_Cmz == 0)
                 {
-                    CmCalculator cm1 = new CmCalculator();
+                    CmCalculator cm = new CmCalculator();
                     switch (this.SectionClass)
                     {
                         case EC3_Class.Class_1:
                         case EC3_Class.Class_2:
                         case EC3_Class.Class_3:
-                            cm1.CmNotClass4(MomentDiagram, l0, Inertia, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
-                            m_Cmy = cm1.Cmy;
-                            m_Cmz = cm1.Cmz;
-                            m_CmLT = cm1.CmLT;
+                            cm.CmNotClass4(MomentDiagram, l0, Inertia, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
+                            m_Cmy = cm.Cmy;
+                            m_Cmz = cm.Cmz;
+                            m_CmLT = cm.CmLT;
                             break;
                         case EC3_Class.Class_4:
-                            cm1.CmClass4(MomentDiagram, l0, Inertia, InertiaEff, Loads, MatParams, this.ym, this.Length,this.BucklingLength, this.M1, this.M2, this.DeltaX);
-                            m_Cmy = cm1.Cmy;
-                            m_Cmz = cm1.Cmz;
-                            m_CmLT = cm1.CmLT;
+                            cm.CmClass4(MomentDiagram, l0, Inertia, InertiaEff, Loads, MatParams, this.ym, this.Length,this.BucklingLength, this.M1, this.M2, this.DeltaX);
+                            m_Cmy = cm.Cmy;
+                            m_Cmz = cm.Cmz;
+                            m_CmLT = cm.CmLT;
                             break;
                         default:
                             break;
@@ -366,22 +366,22 @@ namespace EC3Lib
                 this.m_CmLT = 0;
                 if (this.m_CmLT == 0)
                 {
-                    CmCalculator cm1 = new CmCalculator();
+                    CmCalculator cm = new CmCalculator();
                     switch (this.SectionClass)
                     {
                         case EC3_Class.Class_1:
                         case EC3_Class.Class_2:
                         case EC3_Class.Class_3:
-                            cm1.CmNotClass4(MomentDiagram, l0, Inertia, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
-                            m_Cmy = cm1.Cmy;
-                            m_Cmz = cm1.Cmz;
-                            m_CmLT = cm1.CmLT;
+                            cm.CmNotClass4(MomentDiagram, l0, Inertia, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
+                            m_Cmy = cm.Cmy;
+                            m_Cmz = cm.Cmz;
+                            m_CmLT = cm.CmLT;
                             break;
                         case EC3_Class.Class_4:
-                            cm1.CmClass4(MomentDiagram, l0, Inertia, InertiaEff, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
-                            m_Cmy = cm1.Cmy;
-                            m_Cmz = cm1.Cmz;
-                            m_CmLT = cm1.CmLT;
+                            cm.CmClass4(MomentDiagram, l0, Inertia, InertiaEff, Loads, MatParams, this.ym, this.Length, this.BucklingLength, this.M1, this.M2, this.DeltaX);
+                            m_Cmy = cm.Cmy;
+                            m_Cmz = cm.Cmz;
+                            m_CmLT = cm.CmLT;
                             break;
                         default:
                             break;
@@ -796,15 +796,13 @@ namespace EC3Lib
 		{
 			get
 			{
-                double retVal=0;
                 BucklingMcr mcr = new BucklingMcr();
                 mcr.Material = MatParams;
                 mcr.L = Length;
                 mcr.Inertia = Inertia;
                 mcr.zg = zg;
                 mcr.zj = zj;
-                retVal = mcr.Mcr;
-                return retVal;
+                return mcr.Mcr;
             }
 		}
 		/// <summary>
@@ -816,19 +814,19 @@ namespace EC3Lib
 			 get
 			{
                 double lambda=0;
-                BucklingSlenderness weakSlenderness = new BucklingSlenderness();
+                BucklingSlenderness slenderness = new BucklingSlenderness();
                 if (this.SectionClass == EC3_Class.Class_4)
                 {
-                    if (weakSlenderness.FlexuralClass4(SectionAxis.Y, Inertia, InertiaEff, StressParams, BucklingLength, MatParams))
+                    if (slenderness.FlexuralClass4(SectionAxis.Y, Inertia, InertiaEff, StressParams, BucklingLength, MatParams))
                     {
-                        lambda = weakSlenderness.Lamda;
+                        lambda = slenderness.Lamda;
                     }
                 }
                 else
                 {
-                    if (weakSlenderness.FlexuralNotClass4(SectionAxis.Y, Inertia, StressParams, BucklingLength, MatParams))
+                    if (slenderness.FlexuralNotClass4(SectionAxis.Y, Inertia, StressParams, BucklingLength, MatParams))
                     {
-                        lambda = weakSlenderness.Lamda;
+                        lambda = slenderness.Lamda;
                     }
                 }
 				return lambda;
@@ -840,19 +838,19 @@ namespace EC3Lib
 			{
 
 				double lambda=0;
-                BucklingSlenderness weakSlenderness = new BucklingSlenderness();
+                BucklingSlenderness slenderness = new BucklingSlenderness();
                 if (this.SectionClass == EC3_Class.Class_4)
                 {
-                    if (weakSlenderness.FlexuralClass4(SectionAxis.Z, Inertia, InertiaEff, StressParams, BucklingLength, MatParams))
+                    if (slenderness.FlexuralClass4(SectionAxis.Z, Inertia, InertiaEff, StressParams, BucklingLength, MatParams))
                     {
-                        lambda = weakSlenderness.Lamda;
+                        lambda = slenderness.Lamda;
                     }
                 }
                 else
                 {
-                    if (weakSlenderness.FlexuralNotClass4(SectionAxis.Z, Inertia, StressParams, BucklingLength, MatParams))
+                    if (slenderness.FlexuralNotClass4(SectionAxis.Z, Inertia, StressParams, BucklingLength, MatParams))
                     {
-                        lambda = weakSlenderness.Lamda;
+                        lambda = slenderness.Lamda;
                     }
                 }
                 return lambda;
@@ -867,19 +865,19 @@ namespace EC3Lib
 			get
 			{
 				double lambda=0; 
-                BucklingSlenderness weakSlenderness = new BucklingSlenderness();
+                BucklingSlenderness slenderness = new BucklingSlenderness();
                 if (this.SectionClass == EC3_Class.Class_4)
                 {
-                    if (weakSlenderness.LateralTorsionalClass4(InertiaEff, StressParams, Mcr))
+                    if (slenderness.LateralTorsionalClass4(InertiaEff, StressParams, Mcr))
                     {
-                        lambda = weakSlenderness.Lamda;
+                        lambda = slenderness.Lamda;
                     }
                 }
 				else
                 {
-                    if (weakSlenderness.LateralTorsionalNotClass4(Inertia, StressParams, Mcr, SectionClass == EC3_Class.Class_3))
+                    if (slenderness.LateralTorsionalNotClass4(Inertia, StressParams, Mcr, SectionClass == EC3_Class.Class_3))
                     {
-                        lambda = weakSlenderness.Lamda;
+                        lambda = slenderness.Lamda;
                     }
                 }
 				return lambda;
