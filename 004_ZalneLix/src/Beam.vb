@@ -143,7 +143,7 @@
         Dim Mmid As Double
         Dim k As Integer
         Dim AntveloSid As Double
-        Dim f As Integer
+        Dim sectionClass As Integer
         Dim alpha As Double
         Dim alpha1 As Double
         Dim alpha2 As Double
@@ -198,7 +198,7 @@
             Me.Calculate_Ac_and_zc(Me.beff(k - 1))
             Me.Section.As1 = Me.Section.As1_m * Me.beff(k - 1) / 100
             Me.Section.As2 = Me.Section.As2_m * Me.beff(k - 1) / 100
-            f = GeneralMethods.Classification(Me.Section, Me.AxialForces(i - 1, 0), -1000, Me.mat, Me.Saf_factors)
+            sectionClass = GeneralMethods.Classification(Me.Section, Me.AxialForces(i - 1, 0), -1000, Me.mat, Me.Saf_factors)
             ' This is the slope between the end moments. Example: M0 = -100, Mend = -60, L = 10
             ' gives (60 - 100)/10 = -4.
             Mmid = ((Me.Moments(i - 1, Me.Moments.GetLength(1) - 1) * (-1) + Me.Moments(i - 1, 0)) / Me.L)
@@ -207,13 +207,13 @@
             alpha2 = 1
             ' Classes 1 to 4 map to 0.4, 0.3, 0.2 and 0.1. Any other class leaves alpha at its
             ' value from the previous load, or 0 on the first load.
-            If f = 1 Then
+            If sectionClass = 1 Then
                 alpha = 0.4
-            ElseIf f = 2 Then
+            ElseIf sectionClass = 2 Then
                 alpha = 0.3
-            ElseIf f = 3 Then
+            ElseIf sectionClass = 3 Then
                 alpha = 0.2
-            ElseIf f = 4 Then
+            ElseIf sectionClass = 4 Then
                 alpha = 0.1
             End If
 
@@ -621,7 +621,7 @@
         Dim k As Integer
         Dim Vlx As Double
         Dim Vlp As Double
-        Dim coef1 As Double
+        Dim n As Double
         Dim zt As Double
         Dim ht As Double
         Dim As_comp As Double
@@ -638,11 +638,11 @@
             For k = 1 To Me.Stations - 1
                 zt = Me.Section.d / 2
                 ht = Me.Section.d + GeneralMethods.GetCenterOfMass_z(Me.Section, False)
-                coef1 = Material.n(Me.LongTermLoading, Me.mat.Ea, Me.mat.Ec)
+                n = Material.n(Me.LongTermLoading, Me.mat.Ea, Me.mat.Ec)
                 ' The first moment of area is taken from the concrete (Ac/n about ze - d/2) when
                 ' ze reaches the slab depth d, otherwise from the steel area about ht - ze.
                 If Me.ze >= Me.Section.d Then
-                    As_comp = Me.Section.Ac / coef1 * (Me.ze - zt)
+                    As_comp = Me.Section.Ac / n * (Me.ze - zt)
                 Else
                     As_comp = Me.Section.Aa * (ht - Me.ze)
                 End If
@@ -721,7 +721,7 @@
 
 
         Dim StationOne As Double
-        StationOne = CDbl(StartingLoc + Me.StationLengths(0))
+        StationOne = StartingLoc + Me.StationLengths(0)
         Dim i As Integer
 
         Dim total As Double = StartingLoc
@@ -766,7 +766,7 @@
             End If
             ' Example: bfo 20, maxe2 5, mine2 5 gives (20 - 10)/5 + 1 = 3 rows, and never fewer
             ' than 1.
-            rows = Math.Max(CInt(GeneralMethods.GetIntegerPart((bfo - 2 * Me.Stud.maxe2_from_flange_edge) / Me.Stud.mine2)) + 1, 1)
+            rows = Math.Max(GeneralMethods.GetIntegerPart((bfo - 2 * Me.Stud.maxe2_from_flange_edge) / Me.Stud.mine2) + 1, 1)
         End If
         If Me.Section.SlabDirectionParallelToSecBeam And (Not Me.SlabSection.CompositeSlab) Then
             e1 = Me.Stud.maxe1
@@ -777,7 +777,7 @@
             cols = Me._StudColumns
         Else
             ' Example: lk 100 and e1 30 give 3 + 1 = 4 columns.
-            cols = CInt(GeneralMethods.GetIntegerPart(lk / (e1))) + 1
+            cols = GeneralMethods.GetIntegerPart(lk / (e1)) + 1
         End If
         max_cols = Integer.MaxValue
 
@@ -818,15 +818,15 @@
     End Function
 
     Private Function Calc_e2edge(ByVal rows As Integer) As Double
-        Dim temp2 As Double
+        Dim e2 As Double
         ' Even spacing: bfo 20 with 3 rows gives 5. An override replaces the computed value in
         ' every branch.
-        temp2 = Me.Section.bfo / (rows + 1)
-        If temp2 <= Me.Stud.maxe2_from_flange_edge And temp2 >= Me.Stud.mine2_from_flange_edge And temp2 > Me.Stud.mine2 Then
+        e2 = Me.Section.bfo / (rows + 1)
+        If e2 <= Me.Stud.maxe2_from_flange_edge And e2 >= Me.Stud.mine2_from_flange_edge And e2 > Me.Stud.mine2 Then
             If Me.Overridee2_edge Then
                 Calc_e2edge = Me._e2_edge
             Else
-                Calc_e2edge = temp2
+                Calc_e2edge = e2
             End If
         ElseIf rows = 1 Then
             If Me.Overridee2_edge Then
@@ -851,19 +851,19 @@
         Dim delta1 As Double
         Dim delta2 As Double
         Dim d2_before_settingily_setim As Double
-        Dim d_beam As Double
+        Dim dmax_limit As Double
         delta1 = Me.GetMaxDeflection_No_ConstuctionStage(Me.DeadLoad, Me.Ie_shortterm)
         delta2 = Me.GetMaxDeflection_No_ConstuctionStage(DeadLoad, Me.Ie_longterm)
         Dim delta3 As Double = Me.GetMaxDeflection_No_ConstuctionStage(LiveLoad, Me.Ie_shortterm)
         ' This is the live-load deflection plus the creep increment of the dead load. Example:
         ' delta1 10, delta2 14, delta3 8 gives 12.
         d2_before_settingily_setim = delta3 + delta2 - delta1
-        Dim d_max_dok As Double
+        Dim d2_limit As Double
         ' The first output is the total limit and the second is the d2 limit. An unlisted deck
         ' type leaves both at 0, and the ratios then divide by zero.
-        Calc_deltas(d_beam, d_max_dok)
-        Me.d2_ratio = d2_before_settingily_setim / d_max_dok
-        max_deflection_from_setting_down = delta1 + d2_before_settingily_setim - d_beam
+        Calc_deltas(dmax_limit, d2_limit)
+        Me.d2_ratio = d2_before_settingily_setim / d2_limit
+        max_deflection_from_setting_down = delta1 + d2_before_settingily_setim - dmax_limit
         If max_deflection_from_setting_down > 0 And Me.SetAntiVelosIfNeeded Then
             ' Precamber is rounded up to a whole number, e.g. 3.2 becomes 4 and 3 stays 3.
             Dim tmp As Integer = GeneralMethods.GetIntegerPart(max_deflection_from_setting_down)
@@ -877,7 +877,7 @@
         End If
         ' The remaining deflection is never negative.
         my_delta = Math.Max(delta1 + d2_before_settingily_setim - max_deflection_from_setting_down, 0)
-        Me.dmax_ratio = my_delta / d_beam
+        Me.dmax_ratio = my_delta / dmax_limit
         Dim delta4 As Object = Me.GetMaxDeflection_ConstuctionStage(Me.DeadLoad)
         ' Example: L 12 with one support gives 6/300 = 0.02.
         Dim delta6 As Double = (Me.L / (Me.ConstructionSupports + 1)) / 300

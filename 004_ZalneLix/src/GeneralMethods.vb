@@ -25,7 +25,7 @@ Public Class GeneralMethods
         ' PlasticAnalysis fills CompZone_z with the plastic neutral axis depth from the top fibre,
         ' or 0 when none was found. All class decisions below compare positions on that depth
         ' axis.
-        Dim ElasticBending As Boolean = False
+        Dim HasSteelDeck As Boolean = False
         Dim CompZone_d As Integer
         Dim CompZone_z As Double
         Dim MRd As Double
@@ -33,7 +33,7 @@ Public Class GeneralMethods
         Dim Ac As Integer
 
         'Calculating relevant geometry
-        CompZone_z = PlasticAnalysis(Nothing, ElasticBending, section, MEd, Ned, mat, saf_factors, MRd, False, Ac, Ic, CompZone_d)
+        CompZone_z = PlasticAnalysis(Nothing, HasSteelDeck, section, MEd, Ned, mat, saf_factors, MRd, False, Ac, Ic, CompZone_d)
 
         'We assume the plate center line coincides with the centroidal axis (for moments and internal forces we 
         'ignore the little difference).
