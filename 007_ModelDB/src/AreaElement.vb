@@ -101,7 +101,7 @@ End Enum
                 SectionType = eAreaElementSectionType.Decking
                 SlabGeometry.d = CDbl(row(0, 1)) * 100
                 SlabGeometry.CompositeSlab = CStr(row(0, 2)) = "Filled"
-                DeckGeometry = New ZalneLix.DeckSectionGeometry(CDbl(row(0, 4)) * 100, (CDbl(row(0, 6)) - CDbl(row(0, 5))) * 100, CDbl(row(0, 5)) * 100, CDbl(row(0, 3)) * 100, CDbl(row(0, 7)) * 100, CType(1, ZalneLix.DeckType))
+                DeckGeometry = New ZalneLix.DeckSectionGeometry(CDbl(row(0, 4)) * 100, (CDbl(row(0, 6)) - CDbl(row(0, 5))) * 100, CDbl(row(0, 5)) * 100, CDbl(row(0, 3)) * 100, CDbl(row(0, 7)) * 100, ZalneLix.DeckType.Floor)
             Case "Slab"
                 SectionType = eAreaElementSectionType.Slab
                 SlabGeometry.d = CDbl(row(0, 1)) * 100

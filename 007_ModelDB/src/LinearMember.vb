@@ -75,11 +75,11 @@ Imports ZalneLix
         asp = New ZalneLix.AnalysisParameters(True, 300, False)
         sfs = New ZalneLix.SafetyFactors
         mat = New ZalneLix.Material("S235", "S235", "S235", "C20")
-        dsg = New ZalneLix.DeckSectionGeometry(11.6, 1.2, 13.8, 5, 10, CType(1, ZalneLix.DeckType))
+        dsg = New ZalneLix.DeckSectionGeometry(11.6, 1.2, 13.8, 5, 10, ZalneLix.DeckType.Floor)
         ssg = New ZalneLix.SlabSectionGeometry
         ' Section dimensions are scaled by 100, as is the member length passed to Beam, so all of
         ' them share one unit. For example, h = 0.3 becomes 30.
-        bsg = New ZalneLix.BeamSectionGeometry(12, 300, Section.bfo * 100, Section.tfo * 100, Section.bfu * 100, Section.tfu * 100, Section.tw * 100, Section.h * 100, 0.7, 0.7, Section.Welded, 0.4, CType(0, ZalneLix.SectionType), 2, 8, 5, 5, 1.2, False, False, 100, True, dsg, False)
+        bsg = New ZalneLix.BeamSectionGeometry(12, 300, Section.bfo * 100, Section.tfo * 100, Section.bfu * 100, Section.tfu * 100, Section.tw * 100, Section.h * 100, 0.7, 0.7, Section.Welded, 0.4, ZalneLix.SectionType.I, 2, 8, 5, 5, 1.2, False, False, 100, True, dsg, False)
         Dim stud As New ZalneLix.Stud(1.9, 2.6, 3.2, 0.9, 7.5, 23.5, 36, True, False, ssg, bsg, mat, sfs, 1, 1)
         bm = New ZalneLix.Beam(asp, mat, sfs, stud, 0, 100 * Length, bsg, ssg)
         CompositeBeam = New ZalneLix.CompositeBeam(bsg, stud, bm)

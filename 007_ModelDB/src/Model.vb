@@ -496,9 +496,7 @@ counter:
 
     Public Function GetTableNames(ByVal cn As ADODB.Connection, ByVal sql As String) As ArrayList
         Dim dbRow As New dbReader(cn, sql)
-        Dim dbNames As New ArrayList
-        dbNames = dbRow.GetTableNames
-        Return dbNames
+        Return dbRow.GetTableNames
     End Function
 
     ''' <summary>
@@ -507,35 +505,33 @@ counter:
     ''' or no match.
     ''' </summary>
     Public Function GetAlignedConnectedBeam(ByVal ConnectedWithBeam As LinearMember, ByVal AtINode As Boolean) As LinearMember
-        Dim Beam As LinearMember = ConnectedWithBeam
-        If Beam.Type <> "Beam" Then Return Nothing
+        If ConnectedWithBeam.Type <> "Beam" Then Return Nothing
 
         Dim beamEnd As LinearMember = Nothing
 
         For Each b As LinearMember In LinearMemberList
             If AtINode = True Then
-                If Math.Abs(Beam.Lamda) = Math.Abs(b.Lamda) And _
-                Beam.Story = b.Story And _
+                If Math.Abs(ConnectedWithBeam.Lamda) = Math.Abs(b.Lamda) And _
+                ConnectedWithBeam.Story = b.Story And _
                 b.Type = "Beam" And _
-                (Beam.INode = b.INode Or Beam.INode = b.JNode) And _
-                Beam.Label <> b.Label And _
+                (ConnectedWithBeam.INode = b.INode Or ConnectedWithBeam.INode = b.JNode) And _
+                ConnectedWithBeam.Label <> b.Label And _
                 b.IsComposite = True Then
                     beamEnd = b
                     Exit For
                 End If
             Else
-                If Math.Abs(Beam.Lamda) = Math.Abs(b.Lamda) And _
-                Beam.Story = b.Story And _
+                If Math.Abs(ConnectedWithBeam.Lamda) = Math.Abs(b.Lamda) And _
+                ConnectedWithBeam.Story = b.Story And _
                 b.Type = "Beam" And _
-                (Beam.JNode = b.JNode Or Beam.JNode = b.INode) And _
-                Beam.Label <> b.Label And _
+                (ConnectedWithBeam.JNode = b.JNode Or ConnectedWithBeam.JNode = b.INode) And _
+                ConnectedWithBeam.Label <> b.Label And _
                 b.IsComposite = True Then
                     beamEnd = b
                     Exit For
                 End If
             End If
         Next
-        Beam = Nothing
 
         Return beamEnd
 
@@ -546,11 +542,11 @@ counter:
     ''' edges and the span basis.
     ''' </summary>
     Public Sub SetEffectiveWidthForCompositeLinearMember(ByVal beam As LinearMember)
-        Dim y2 As Double, x0 As Double, CurrentDistance As Double, beamAngle As Double, a As Double, b As Double
+        Dim y0 As Double, x0 As Double, CurrentDistance As Double, beamAngle As Double, dBeam As Double, kBeam As Double
 
         ' --- Get coefficients for beam ---
 
-        Vectors.GetLineCoefficients(beam.INode.X, beam.INode.Y, beam.JNode.X, beam.JNode.Y, b, a, beamAngle)
+        Vectors.GetLineCoefficients(beam.INode.X, beam.INode.Y, beam.JNode.X, beam.JNode.Y, kBeam, dBeam, beamAngle)
         CurrentDistance = 0
 
         ' One width per station, indexed from 0.
@@ -566,7 +562,7 @@ counter:
             End If
 
             x0 = beam.INode.X + CurrentDistance * Math.Cos(beamAngle)
-            y2 = beam.INode.Y + CurrentDistance * Math.Sin(beamAngle)
+            y0 = beam.INode.Y + CurrentDistance * Math.Sin(beamAngle)
 
             Dim minDistance As Double = Double.MaxValue, maxDistance As Double = Double.MinValue, lm As LinearMember, L As Double, L1 As Double, L2 As Double
 
@@ -574,18 +570,14 @@ counter:
                 ' Neighbours are other composite beams on the same story whose Lamda differs by
                 ' less than tan 30°, about 0.577.
                 If lm.Label <> beam.Label And lm.IsComposite = True And lm.Type = "Beam" And lm.Story = beam.Story And Math.Abs(beam.Lamda - lm.Lamda) < Math.Tan(30 * (Math.PI / 180)) Then
-                    Dim a4 As Double = lm.INode.X
-                    Dim b4 As Double = lm.INode.Y
-                    Dim c4 As Double = lm.JNode.X
-                    Dim d4 As Double = lm.JNode.Y
                     Dim beamAngle2 As Double = 0
-                    Dim x1 As Double, y1 As Double
-                    Vectors.GetLineCoefficients(a4, b4, c4, d4, x1, y1, beamAngle2)
+                    Dim kOther As Double, dOther As Double
+                    Vectors.GetLineCoefficients(lm.INode.X, lm.INode.Y, lm.JNode.X, lm.JNode.Y, kOther, dOther, beamAngle2)
                     ' Signed distance from the station point, rounded to 4 decimals. Positive
                     ' values keep the nearest on one side (minimum) and negative values keep the
                     ' nearest on the other (maximum). A zero distance, as for a collinear beam, is
                     ' ignored.
-                    L = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, x1, -1, y1, x0, y2), 4)
+                    L = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kOther, -1, dOther, x0, y0), 4)
 
                     If L > 0 Then
                         minDistance = Math.Min(minDistance, L)
@@ -610,56 +602,56 @@ counter:
             Dim nc As Double = node2.X
             Dim nd As Double = node2.Y
             Dim beamAngle1 As Double = 0
-            Dim ny1 As Double, nx1 As Double
-            Vectors.GetLineCoefficients(na, nb, nc, nd, nx1, ny1, beamAngle1)
+            Dim dEdge1 As Double, kEdge1 As Double
+            Vectors.GetLineCoefficients(na, nb, nc, nd, kEdge1, dEdge1, beamAngle1)
 
             Dim na2 As Double = node2.X
             Dim nb2 As Double = node2.Y
             Dim nc2 As Double = node3.X
             Dim nd2 As Double = node3.Y
             beamAngle1 = 0
-            Dim nx2 As Double, ny2 As Double
-            Vectors.GetLineCoefficients(na2, nb2, nc2, nd2, nx2, ny2, beamAngle1)
+            Dim kEdge2 As Double, dEdge2 As Double
+            Vectors.GetLineCoefficients(na2, nb2, nc2, nd2, kEdge2, dEdge2, beamAngle1)
 
             Dim na3 As Double = node3.X
             Dim nb3 As Double = node3.Y
             Dim nc3 As Double = node4.X
             Dim nd3 As Double = node4.Y
             beamAngle1 = 0
-            Dim nx3 As Double, ny3 As Double
-            Vectors.GetLineCoefficients(na3, nb3, nc3, nd3, nx3, ny3, beamAngle1)
-            Dim nx4 As Double, ny4 As Double
+            Dim kEdge3 As Double, dEdge3 As Double
+            Vectors.GetLineCoefficients(na3, nb3, nc3, nd3, kEdge3, dEdge3, beamAngle1)
+            Dim kEdge4 As Double, dEdge4 As Double
             If Not node4 Is Nothing Then
                 Dim na4 As Double = node4.X
                 Dim nb4 As Double = node4.Y
                 Dim nc4 As Double = node1.X
                 Dim nd4 As Double = node1.Y
                 beamAngle1 = 0
-                Vectors.GetLineCoefficients(na4, nb4, nc4, nd4, nx4, ny4, beamAngle1)
+                Vectors.GetLineCoefficients(na4, nb4, nc4, nd4, kEdge4, dEdge4, beamAngle1)
             End If
 
-            L1 = CDbl((Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, nx1, -1, ny1, x0, y2), 4)))
+            L1 = (Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kEdge1, -1, dEdge1, x0, y0), 4))
             If L1 > 0 Then
                 minDistance = Math.Min(minDistance, L1)
             ElseIf L1 < 0 Then
                 maxDistance = Math.Max(maxDistance, L1)
             End If
 
-            L1 = CDbl(Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, nx2, -1, ny2, x0, y2), 4))
+            L1 = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kEdge2, -1, dEdge2, x0, y0), 4)
             If L1 > 0 Then
                 minDistance = Math.Min(minDistance, L1)
             ElseIf L1 < 0 Then
                 maxDistance = Math.Max(maxDistance, L1)
             End If
 
-            L1 = CDbl(Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, nx3, -1, ny3, x0, y2), 4))
+            L1 = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kEdge3, -1, dEdge3, x0, y0), 4)
             If L1 > 0 Then
                 minDistance = Math.Min(minDistance, L1)
             ElseIf L1 < 0 Then
                 maxDistance = Math.Max(maxDistance, L1)
             End If
             If Not node4 Is Nothing Then
-                L1 = CDbl(Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, nx4, -1, ny4, x0, y2), 4))
+                L1 = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kEdge4, -1, dEdge4, x0, y0), 4)
                 If L1 > 0 Then
                     minDistance = Math.Min(minDistance, L1)
                 ElseIf L1 < 0 Then
@@ -681,21 +673,21 @@ counter:
                 nc = node2.X
                 nd = node2.Y
                 beamAngle1 = 0
-                Vectors.GetLineCoefficients(na, nb, nc, nd, nx1, ny1, beamAngle1)
+                Vectors.GetLineCoefficients(na, nb, nc, nd, kEdge1, dEdge1, beamAngle1)
 
                 na2 = node2.X
                 nb2 = node2.Y
                 nc2 = node3.X
                 nd2 = node3.Y
                 beamAngle1 = 0
-                Vectors.GetLineCoefficients(na2, nb2, nc2, nd2, nx2, ny2, beamAngle1)
+                Vectors.GetLineCoefficients(na2, nb2, nc2, nd2, kEdge2, dEdge2, beamAngle1)
 
                 na3 = node3.X
                 nb3 = node3.Y
                 nc3 = node4.X
                 nd3 = node4.Y
                 beamAngle1 = 0
-                Vectors.GetLineCoefficients(na3, nb3, nc3, nd3, nx3, ny3, beamAngle1)
+                Vectors.GetLineCoefficients(na3, nb3, nc3, nd3, kEdge3, dEdge3, beamAngle1)
                 If Not node4 Is Nothing Then
                     Dim na4 As Double = node4.X
                     Dim nb4 As Double = node4.Y
@@ -703,31 +695,31 @@ counter:
                     Dim nd4 As Double = node1.Y
                     Dim beamAngle4 As Double = 0
 
-                    Vectors.GetLineCoefficients(na4, nb4, nc4, nd4, nx4, ny4, beamAngle4)
+                    Vectors.GetLineCoefficients(na4, nb4, nc4, nd4, kEdge4, dEdge4, beamAngle4)
                 End If
 
-                L2 = CDbl(Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, nx1, -1, ny1, x0, y2), 4))
+                L2 = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kEdge1, -1, dEdge1, x0, y0), 4)
                 If L2 > 0 Then
                     minDistance = Math.Min(minDistance, L2)
                 ElseIf L2 < 0 Then
                     maxDistance = Math.Max(maxDistance, L2)
                 End If
 
-                L2 = CDbl(Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, nx2, -1, ny2, x0, y2), 4))
+                L2 = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kEdge2, -1, dEdge2, x0, y0), 4)
                 If L2 > 0 Then
                     minDistance = Math.Min(minDistance, L2)
                 ElseIf L2 < 0 Then
                     maxDistance = Math.Max(maxDistance, L2)
                 End If
 
-                L2 = CDbl(Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, nx3, -1, ny3, x0, y2), 4))
+                L2 = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kEdge3, -1, dEdge3, x0, y0), 4)
                 If L2 > 0 Then
                     minDistance = Math.Min(minDistance, L2)
                 ElseIf L2 < 0 Then
                     maxDistance = Math.Max(maxDistance, L2)
                 End If
                 If Not node4 Is Nothing Then
-                    L2 = CDbl(Math.Round(Vectors.DistanceBetween2LinesAtAPoint(b, nx4, -1, ny4, x0, y2), 4))
+                    L2 = Math.Round(Vectors.DistanceBetween2LinesAtAPoint(kBeam, kEdge4, -1, dEdge4, x0, y0), 4)
                     If L2 > 0 Then
                         minDistance = Math.Min(minDistance, L2)
                     ElseIf L2 < 0 Then

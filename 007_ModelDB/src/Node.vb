@@ -344,11 +344,11 @@ Public Class Node
 
     Public Shared Operator =(ByVal n1 As Node, ByVal n2 As Node) As Boolean
         ' Delegates to Equals, so n1 must not be Nothing.
-        Return n1.Equals(CType(n2, Object))
+        Return n1.Equals(n2)
     End Operator
 
     Public Shared Operator <>(ByVal n1 As Node, ByVal n2 As Node) As Boolean
-        Return Not n1.Equals(CType(n2, Object))
+        Return Not n1.Equals(n2)
     End Operator
 
 

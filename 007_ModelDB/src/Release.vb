@@ -39,7 +39,7 @@ Public Class Release
         End If
 
         dbRel.Open()
-        dbRelease = CType(dbRel.GetTable(), Object(,))
+        dbRelease = dbRel.GetTable()
         ' With no row for this member, every flag also stays False.
         If dbRelease Is Nothing Then
             Exit Sub
