@@ -614,18 +614,18 @@ Public Class AutomaticAnalysis
         For Each Braces As Bracing In NoHaveToRunBracing
             Application.DoEvents()
             If Params.StopAction = True Then Exit Sub
-            Dim c, b, d, ddd As ModelDB.LinearMember
-            d = Geometry.FindAMember(Model, "Brace", Braces.Brace1Section, False)
+            Dim c, b, br1, br2 As ModelDB.LinearMember
+            br1 = Geometry.FindAMember(Model, "Brace", Braces.Brace1Section, False)
             ' A "1b" bracing with no second brace section uses the first brace for both brace
             ' arguments.
             If Braces.Type = "1b" And Braces.Brace2Section Is Nothing Then
-                ddd = d
+                br2 = br1
             Else
-                ddd = Geometry.FindAMember(Model, "Brace", Braces.Brace2Section, False)
+                br2 = Geometry.FindAMember(Model, "Brace", Braces.Brace2Section, False)
             End If
             c = Geometry.FindAMember(Model, "Column", Braces.ColumnSection, False)
             b = Geometry.FindAMember(Model, "Beam", Braces.BeamSection, True)
-            STLconnections.Bracing(True, c, b, d, ddd, Braces.Forces1, Braces.Forces2, "", Braces.Type, Nothing)
+            STLconnections.Bracing(True, c, b, br1, br2, Braces.Forces1, Braces.Forces2, "", Braces.Type, Nothing)
         Next
         For Each WebFlangePlatesBeamsContin As WebFlangePlatesBeamsContinue In NoHaveToRunWebFlangePlatesBeamsContinue
             Application.DoEvents()
@@ -718,7 +718,7 @@ Public Class AutomaticAnalysis
         ' NodeLinearMembers was filled in the same order as Model.Nodes, so this list and the node
         ' fetched by index must stay in step. The index is raised once at the bottom of every
         ' pass; any early jump to the next item would pair member lists with the wrong nodes.
-        For Each nn As ArrayList In NodeLinearMembers
+        For Each NodeMembers As ArrayList In NodeLinearMembers
             Application.DoEvents()
             If Params.StopAction = True Then Exit Sub
             'Search the connections of each node
@@ -760,7 +760,7 @@ Public Class AutomaticAnalysis
 
 
             'Find Node's columns, braces and 4 Main Beams
-            For Each l As ModelDB.LinearMember In nn
+            For Each l As ModelDB.LinearMember In NodeMembers
                 ' At most two columns are kept. Once Column is set, each further column overwrites
                 ' Column2, so with three columns the last one wins.
                 If l.Type = "Column" Then
@@ -801,8 +801,8 @@ Public Class AutomaticAnalysis
                     Beam4Found = True
                 End If
                 'Check if two beams are collinear
-                Dim theBeamIsTheSame As Boolean = False
-                ' The pair search runs again after every member is added, and theBeamIsTheSame
+                Dim CollinearPairFound As Boolean = False
+                ' The pair search runs again after every member is added, and CollinearPairFound
                 ' starts False on each pass. The values left after the last member of the node are
                 ' the ones used below. Pairs are tested in the order 1-2, 1-3, 1-4, 2-3, 2-4, 3-4.
                 ' The first match fills NodeBeam1 and NodeBeam2, and each later match overwrites
@@ -812,90 +812,90 @@ Public Class AutomaticAnalysis
                     ' by less than tan 30°, about 0.577. For example, 0.10 and 0.60 differ by 0.50
                     ' and pair up, while 0.0 and 1.0 differ by 1.0 and do not.
                     If Math.Abs(Math.Abs(Beam1.Lamda) - Math.Abs(Beam2.Lamda)) < Math.Tan(30 * Math.PI / 180) Then
-                        If theBeamIsTheSame = True Then
+                        If CollinearPairFound = True Then
                             NodeBeam3 = Beam1
                             NodeBeam4 = Beam2
                         Else
                             NodeBeam1 = Beam1
                             NodeBeam2 = Beam2
-                            theBeamIsTheSame = True
+                            CollinearPairFound = True
                         End If
                     End If
                 End If
                 If Not (Beam1 Is Nothing) And Not (Beam3 Is Nothing) Then
                     If Math.Abs(Math.Abs(Beam1.Lamda) - Math.Abs(Beam3.Lamda)) < Math.Tan(30 * Math.PI / 180) Then
-                        If theBeamIsTheSame = True Then
+                        If CollinearPairFound = True Then
                             NodeBeam3 = Beam1
                             NodeBeam4 = Beam3
                         Else
                             NodeBeam1 = Beam1
                             NodeBeam2 = Beam3
-                            theBeamIsTheSame = True
+                            CollinearPairFound = True
                         End If
                     End If
                 End If
                 If Not (Beam1 Is Nothing) And Not (Beam4 Is Nothing) Then
                     If Math.Abs(Math.Abs(Beam1.Lamda) - Math.Abs(Beam4.Lamda)) < Math.Tan(30 * Math.PI / 180) Then
-                        If theBeamIsTheSame = True Then
+                        If CollinearPairFound = True Then
                             NodeBeam3 = Beam1
                             NodeBeam4 = Beam4
                         Else
                             NodeBeam1 = Beam1
                             NodeBeam2 = Beam4
-                            theBeamIsTheSame = True
+                            CollinearPairFound = True
                         End If
                     End If
                 End If
                 If Not (Beam2 Is Nothing) And Not (Beam3 Is Nothing) Then
                     If Math.Abs(Math.Abs(Beam2.Lamda) - Math.Abs(Beam3.Lamda)) < Math.Tan(30 * Math.PI / 180) Then
-                        If theBeamIsTheSame = True Then
+                        If CollinearPairFound = True Then
                             NodeBeam3 = Beam2
                             NodeBeam4 = Beam3
                         Else
                             NodeBeam1 = Beam2
                             NodeBeam2 = Beam3
-                            theBeamIsTheSame = True
+                            CollinearPairFound = True
                         End If
                     End If
                 End If
                 If Not (Beam2 Is Nothing) And Not (Beam4 Is Nothing) Then
                     If Math.Abs(Math.Abs(Beam2.Lamda) - Math.Abs(Beam4.Lamda)) < Math.Tan(30 * Math.PI / 180) Then
-                        If theBeamIsTheSame = True Then
+                        If CollinearPairFound = True Then
                             NodeBeam3 = Beam2
                             NodeBeam4 = Beam4
                         Else
                             NodeBeam1 = Beam2
                             NodeBeam2 = Beam4
-                            theBeamIsTheSame = True
+                            CollinearPairFound = True
                         End If
                     End If
                 End If
                 If Not (Beam3 Is Nothing) And Not (Beam4 Is Nothing) Then
                     If Math.Abs(Math.Abs(Beam3.Lamda) - Math.Abs(Beam4.Lamda)) < Math.Tan(30 * Math.PI / 180) Then
-                        If theBeamIsTheSame = True Then
+                        If CollinearPairFound = True Then
                             NodeBeam3 = Beam3
                             NodeBeam4 = Beam4
                         Else
                             NodeBeam1 = Beam3
                             NodeBeam2 = Beam4
-                            theBeamIsTheSame = True
+                            CollinearPairFound = True
                         End If
                     End If
                 End If
-                Dim varcount As Integer = 0
-                If Not (Column Is Nothing) Then varcount = varcount + 1
-                If Not (Column2 Is Nothing) Then varcount = varcount + 1
+                Dim ColumnCount As Integer = 0
+                If Not (Column Is Nothing) Then ColumnCount = ColumnCount + 1
+                If Not (Column2 Is Nothing) Then ColumnCount = ColumnCount + 1
                 bracingconnection = False
                 ' bracingconnection True means no collinear pair was found while the node has
                 ' members other than columns. In that case each beam gets its own connection
                 ' decision further down, instead of being designed as a pair.
-                If theBeamIsTheSame = False And nn.Count - varcount > 0 Then
+                If CollinearPairFound = False And NodeMembers.Count - ColumnCount > 0 Then
                     NodeBeam1 = Beam1
                     NodeBeam2 = Beam2
                     NodeBeam3 = Beam3
                     NodeBeam4 = Beam4
                     bracingconnection = True
-                ElseIf theBeamIsTheSame = True And nn.Count - varcount >= 2 Then
+                ElseIf CollinearPairFound = True And NodeMembers.Count - ColumnCount >= 2 Then
                     ' With a collinear pair in NodeBeam1 and NodeBeam2, the flags mark which of
                     ' Beam1 to Beam4 belong to that pair, and the other two become the second
                     ' pair. Comparing with a missing beam gives False, so absent beams are never
@@ -1456,9 +1456,9 @@ Public Class AutomaticAnalysis
                         Case Connection.BeamColumnPlate
                             STLconnections.BeamColumnPlate(True, Column, NodeBeam1, JointForces.GetForces(NodeBeam1, Node.Label, NodeBeam1.Story), Node.Story.Name, Nothing)
                         Case Connection.BeamOnBeam
-                            Dim beam11 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam1, Node.Label, NodeBeam1.Story.Name, False)
-                            If Not beam11 Is Nothing Then
-                                STLconnections.BeamOnBeam(True, beam11, NodeBeam1, JointForces.GetForces(NodeBeam1, Node.Label, NodeBeam1.Story), Node.Story.Name, Nothing)
+                            Dim mainBeam1 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam1, Node.Label, NodeBeam1.Story.Name, False)
+                            If Not mainBeam1 Is Nothing Then
+                                STLconnections.BeamOnBeam(True, mainBeam1, NodeBeam1, JointForces.GetForces(NodeBeam1, Node.Label, NodeBeam1.Story), Node.Story.Name, Nothing)
                             End If
                         Case Connection.EndPlateBeamColumn
                             Dim dd1, dd2, dd3, dd4 As ModelDB.Story
@@ -1505,9 +1505,9 @@ Public Class AutomaticAnalysis
                         Case Connection.BeamColumnPlate
                             STLconnections.BeamColumnPlate(True, Column, NodeBeam2, JointForces.GetForces(NodeBeam2, Node.Label, NodeBeam2.Story), Node.Story.Name, Nothing)
                         Case Connection.BeamOnBeam
-                            Dim beam11 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam2, Node.Label, NodeBeam2.Story.Name, False)
-                            If Not beam11 Is Nothing Then
-                                STLconnections.BeamOnBeam(True, beam11, NodeBeam2, JointForces.GetForces(NodeBeam2, Node.Label, NodeBeam2.Story), Node.Story.Name, Nothing)
+                            Dim mainBeam1 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam2, Node.Label, NodeBeam2.Story.Name, False)
+                            If Not mainBeam1 Is Nothing Then
+                                STLconnections.BeamOnBeam(True, mainBeam1, NodeBeam2, JointForces.GetForces(NodeBeam2, Node.Label, NodeBeam2.Story), Node.Story.Name, Nothing)
                             End If
                         Case Connection.EndPlateBeamColumn
                             Dim dd1, dd2, dd3, dd4 As ModelDB.Story
@@ -1554,9 +1554,9 @@ Public Class AutomaticAnalysis
                         Case Connection.BeamColumnPlate
                             STLconnections.BeamColumnPlate(True, Column, NodeBeam3, JointForces.GetForces(NodeBeam3, Node.Label, NodeBeam3.Story), Node.Story.Name, Nothing)
                         Case Connection.BeamOnBeam
-                            Dim beam11 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam3, Node.Label, NodeBeam3.Story.Name, False)
-                            If Not beam11 Is Nothing Then
-                                STLconnections.BeamOnBeam(True, beam11, NodeBeam3, JointForces.GetForces(NodeBeam3, Node.Label, NodeBeam3.Story), Node.Story.Name, Nothing)
+                            Dim mainBeam1 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam3, Node.Label, NodeBeam3.Story.Name, False)
+                            If Not mainBeam1 Is Nothing Then
+                                STLconnections.BeamOnBeam(True, mainBeam1, NodeBeam3, JointForces.GetForces(NodeBeam3, Node.Label, NodeBeam3.Story), Node.Story.Name, Nothing)
                             End If
                         Case Connection.EndPlateBeamColumn
                             Dim dd1, dd2, dd3, dd4 As ModelDB.Story
@@ -1603,9 +1603,9 @@ Public Class AutomaticAnalysis
                         Case Connection.BeamColumnPlate
                             STLconnections.BeamColumnPlate(True, Column, NodeBeam4, JointForces.GetForces(NodeBeam4, Node.Label, NodeBeam4.Story), Node.Story.Name, Nothing)
                         Case Connection.BeamOnBeam
-                            Dim beam11 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam4, Node.Label, NodeBeam4.Story.Name, False)
-                            If Not beam11 Is Nothing Then
-                                STLconnections.BeamOnBeam(True, beam11, NodeBeam4, JointForces.GetForces(NodeBeam4, Node.Label, NodeBeam4.Story), Node.Story.Name, Nothing)
+                            Dim mainBeam1 As ModelDB.LinearMember = Geometry.GetMainBeam(Model, NodeBeam4, Node.Label, NodeBeam4.Story.Name, False)
+                            If Not mainBeam1 Is Nothing Then
+                                STLconnections.BeamOnBeam(True, mainBeam1, NodeBeam4, JointForces.GetForces(NodeBeam4, Node.Label, NodeBeam4.Story), Node.Story.Name, Nothing)
                             End If
                         Case Connection.EndPlateBeamColumn
                             Dim dd1, dd2, dd3, dd4 As ModelDB.Story

@@ -215,12 +215,11 @@ Public Class Geometry
                                    ByVal Member As ModelDB.LinearMember) As Double
         Dim force As ModelDB.Force
         Dim RedimWeb As Boolean = False
-        Dim mbr As ModelDB.LinearMember = Member
         Dim Min As Double = 10000000000.0#
         Dim Max As Double = -1 * 10000000000.0#
 
         '--- Find max and min
-        For Each force In mbr.Forces
+        For Each force In Member.Forces
             If force.Loc < Min Then
                 Min = force.Loc
             End If

@@ -28,7 +28,6 @@ Public Class JointForces
         Dim f As Force
         Dim IEnd1 As Boolean = False, JEnd1 As Boolean = False
         Dim b As ModelDB.LinearMember
-        Dim b1 As ModelDB.LinearMember
         Dim Forces As ArrayList
         Dim LocI As Double
         Dim LocJ As Double
@@ -63,9 +62,8 @@ Public Class JointForces
 
         node_story = _node_story.Name
         b = New ModelDB.LinearMember
-        b1 = member
 
-        If b1.INode.Label = joint And b1.INode.Story.Name = node_story Then
+        If member.INode.Label = joint And member.INode.Story.Name = node_story Then
             IEnd1 = True
         Else
             JEnd1 = True
@@ -84,7 +82,7 @@ Public Class JointForces
         'have to be designed IN ANY CASE and we don't care for forces we just design those beams
         'and cantil which have a connection at an end which a column doesn't go from the connection
         'node) the braces at that end fails.
-        For Each lc As ModelDB.Force In b1.Forces
+        For Each lc As ModelDB.Force In member.Forces
             If Params.LoadsMatrix.Contains(lc.Load) Then
                 ' Stations match within 0.0001. Every matching record is added, so repeated
                 ' records for one load case give repeated entries.

@@ -69,10 +69,10 @@ Public Class Predesign
                     ' Type must be "M" followed by an integer, and Quality must contain a dot.
                     ' "8.8" gives fub = 0.8 and "10.9" gives fub = 1.0, in kN/mm².
                     dw = CInt(bolt.Type.Remove(0, 1))
-                    Dim Fu As String = bolt.Quality
+                    Dim BoltQuality As String = bolt.Quality
                     Dim issatisfy As Boolean = True
-                    Dim fub = CDbl(Fu.Substring(0, Fu.IndexOf("."))) / 10
-                    Dim fyb = (CDbl(Fu.Substring(Fu.IndexOf(".") + 1, Fu.Length - Fu.IndexOf(".") - 1)) / 10) * fub
+                    Dim fub = CDbl(BoltQuality.Substring(0, BoltQuality.IndexOf("."))) / 10
+                    Dim fyb = (CDbl(BoltQuality.Substring(BoltQuality.IndexOf(".") + 1, BoltQuality.Length - BoltQuality.IndexOf(".") - 1)) / 10) * fub
                     ' Hole diameter d0: M12 gives 13, M16 to M24 add 2, and larger sizes add 3.
                     ' For M20, d0 = 22, so e1 = 26.4, e2 = 33 and bp = 48.4.
                     If dw = 12 Then
@@ -309,10 +309,10 @@ exitfor:
         For h_over = MAXh_over To 30 Step -10
             For Each bolt In BoltsTypeAndQualitiesMatrix
                 dw = CInt(bolt.Type.Remove(0, 1))
-                Dim Fu As String = bolt.Quality
+                Dim BoltQuality As String = bolt.Quality
                 Dim issatisfy As Boolean = True
-                Dim fub = CDbl(Fu.Substring(0, Fu.IndexOf("."))) / 10
-                Dim fyb = (CDbl(Fu.Substring(Fu.IndexOf(".") + 1, Fu.Length - Fu.IndexOf(".") - 1)) / 10) * fub
+                Dim fub = CDbl(BoltQuality.Substring(0, BoltQuality.IndexOf("."))) / 10
+                Dim fyb = (CDbl(BoltQuality.Substring(BoltQuality.IndexOf(".") + 1, BoltQuality.Length - BoltQuality.IndexOf(".") - 1)) / 10) * fub
                 If dw = 12 Then
                     d0 = dw + 1
                 ElseIf dw >= 16 And dw <= 24 Then
@@ -571,7 +571,7 @@ exitfor:
 
         With data
             Dim bolt As BoltTypeAndQualities
-            Dim Minthick, Mintf, Minnt As Double
+            Dim Minthick, Mintf, Minfub As Double
             Dim tf As Double
             Dim Minctgorias As Boolean
             Dim H, B As Double
@@ -582,10 +582,10 @@ exitfor:
                 If bolt.Type <> "M12" And bolt.Type <> "M16" Then
 
                     Dim tp As Integer = CInt(bolt.Type.Remove(0, 1))
-                    Dim Fu = bolt.Quality
+                    Dim BoltQuality = bolt.Quality
                     Dim issatisfy As Boolean = True
-                    Dim fub = CDbl(Fu.Substring(0, Fu.IndexOf("."))) / 10
-                    Dim fyb = (CDbl(Fu.Substring(Fu.IndexOf(".") + 1, Fu.Length - Fu.IndexOf(".") - 1)) / 10) * fub
+                    Dim fub = CDbl(BoltQuality.Substring(0, BoltQuality.IndexOf("."))) / 10
+                    Dim fyb = (CDbl(BoltQuality.Substring(BoltQuality.IndexOf(".") + 1, BoltQuality.Length - BoltQuality.IndexOf(".") - 1)) / 10) * fub
                     Dim d0 As Double
 
                     If tp = 12 Then
@@ -629,7 +629,7 @@ exitfor:
                                 basedata.ColumnsUp = columns
 
                                 'upologizoume ta plastika xaraktiristika toixou kathws kai to plastiko rante tis plakas
-                                Dim Wpl = Math.PI * (tp ^ 2) / 4
+                                Dim Ab = Math.PI * (tp ^ 2) / 4
                                 Dim Kef = Math.Min(.ar, .af - .ar - H)
                                 Dim Com = Math.Min(.br, .bf - .br - B)
                                 Dim l = Math.Min(Math.Min(B + 2 * Kef, 5 * B), B + .hf)
@@ -642,28 +642,28 @@ exitfor:
                                 Dim t As Double = tf * Math.Sqrt(basedata.fy / (3 * fjd * .gamaM0))
 
                                 'cap plastiko rante tou toixou kathws kai tis plakas
-                                Dim Mrd, Npla, Aofla As Double
-                                Mrd = 0
+                                Dim compDepth, Npla, Aofla As Double
+                                compDepth = 0
                                 Npla = 0
                                 Aofla = 0
                                 While Npla < N
-                                    Mrd += 5
-                                    If (Mrd <= 2 * (t) + .Column.tf) Then
-                                        Aofla = Mrd * (.Column.b + 2 * (t))
-                                    ElseIf Mrd <= 2 * (t) + .Column.tf + .Column.h - 2 * (t) - 2 * .Column.tf Then
+                                    compDepth += 5
+                                    If (compDepth <= 2 * (t) + .Column.tf) Then
+                                        Aofla = compDepth * (.Column.b + 2 * (t))
+                                    ElseIf compDepth <= 2 * (t) + .Column.tf + .Column.h - 2 * (t) - 2 * .Column.tf Then
                                         Aofla = (2 * (t) + .Column.tf) * (.Column.b + 2 * (t))
-                                        Dim p1 = Mrd - 2 * (t) - .Column.tf
+                                        Dim p1 = compDepth - 2 * (t) - .Column.tf
                                         Aofla += p1 * (.Column.tw + 2 * (t))
 
                                     Else
                                         Aofla = (2 * (t) + .Column.tf) * (.Column.b + 2 * (t)) + (.Column.h - 2 * (t) - 2 * .Column.tf) * (.Column.tw + 2 * (t))
-                                        Dim p1 = Mrd - 2 * (t) - .Column.tf - .Column.h + 2 * (t) + 2 * .Column.tf
+                                        Dim p1 = compDepth - 2 * (t) - .Column.tf - .Column.h + 2 * (t) + 2 * .Column.tf
                                         Aofla += p1 * (.Column.b + 2 * (t))
 
                                     End If
                                     Npla = fjd * Aofla
 
-                                    If Mrd > .Column.h + 2 * t + 50 Then
+                                    If compDepth > .Column.h + 2 * t + 50 Then
                                         Exit While
                                     End If
 
@@ -691,9 +691,9 @@ exitfor:
 
                                 ' /1100 applies the /1000 unit scale and the 1.1 divisor together.
                                 Mpl = (0.25 * leff1 * (tf ^ 2) * basedata.fy / 1100)
-                                ' Wpl here is π·tp²/4 in mm². For M20 8.8, Btrd = 1.26 * 0.8 *
+                                ' Ab here is π·tp²/4 in mm². For M20 8.8, Btrd = 1.26 * 0.8 *
                                 ' 314.16 / 1.25 = 253.3 kN.
-                                Btrd = (1.26 * fub * Wpl / 1.25)
+                                Btrd = (1.26 * fub * Ab / 1.25)
 
                                 Dim mode1 = (4 * Mpl) / l2
                                 Dim mode2 = ((2 * Mpl) + Btrd) / (l1 + l2)
@@ -708,7 +708,7 @@ exitfor:
                                 leff = Math.Min(leff1, leff2)
 
                                 Mpl = (0.25 * leff * (tf ^ 2) * .Column.fy / 1100)
-                                Btrd = (1.26 * fub * Wpl / 1.25)
+                                Btrd = (1.26 * fub * Ab / 1.25)
 
                                 mode1 = (4 * Mpl) / l2
                                 mode2 = ((2 * Mpl) + Btrd) / (l1 + l2)
@@ -734,11 +734,11 @@ exitfor:
                                 Ft_Rd = Math.Abs(((ef_Rdb * Zf) / ((L1Mf / YF) + 1)))
 
                                 ' Uses a strict > here, unlike the <= in the end plate searches.
-                                If 1.1 * Ft_Rd / 1000 > [My] And (Not Minctgorias Or Math.Abs(Mintf - H * B) < 15 And fub = Minnt And tf = Minthick) Then
+                                If 1.1 * Ft_Rd / 1000 > [My] And (Not Minctgorias Or Math.Abs(Mintf - H * B) < 15 And fub = Minfub And tf = Minthick) Then
                                     basedata.CopyTo(data.BasePlate)
                                     Minctgorias = True
                                     If H * B < Mintf Then Mintf = H * B
-                                    If fub < Minnt Then Minnt = fub
+                                    If fub < Minfub Then Minfub = fub
                                     If tf < Minthick Then Minthick = tf
                                     .Bolts = ConvertToIXLATOTypes.GetBolt(bolt.Type, bolt.Quality)
                                     .BasePlate.thickness = Math.Round(tf)
@@ -841,26 +841,26 @@ exitfor:
                             Dim issatisfy As Boolean = True
                             Dim fub = CDbl(BoltQuality.Substring(0, BoltQuality.IndexOf("."))) / 10
                             Dim fyb = (CDbl(BoltQuality.Substring(BoltQuality.IndexOf(".") + 1, BoltQuality.Length - BoltQuality.IndexOf(".") - 1)) / 10) * fub
-                            Dim gw, tp1 As Double
+                            Dim d0, tp1 As Double
                             If dw = 12 Then
-                                gw = dw + 1
+                                d0 = dw + 1
                             ElseIf dw >= 16 And dw <= 24 Then
-                                gw = dw + 2
+                                d0 = dw + 2
                             Else
-                                gw = dw + 3
+                                d0 = dw + 3
                             End If
 
-                            tp1 = (1.2) * gw
-                            e1 = (1.5) * gw
-                            bp = (2.2) * gw
-                            e2 = (3.0) * gw
+                            tp1 = (1.2) * d0
+                            e1 = (1.5) * d0
+                            bp = (2.2) * d0
+                            e2 = (3.0) * d0
 
                             e1 = Math.Round(e1, 0)
                             tp1 = Math.Round(tp1, 0)
 
                             Dim Es3 As Double = 0
 
-                            ' Fit check at minimum spacings: M20 (gw = 22) in three rows needs 2 *
+                            ' Fit check at minimum spacings: M20 (d0 = 22) in three rows needs 2 *
                             ' 26 + 2 * 48.4 = 148.8 mm of height.
                             If 2 * tp1 + (row - 1) * bp > h Then issatisfy = False
                             If 2 * e1 + (column - 1) * e2 > b Then issatisfy = False
@@ -889,14 +889,14 @@ exitfor:
                             Es3 = V / ((row * column) * 0.6D * fub * Math.PI * dw ^ 2 / 4 / 1.25)
 
                             ' Bearing factor from end distance, spacing and fub / fu, capped at 1.
-                            Es1 = Math.Min(Math.Min((tp1) / (3 * gw), (bp / (3 * gw) - 0.25)), Math.Min((fub / fu), 1))
+                            Es1 = Math.Min(Math.Min((tp1) / (3 * d0), (bp / (3 * d0) - 0.25)), Math.Min((fub / fu), 1))
 
                             Es2 = V / ((row * column) * 2.5D * Es1 * fu * dw * fi / 1.25)
 
                             ' Net lengths after the holes. The check below adds tension on b1 at
                             ' fu / 1.25 to shear on h1 at fy / (√3 · 1.1).
-                            Dim b1 = (b - e1 - column * gw) * fi
-                            Dim h1 = (h - tp1 - row * gw) * fi
+                            Dim b1 = (b - e1 - column * d0) * fi
+                            Dim h1 = (h - tp1 - row * d0) * fi
 
                             Dim vFt_Rd = V / (fu * b1 / 1.25 + fy * h1 / (Math.Sqrt(3) * 1.1))
 

@@ -111,45 +111,45 @@ Public Class PrintForm
     'Procedure to load rpt file
     Public Sub LoadRpt()
         Dim cmdText As String
-        Dim Str As String = ""
+        Dim rptPath As String = ""
         If LangIsGreek = True Then
             Select Case contype
                 Case "BeamColumnPlate"
-                    Str = RPT_folder & "\BeamColumnPlate.rpt"
+                    rptPath = RPT_folder & "\BeamColumnPlate.rpt"
                 Case "BeamColumnDoubleCleat"
-                    Str = RPT_folder & "\BeamColumnDoubleCleat.rpt"
+                    rptPath = RPT_folder & "\BeamColumnDoubleCleat.rpt"
                 Case "BeamOnBeam"
-                    Str = RPT_folder & "\BeamOnBeam.rpt"
+                    rptPath = RPT_folder & "\BeamOnBeam.rpt"
                 Case "BasePlate"
-                    Str = RPT_folder & "\BasePlate.rpt"
+                    rptPath = RPT_folder & "\BasePlate.rpt"
                 Case "EndPlateBeamColumn"
-                    Str = RPT_folder & "\EndplateBeamColumn.rpt"
+                    rptPath = RPT_folder & "\EndplateBeamColumn.rpt"
                 Case "EndPlate_Beam_Splices"
-                    Str = RPT_folder & "\Endplate_Beam_Splices.rpt"
+                    rptPath = RPT_folder & "\Endplate_Beam_Splices.rpt"
                 Case "BeamsCont"
-                    Str = RPT_folder & "\BeamsCont.rpt"
+                    rptPath = RPT_folder & "\BeamsCont.rpt"
                 Case "Bracing"
-                    Str = RPT_folder & "\Bracing.rpt"
+                    rptPath = RPT_folder & "\Bracing.rpt"
 
             End Select
         Else
             Select Case contype
                 Case "BeamColumnPlate"
-                    Str = RPT_folder & "\BeamColumnPlateEn.rpt"
+                    rptPath = RPT_folder & "\BeamColumnPlateEn.rpt"
                 Case "BeamColumnDoubleCleat"
-                    Str = RPT_folder & "\BeamColumnDoubleCleatEn.rpt"
+                    rptPath = RPT_folder & "\BeamColumnDoubleCleatEn.rpt"
                 Case "BeamOnBeam"
-                    Str = RPT_folder & "\BeamOnBeamEn.rpt"
+                    rptPath = RPT_folder & "\BeamOnBeamEn.rpt"
                 Case "BasePlate"
-                    Str = RPT_folder & "\BasePlateEn.rpt"
+                    rptPath = RPT_folder & "\BasePlateEn.rpt"
                 Case "EndPlateBeamColumn"
-                    Str = RPT_folder & "\EndplateBeamColumnEn.rpt"
+                    rptPath = RPT_folder & "\EndplateBeamColumnEn.rpt"
                 Case "EndPlate_Beam_Splices"
-                    Str = RPT_folder & "\Endplate_Beam_SplicesEn.rpt"
+                    rptPath = RPT_folder & "\Endplate_Beam_SplicesEn.rpt"
                 Case "BeamsCont"
-                    Str = RPT_folder & "\BeamsContEn.rpt"
+                    rptPath = RPT_folder & "\BeamsContEn.rpt"
                 Case "Bracing"
-                    Str = RPT_folder & "\BracingEN.rpt"
+                    rptPath = RPT_folder & "\BracingEN.rpt"
 
             End Select
         End If
@@ -157,20 +157,20 @@ Public Class PrintForm
         ' For example, a Greek BasePlate gives "convertrpt.exe -
         ' {<RPT_folder>\BasePlate.rpt{<matrix1>{<newdir>". Shell does not wait, so this returns
         ' before the converter finishes.
-        cmdText = Application.StartupPath & "\convertrpt.exe" + " - " + "{" & Str & "{" & matrix1 & "{" & newdir & ""
+        cmdText = Application.StartupPath & "\convertrpt.exe" + " - " + "{" & rptPath & "{" & matrix1 & "{" & newdir & ""
         Shell(cmdText, AppWinStyle.MinimizedFocus, False)
     End Sub
     Public Sub LoadRptN()
-        Dim Cn As String = ""
+        Dim langSuffix As String = ""
         ' This builds names such as "BeamColumnPlateEN.rpt", while LoadRpt uses "En"; both find
         ' the same files only because Windows paths ignore case.
         If LangIsGreek = False Then
-            Cn = "EN"
+            langSuffix = "EN"
         End If
         oRpt = New CrystalDecisions.CrystalReports.Engine.ReportDocument
         Select Case contype
             Case "BeamColumnPlate"
-                oRpt.Load(RPT_folder & "\BeamColumnPlate" & Cn & ".rpt")
+                oRpt.Load(RPT_folder & "\BeamColumnPlate" & langSuffix & ".rpt")
                 ' The constructor does not build the viewer; it is created only inside a matched
                 ' case, so contype must be one of these eight values before this is called.
                 Me.InitializeComponent()
@@ -179,32 +179,32 @@ Public Class PrintForm
                 ' name, for example ColumnBasePlate.mdb or FlangeWebPlatesBeamsContinue.mdb.
                 Logon(oRpt, newdir & "\mdb\" & matrix1 & ".mdb", Directory & "\BeamColumnPlate.mdb", "", "Admin", "")
             Case "BeamColumnDoubleCleat"
-                oRpt.Load(RPT_folder & "\BeamColumnDoubleCleat" & Cn & ".rpt")
+                oRpt.Load(RPT_folder & "\BeamColumnDoubleCleat" & langSuffix & ".rpt")
                 Me.InitializeComponent()
                 Logon(oRpt, newdir & "\mdb\" & matrix1 & ".mdb", Directory & "\BeamColumnDoubleCleat.mdb", "", "Admin", "")
             Case "BeamOnBeam"
-                oRpt.Load(RPT_folder & "\BeamOnBeam" & Cn & ".rpt")
+                oRpt.Load(RPT_folder & "\BeamOnBeam" & langSuffix & ".rpt")
                 Me.InitializeComponent()
                 Logon(oRpt, newdir & "\mdb\" & matrix1 & ".mdb", Directory & "\BeamOnBeam.mdb", "", "Admin", "")
 
             Case "BasePlate"
-                oRpt.Load(RPT_folder & "\BasePlate" & Cn & ".rpt")
+                oRpt.Load(RPT_folder & "\BasePlate" & langSuffix & ".rpt")
                 Me.InitializeComponent()
                 Logon(oRpt, newdir & "\mdb\" & matrix1 & ".mdb", Directory & "\ColumnBasePlate.mdb", "", "Admin", "")
             Case "EndPlateBeamColumn"
-                oRpt.Load(RPT_folder & "\EndplateBeamColumn" & Cn & ".rpt")
+                oRpt.Load(RPT_folder & "\EndplateBeamColumn" & langSuffix & ".rpt")
                 Me.InitializeComponent()
                 Logon(oRpt, newdir & "\mdb\" & matrix1 & ".mdb", Directory & "\EndPlateBeamColumn.mdb", "", "Admin", "")
             Case "EndPlate_Beam_Splices"
-                oRpt.Load(RPT_folder & "\Endplate_Beam_Splices" & Cn & ".rpt")
+                oRpt.Load(RPT_folder & "\Endplate_Beam_Splices" & langSuffix & ".rpt")
                 Me.InitializeComponent()
                 Logon(oRpt, newdir & "\mdb\" & matrix1 & ".mdb", Directory & "\EndPlateBeamSplices.mdb", "", "Admin", "")
             Case "BeamsCont"
-                oRpt.Load(RPT_folder & "\BeamsCont" & Cn & ".rpt")
+                oRpt.Load(RPT_folder & "\BeamsCont" & langSuffix & ".rpt")
                 Me.InitializeComponent()
                 Logon(oRpt, newdir & "\mdb\" & matrix1 & ".mdb", Directory & "\FlangeWebPlatesBeamsContinue.mdb", "", "Admin", "")
             Case "Bracing"
-                oRpt.Load(RPT_folder & "\Bracing" & Cn & ".rpt")
+                oRpt.Load(RPT_folder & "\Bracing" & langSuffix & ".rpt")
                 Me.InitializeComponent()
                 Logon(oRpt, newdir & "\mdb\" & matrix1 & ".mdb", Directory & "\Bracing.mdb", "", "Admin", "")
 

@@ -11,12 +11,12 @@ Public Class PrintForm1
 
     Dim i As Integer
     Dim fname() As String
-    Dim len As Integer
+    Dim connCount As Integer
     ''' <summary>
-    ''' s is the last valid index into matrix and matrix3, set by Init. The click handlers read s,
-    ''' ind and i as shared fields, so Init must have run first.
+    ''' lastIndex is the last valid index into matrix and matrix3, set by Init. The click handlers
+    ''' read lastIndex, ind and i as shared fields, so Init must have run first.
     ''' </summary>
-    Dim s As Integer
+    Dim lastIndex As Integer
 
     Public matrix() As String
     Dim er As Boolean
@@ -47,7 +47,7 @@ Public Class PrintForm1
 
         ' If no entry matches the selected text, ind keeps its previous value and that connection
         ' is shown.
-        For i = 0 To s
+        For i = 0 To lastIndex
             If CheckedListBox1.SelectedItem = matrix3(i, 0) Then
                 ind = i
                 Exit For
@@ -104,16 +104,16 @@ Public Class PrintForm1
 
         If PrintDialog1.ShowDialog <> Windows.Forms.DialogResult.OK Then Exit Sub
 
-        Dim x As Object = ListBox1.Items.Count
+        Dim docCount As Object = ListBox1.Items.Count
 
-        For i = 1 To x
+        For i = 1 To docCount
 
             DocFileName = FolderName & "\doc\" & ListBox1.SelectedItem
             PrintDoc(DocFileName, PrintDialog1.PrinterSettings.Copies, PrintDialog1.PrinterSettings.PrinterName)
 
             ' Moves to the next document. On the last one the selection stays, so each document
             ' prints exactly once.
-            If ListBox1.SelectedIndex + 1 < x Then ListBox1.SetSelected(ListBox1.SelectedIndex + 1, True)
+            If ListBox1.SelectedIndex + 1 < docCount Then ListBox1.SetSelected(ListBox1.SelectedIndex + 1, True)
         Next
 
     End Sub
@@ -126,9 +126,9 @@ Public Class PrintForm1
     Sub Init()
         grpConnections.Enabled = False
         Label1.Text = FolderName
-        len = Connections.GetLength(0)
-        ReDim fname(len - 1)
-        For i = 0 To len - 1
+        connCount = Connections.GetLength(0)
+        ReDim fname(connCount - 1)
+        For i = 0 To connCount - 1
             fname(i) = FolderName & "\mdb\" & Connections(i, 0) & ".mdb"
             If fname(i).EndsWith("mdb") = False Then fname(i) = vbNullString
         Next i
@@ -136,20 +136,21 @@ Public Class PrintForm1
         ' them off. The second reverse restores ascending order.
         Array.Sort(fname)
         Array.Reverse(fname)
-        For i = 0 To len - 1
+        For i = 0 To connCount - 1
             If fname(i) = vbNullString Then
                 ReDim Preserve fname(i - 1)
                 Exit For
             End If
         Next
         Array.Reverse(fname)
-        ' If no null is found, the loop leaves i = len. For example, len = 3 gives s = 2.
-        s = i - 1
-        For i = 1 To s
+        ' If no null is found, the loop leaves i = connCount. For example, connCount = 3 gives
+        ' lastIndex = 2.
+        lastIndex = i - 1
+        For i = 1 To lastIndex
             If fname(i) = Label1.Text Then ind = i : Exit For
         Next
-        ReDim matrix(s)
-        For i = 0 To s
+        ReDim matrix(lastIndex)
+        For i = 0 To lastIndex
             ' Strips the folder and ".mdb", so "...\mdb\C12.mdb" gives "C12". Replace removes
             ' every ".mdb" in the name.
             matrix(i) = Replace(fname(i).Remove(0, fname(i).LastIndexOf("\") + 1), ".mdb", "")
@@ -157,9 +158,9 @@ Public Class PrintForm1
         CheckedListBox1.Items.Clear()
         ' Column 0 is the document name, 1 the connection type and 2 the third Connections column.
         ' Both 1 and 2 stay Nothing when no Connections row matches.
-        ReDim matrix3(s, 2)
+        ReDim matrix3(lastIndex, 2)
 
-        For i = 0 To s
+        For i = 0 To lastIndex
             matrix3(i, 0) = matrix(i) & ".doc"
             For j As Integer = 0 To Connections.GetLength(0) - 1
                 If matrix(i) = Connections(j, 0) Then
@@ -178,7 +179,7 @@ Public Class PrintForm1
 
         _printform.newdir = FolderName
         ' One PrintForm builds the report of every connection before the group is enabled.
-        For i = 0 To s
+        For i = 0 To lastIndex
             _printform.matrix1 = matrix(i)
             _printform.indx2 = i
             _printform.contype = matrix3(i, 1)

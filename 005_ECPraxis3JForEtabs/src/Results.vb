@@ -167,25 +167,25 @@ Public Class Results
         TextBox6.Clear()
         ' The full name is rebuilt from the two columns and must equal Connections(i, 0) exactly
         ' to find the row.
-        Dim s As String = ListView1.SelectedItems(0).Text & " [" & ListView1.SelectedItems(0).SubItems(1).Text & "]"
+        Dim fullName As String = ListView1.SelectedItems(0).Text & " [" & ListView1.SelectedItems(0).SubItems(1).Text & "]"
         For i = 0 To Connections.GetLength(0) - 1
-            If Connections(i, 0) = s And Connections(i, 2) <> "" Then
+            If Connections(i, 0) = fullName And Connections(i, 2) <> "" Then
                 'found
-                Dim path As String = Connections(i, 2)
+                Dim failingCombos As String = Connections(i, 2)
                 ' "-3-7" splits into "", "3" and "7", so the box starts with a blank line before
                 ' the combination numbers.
-                TextBox6.Lines = path.Split("-")
+                TextBox6.Lines = failingCombos.Split("-")
             End If
         Next
 
         For i = 0 To Connections.GetLength(0) - 1
             'second field in connections is always the type
-            If Connections(i, 0) = s Then
+            If Connections(i, 0) = fullName Then
                 ' The type key doubles as the resource key for its translated description. If
                 ' several rows match, the last one wins.
                 TextBox7.Text = resMan.GetString(Connections(i, 1), language)
                 ' For "C12 [BeamOnBeam]" this keeps "[BeamOnBeam]".
-                con_type = s.Substring(s.LastIndexOf("["), s.LastIndexOf("]") - s.LastIndexOf("[") + 1)
+                con_type = fullName.Substring(fullName.LastIndexOf("["), fullName.LastIndexOf("]") - fullName.LastIndexOf("[") + 1)
             End If
         Next
 
@@ -325,7 +325,7 @@ Public Class Results
         Dim dataline As String = "#" & UserOptions.OutputFolder & "#"
         Dim connection_full_name As String = ListView1.Items(ListView1.SelectedIndices.Item(0)).Text
 
-        Dim s As String
+        Dim ecpFile As String
         For i = 0 To Connections.GetLength(0) - 1
             ' This relies on con_type from the last selection to rebuild the full name. The file
             ' extension number differs by type.
@@ -333,37 +333,37 @@ Public Class Results
                 Select Case Connections(i, 1)
                     Case "BeamColumnPlate"
                         'Beam column plate 
-                        s = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j02"
+                        ecpFile = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j02"
                         ' Shell starts the module and returns without waiting for it to finish.
-                        Shell(targetfolder & "\Beam Column Plate\BeamColumnPlate.exe -" & s & dataline, AppWinStyle.MinimizedFocus)
+                        Shell(targetfolder & "\Beam Column Plate\BeamColumnPlate.exe -" & ecpFile & dataline, AppWinStyle.MinimizedFocus)
                     Case "BeamColumnDoubleCleat"
                         'Beam column double cleat 
-                        s = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j03"
-                        Shell(targetfolder & "\Beam Column with double cleat\DoubleCleat.exe -" & s & dataline, AppWinStyle.MinimizedFocus)
+                        ecpFile = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j03"
+                        Shell(targetfolder & "\Beam Column with double cleat\DoubleCleat.exe -" & ecpFile & dataline, AppWinStyle.MinimizedFocus)
                     Case "BeamOnBeam"
                         'Beam on beam
-                        s = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j04"
-                        Shell(targetfolder & "\Beam on Beam\BeamOnBeam.exe -" & s & dataline, AppWinStyle.MinimizedFocus)
+                        ecpFile = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j04"
+                        Shell(targetfolder & "\Beam on Beam\BeamOnBeam.exe -" & ecpFile & dataline, AppWinStyle.MinimizedFocus)
                     Case "BasePlate"
                         ' Column base plate
-                        s = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j07"
-                        Shell(targetfolder & "\Column Base Plate\ColumnBase.exe -" & s & dataline, AppWinStyle.MinimizedFocus)
+                        ecpFile = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j07"
+                        Shell(targetfolder & "\Column Base Plate\ColumnBase.exe -" & ecpFile & dataline, AppWinStyle.MinimizedFocus)
                     Case "EndPlateBeamColumn"
                         ' Endplate beam column
-                        s = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j06"
-                        Shell(targetfolder & "\Endplate Beam Column\EndPlateBeamColumn.exe -" & s & dataline, AppWinStyle.MinimizedFocus)
+                        ecpFile = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j06"
+                        Shell(targetfolder & "\Endplate Beam Column\EndPlateBeamColumn.exe -" & ecpFile & dataline, AppWinStyle.MinimizedFocus)
                     Case "EndPlate_Beam_Splices"
                         ' Endplate beam splices
-                        s = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j01"
-                        Shell(targetfolder & "\Endplate Beam Splices\EndplateBeamSplices.exe -" & s & dataline, AppWinStyle.MinimizedFocus)
+                        ecpFile = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j01"
+                        Shell(targetfolder & "\Endplate Beam Splices\EndplateBeamSplices.exe -" & ecpFile & dataline, AppWinStyle.MinimizedFocus)
                     Case "BeamsCont"
                         'Flange Web plates beams connection
-                        s = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j05"
-                        Shell(targetfolder & "\Flange Web plates beams connection\FlangeWebPlateBeamSplices.exe -" & s & dataline, AppWinStyle.MinimizedFocus)
+                        ecpFile = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j05"
+                        Shell(targetfolder & "\Flange Web plates beams connection\FlangeWebPlateBeamSplices.exe -" & ecpFile & dataline, AppWinStyle.MinimizedFocus)
                     Case "Bracing"
                         'Bracing
-                        s = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j08"
-                        Shell(targetfolder & "\Bracing\Bracing.exe -" & s & dataline, AppWinStyle.MinimizedFocus)
+                        ecpFile = UserOptions.OutputFolder & "\ECPraxis3J files\" & Connections(i, 0) & ".ecp3j08"
+                        Shell(targetfolder & "\Bracing\Bracing.exe -" & ecpFile & dataline, AppWinStyle.MinimizedFocus)
                 End Select
             End If
 

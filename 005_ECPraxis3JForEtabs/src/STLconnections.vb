@@ -207,7 +207,7 @@ Public Class STLconnections
             connectiondata.Beam = ConvertToIXLATOTypes.ConvertToMembervalues(beam, Params.Sections)
             connectiondata.Column = ConvertToIXLATOTypes.ConvertToMembervalues(col, Params.Sections)
             Dim force As JointForces.Force, fuerza_maxima As JointForces.Force = Forces(0), cortante_critico As Double = Math.Abs(fuerza_maxima.V2)
-            Dim DCBC_LoadCases As ArrayList = New ArrayList
+            Dim BCP_LoadCases As ArrayList = New ArrayList
             Dim counter As Integer = 0
 
             For Each force In Forces
@@ -220,10 +220,10 @@ Public Class STLconnections
                     V2 = -force.V2
                 Else : V2 = force.V2
                 End If
-                DCBC_LoadCases.Add(New UILibrary.LoadCaseV(counter & ". " & force.LoadCase, Math.Round(V2, 1)))
+                BCP_LoadCases.Add(New UILibrary.LoadCaseV(counter & ". " & force.LoadCase, Math.Round(V2, 1)))
             Next
 
-            connection.LoadCases = DCBC_LoadCases.Clone
+            connection.LoadCases = BCP_LoadCases.Clone
 
             connection.ConnectionName = col.Section.Name.Replace("/", "-") + " - " + beam.Section.Name.Replace("/", "-") + " [beam column plate]"
             connection.ProjectName = Params.projectName
@@ -314,7 +314,7 @@ Public Class STLconnections
             connectiondata.SecBeam = ConvertToIXLATOTypes.ConvertToMembervalues(sec, Params.Sections)
             connectiondata.MainBeam = ConvertToIXLATOTypes.ConvertToMembervalues(main, Params.Sections)
             Dim force As JointForces.Force, fuerza_maxima As JointForces.Force = Forces(0), cortante_critico As Double = Math.Abs(fuerza_maxima.V2)
-            Dim DCBC_LoadCases As ArrayList = New ArrayList
+            Dim BOB_LoadCases As ArrayList = New ArrayList
             Dim counter As Integer = 0
 
             For Each force In Forces
@@ -327,22 +327,22 @@ Public Class STLconnections
                     V2 = -force.V2
                 Else : V2 = force.V2
                 End If
-                DCBC_LoadCases.Add(New UILibrary.LoadCaseV(counter & ". " & force.LoadCase, Math.Round(V2, 1)))
+                BOB_LoadCases.Add(New UILibrary.LoadCaseV(counter & ". " & force.LoadCase, Math.Round(V2, 1)))
             Next
 
-            connection.LoadCases = DCBC_LoadCases.Clone
+            connection.LoadCases = BOB_LoadCases.Clone
 
             connection.ConnectionName = main.Section.Name.Replace("/", "-") + "-" + sec.Section.Name.Replace("/", "-") + " [beam on beam]"
             connection.ProjectName = Params.projectName
 
             ' For example, h = 300 and tf = 10.7 give 257.2, which rounds to 257. This value is
             ' used as both the available width and the height.
-            Dim hurec As Double = Math.Round(connectiondata.SecBeam.h - 4 * connectiondata.SecBeam.tf, 0), d1 As Double = hurec
+            Dim hurec As Double = Math.Round(connectiondata.SecBeam.h - 4 * connectiondata.SecBeam.tf, 0)
 
             Dim bolt As New UILibrary.Boltvalues
             Dim plate As New UILibrary.PlateBoltsValues
             ' Two angles share the shear, so each is designed for half.
-            Predesign.PredesignPlateWithBolts(35, d1, 30, hurec, connectiondata.SecBeam.fy, connectiondata.SecBeam.fu, cortante_critico / 2, bolt, plate)
+            Predesign.PredesignPlateWithBolts(35, hurec, 30, hurec, connectiondata.SecBeam.fy, connectiondata.SecBeam.fu, cortante_critico / 2, bolt, plate)
             ' The plate is held to at least 50 × 50 before the angle is chosen from it.
             plate.width = Math.Max(plate.width, 50.0)
             plate.height = Math.Max(plate.height, 50.0)
@@ -785,7 +785,7 @@ Public Class STLconnections
             Dim ELCommon_LoadCases As ArrayList = New ArrayList
             Dim counter As Integer = 0
             Dim moment_critico, moment_critico_left As Double
-            Dim LoadCaseV As UILibrary.LoadCaseMNV
+            Dim rightCase As UILibrary.LoadCaseMNV
             ' moment_critico is seeded from the first right-beam case, so Forces_beam1 must not be
             ' empty. With two beams the left list must not be empty either. An empty list throws,
             ' and the Catch swallows the exception, so nothing is exported.
@@ -794,12 +794,12 @@ Public Class STLconnections
             End If
             moment_critico = Math.Abs(CType(ELright_LoadCases(0), UILibrary.LoadCaseMNV).Med)
             Dim onlydownwards_EL_right As Boolean
-            Dim ved, ved_left, med, Ved_up, med_up, ned_up, Ved_down, med_down, ned_down As Double, Med_comm, Ved_comm, Ned_comm As Double, onlydownwards_EL_left As Boolean
+            Dim ned_left, ved_left, med_left, Ved_up, med_up, ned_up, Ved_down, med_down, ned_down As Double, Med_comm, Ved_comm, Ned_comm As Double, onlydownwards_EL_left As Boolean
             Dim LoadCase As UILibrary.LoadCase_10
             Dim loadIdx As Integer = 0
             ' The right-beam cases drive this loop. The column and left-beam lists are read at the
             ' same index, so all lists must hold the load cases in the same order.
-            For Each LoadCaseV In ELright_LoadCases
+            For Each rightCase In ELright_LoadCases
                 loadIdx += 1
                 If ELcupper_LoadCases IsNot Nothing Then
                     ' When a column list is shorter than the right-beam list, med_up, Ved_up and
@@ -822,15 +822,15 @@ Public Class STLconnections
                 Ned_comm = ned_up - ned_down
                 Ved_comm = Ved_up + Ved_down
                 If connection.Data.Left_Connection Then
-                    ved = Math.Round(CType(ELleft_LoadCases(counter), UILibrary.LoadCaseMNV).Ned, 1)
+                    ned_left = Math.Round(CType(ELleft_LoadCases(counter), UILibrary.LoadCaseMNV).Ned, 1)
                     ved_left = Math.Round(CType(ELleft_LoadCases(counter), UILibrary.LoadCaseMNV).Ved, 1)
-                    med = Math.Round(CType(ELleft_LoadCases(counter), UILibrary.LoadCaseMNV).Med, 1)
+                    med_left = Math.Round(CType(ELleft_LoadCases(counter), UILibrary.LoadCaseMNV).Med, 1)
 
                 End If
                 ' LoadCase_10 takes the ID first, then the column N, V, M, then the left-beam
                 ' triple read from Ned, Ved and Med, then the right-beam N, V, M. Every value is
                 ' rounded to 0.1.
-                LoadCase = New UILibrary.LoadCase_10(CStr(loadIdx) & ". " & LoadCaseV.ID, Math.Round(Ned_comm, 1), Math.Round(Ved_comm, 1), Math.Round(Med_comm, 1), ved, ved_left, med, Math.Round(LoadCaseV.Ned, 1), Math.Round(LoadCaseV.Ved, 1), Math.Round(LoadCaseV.Med, 1))
+                LoadCase = New UILibrary.LoadCase_10(CStr(loadIdx) & ". " & rightCase.ID, Math.Round(Ned_comm, 1), Math.Round(Ved_comm, 1), Math.Round(Med_comm, 1), ned_left, ved_left, med_left, Math.Round(rightCase.Ned, 1), Math.Round(rightCase.Ved, 1), Math.Round(rightCase.Med, 1))
                 ' onlydownwards_EL_right follows the sign of the case with the largest |Med|. It
                 ' changes only on a strict increase, so it stays False when the first case is the
                 ' largest.
@@ -882,7 +882,7 @@ Public Class STLconnections
             Dim EndPlateBeamColumn_cont_h_over As Double
             ' The value this call leaves in EndPlateBeamColumn_cont_h_over is read straight
             ' afterwards to decide on a haunch and to place the column stiffeners.
-            Predesign.PredesignEndPlate(onlydownwards_EL_right, moment_critico, CType(BeamRightData, Membervalues).fy, connection.Data.Column.tf, connection.Data.Column.tw, connection.Data.Column.r, connection.Data.Column.b, BeamRightData.h, BeamRightData.tw, BeamRightData.tf, BeamRightData.b, BeamRightData.h, connection.Data.EndPlateRight, connection.Data.BoltsRight, EndPlateBeamColumn_cont_h_over)
+            Predesign.PredesignEndPlate(onlydownwards_EL_right, moment_critico, BeamRightData.fy, connection.Data.Column.tf, connection.Data.Column.tw, connection.Data.Column.r, connection.Data.Column.b, BeamRightData.h, BeamRightData.tw, BeamRightData.tf, BeamRightData.b, BeamRightData.h, connection.Data.EndPlateRight, connection.Data.BoltsRight, EndPlateBeamColumn_cont_h_over)
             ' A haunch is used only when the extension exceeds 0.7 times the beam depth and the
             ' user option allows it. For example, h = 400 gives a threshold of 280.
             connection.Data.Haunch_right = EndPlateBeamColumn_cont_h_over > 0.7 * connection.Data.BeamRight.h And Params.UserOptions.UseHaunch
@@ -930,7 +930,7 @@ Public Class STLconnections
             connection.Data.Haunch_left = False
             If connection.Data.Left_Connection Then
 
-                Predesign.PredesignEndPlate(onlydownwards_EL_left, moment_critico_left, CType(BeamLeftData, Membervalues).fy, connection.Data.Column.tf, connection.Data.Column.tw, connection.Data.Column.r, connection.Data.Column.b, BeamLeftData.h, BeamLeftData.tw, BeamLeftData.tf, BeamLeftData.b, BeamLeftData.h / 2, connection.Data.EndPlateLeft, connection.Data.BoltsLeft, EndPlateBeamColumn_cont_h_over)
+                Predesign.PredesignEndPlate(onlydownwards_EL_left, moment_critico_left, BeamLeftData.fy, connection.Data.Column.tf, connection.Data.Column.tw, connection.Data.Column.r, connection.Data.Column.b, BeamLeftData.h, BeamLeftData.tw, BeamLeftData.tf, BeamLeftData.b, BeamLeftData.h / 2, connection.Data.EndPlateLeft, connection.Data.BoltsLeft, EndPlateBeamColumn_cont_h_over)
 
                 connection.Data.Haunch_left = EndPlateBeamColumn_cont_h_over > 0.7 * connection.Data.BeamLeft.h And Params.UserOptions.UseHaunch
                 If connection.Data.Haunch_left Then

@@ -276,18 +276,19 @@ Public Class SingleAnalysis
             ElseIf radBeamOnBeam.Checked Then
                 CurrType = Connection.BeamOnBeam
 
-                Dim beam As LinearMember
-                Dim supportingbeam As LinearMember
-                ' When GetMainBeam returns Nothing for _beam1, _beam1 is treated as the supported
-                ' beam and _beam2 as its support. Otherwise the roles swap.
+                Dim mainbeam As LinearMember
+                Dim secbeam As LinearMember
+                ' When GetMainBeam returns Nothing for _beam1, _beam1 is treated as the main
+                ' (supporting) beam and _beam2 as the secondary beam it carries. Otherwise the
+                ' roles swap.
                 If GetMainBeam(Model, _beam1, Node, _beam1.Story.Name, True) Is Nothing Then
-                    beam = _beam1
-                    supportingbeam = _beam2
+                    mainbeam = _beam1
+                    secbeam = _beam2
                 Else
-                    beam = _beam2
-                    supportingbeam = _beam1
+                    mainbeam = _beam2
+                    secbeam = _beam1
                 End If
-                IXLATO.BeamOnBeam(False, beam, supportingbeam, Forces.GetForces(supportingbeam, Node, _beam1.Story), NodeStory, file)
+                IXLATO.BeamOnBeam(False, mainbeam, secbeam, Forces.GetForces(secbeam, Node, _beam1.Story), NodeStory, file)
 
             ElseIf radEndplateBeamColumn.Checked Then
                 CurrType = Connection.EndPlateBeamColumn
@@ -451,11 +452,11 @@ Public Class SingleAnalysis
             End If
 
             Dim ECPraxis3JFolder As String
-            Dim ExeFile As String
+            Dim ArgSuffix As String
             ECPraxis3JFolder = Params.ECPraxis3JFolder
             ' This suffix is appended directly after the data file path, with no separator, on
             ' every launch.
-            ExeFile = "##"
+            ArgSuffix = "##"
             ' Each branch above sets CurrType. The early return makes sure exactly one branch ran.
             Select Case CurrType
                 Case Connection.BeamColumnPlate
@@ -465,35 +466,35 @@ Public Class SingleAnalysis
                     Scfile = Params.UserOptions.OutputFolder & "\" & "ECPraxis3J files" & "\" & file & ".ecp3j02"
                     ' Shell returns without waiting, so the dialog does not wait for the program
                     ' to finish.
-                    Shell(ECPraxis3JFolder & "\Beam Column Plate\BeamColumnPlate.exe -" & Scfile & ExeFile)
+                    Shell(ECPraxis3JFolder & "\Beam Column Plate\BeamColumnPlate.exe -" & Scfile & ArgSuffix)
                 Case Connection.BeamColumnDoubleCleat
                     Dim Scfile As String
                     Scfile = Params.UserOptions.OutputFolder & "\" & "ECPraxis3J files" & "\" & file & ".ecp3j03"
-                    Shell(ECPraxis3JFolder & "\Beam Column with double cleat\DoubleCleat.exe -" & Scfile & ExeFile)
+                    Shell(ECPraxis3JFolder & "\Beam Column with double cleat\DoubleCleat.exe -" & Scfile & ArgSuffix)
                 Case Connection.BeamOnBeam
                     Dim Scfile As String
                     Scfile = Params.UserOptions.OutputFolder & "\" & "ECPraxis3J files" & "\" & file & ".ecp3j04"
-                    Shell(ECPraxis3JFolder & "\Beam on Beam\BeamOnBeam.exe -" & Scfile & ExeFile)
+                    Shell(ECPraxis3JFolder & "\Beam on Beam\BeamOnBeam.exe -" & Scfile & ArgSuffix)
                 Case Connection.BasePlate
                     Dim Scfile As String
                     Scfile = Params.UserOptions.OutputFolder & "\" & "ECPraxis3J files" & "\" & file & ".ecp3j07"
-                    Shell(ECPraxis3JFolder & "\Column Base Plate\ColumnBase.exe -" & Scfile & ExeFile)
+                    Shell(ECPraxis3JFolder & "\Column Base Plate\ColumnBase.exe -" & Scfile & ArgSuffix)
                 Case Connection.EndPlateBeamColumn
                     Dim Scfile As String
                     Scfile = Params.UserOptions.OutputFolder & "\" & "ECPraxis3J files" & "\" & file & ".ecp3j06"
-                    Shell(ECPraxis3JFolder & "\Endplate Beam Column\EndPlateBeamColumn.exe -" & Scfile & ExeFile)
+                    Shell(ECPraxis3JFolder & "\Endplate Beam Column\EndPlateBeamColumn.exe -" & Scfile & ArgSuffix)
                 Case Connection.EndPlateSplices
                     Dim Scfile As String
                     Scfile = Params.UserOptions.OutputFolder & "\" & "ECPraxis3J files" & "\" & file & ".ecp3j01"
-                    Shell(ECPraxis3JFolder & "\Endplate Beam Splices\EndplateBeamSplices.exe -" & Scfile & ExeFile)
+                    Shell(ECPraxis3JFolder & "\Endplate Beam Splices\EndplateBeamSplices.exe -" & Scfile & ArgSuffix)
                 Case Connection.FlangeWebPlatesSplices
                     Dim Scfile As String
                     Scfile = Params.UserOptions.OutputFolder & "\" & "ECPraxis3J files" & "\" & file & ".ecp3j05"
-                    Shell(ECPraxis3JFolder & "\Flange Web plates beams connection\FlangeWebPlateBeamSplices.exe -" & Scfile & ExeFile)
+                    Shell(ECPraxis3JFolder & "\Flange Web plates beams connection\FlangeWebPlateBeamSplices.exe -" & Scfile & ArgSuffix)
                 Case Connection.Bracing
                     Dim Scfile As String
                     Scfile = Params.UserOptions.OutputFolder & "\" & "ECPraxis3J files" & "\" & file & ".ecp3j08"
-                    Shell(ECPraxis3JFolder & "\Bracing\Bracing.exe -" & Scfile & ExeFile)
+                    Shell(ECPraxis3JFolder & "\Bracing\Bracing.exe -" & Scfile & ArgSuffix)
             End Select
 
         Catch
