@@ -97,11 +97,11 @@ Public Class ActionDispatcher
     End Sub
     Sub Wireframe()
         ' ShadingMode 0 is wireframe, 1 is shaded, 2 is shaded with edges.
-        OpenGLControlProfessional1.ShadingMode = 0
+        OpenGLControlProfessional1.ShadingMode = CustomOpenGL.OpenGLControl.shadingType.Wireframe
         OpenGLControlProfessional1.Cursor = Cursors.Arrow
     End Sub
     Sub Shaded()
-        OpenGLControlProfessional1.ShadingMode = 1
+        OpenGLControlProfessional1.ShadingMode = CustomOpenGL.OpenGLControl.shadingType.Shaded
         OpenGLControlProfessional1.Cursor = Cursors.Arrow
     End Sub
     Sub Origin()
@@ -112,16 +112,16 @@ Public Class ActionDispatcher
         OpenGLControlProfessional1.ShowBoundingBox = True
     End Sub
     Sub ShadedAndEdges()
-        OpenGLControlProfessional1.ShadingMode = 2
+        OpenGLControlProfessional1.ShadingMode = CustomOpenGL.OpenGLControl.shadingType.ShadedAndEdges
         OpenGLControlProfessional1.Cursor = Cursors.Arrow
     End Sub
     Sub Parallel()
         ' ProjectionMode 0 is parallel, 1 is perspective.
-        OpenGLControlProfessional1.ProjectionMode = 0
+        OpenGLControlProfessional1.ProjectionMode = CustomOpenGL.OpenGLControl.projectionType.Parallel
         OpenGLControlProfessional1.Cursor = Cursors.Arrow
     End Sub
     Sub Perspective()
-        OpenGLControlProfessional1.ProjectionMode = 1
+        OpenGLControlProfessional1.ProjectionMode = CustomOpenGL.OpenGLControl.projectionType.Perspective
         OpenGLControlProfessional1.Cursor = Cursors.Arrow
     End Sub
     ''' <summary>
@@ -177,10 +177,11 @@ Public Class ActionDispatcher
     End Sub
 
     ''' <summary>
-    ''' type 1 draws a story, 2 an elevation, 3 the 3D model; in 3D, j 1 overlays the story and j 2
-    ''' the elevation. Any other type still clears the view and redraws it empty.
+    ''' activeFormMode 1 draws a story, 2 an elevation, 3 the 3D model; in 3D, otherFormMode 1
+    ''' overlays the story and otherFormMode 2 the elevation. Any other activeFormMode still clears
+    ''' the view and redraws it empty.
     ''' </summary>
-    Sub reload(ByVal type As Integer, ByVal j As Integer)
+    Sub reload(ByVal activeFormMode As Integer, ByVal otherFormMode As Integer)
         If MainForm.Model Is Nothing Then
             Exit Sub
         End If
@@ -195,15 +196,15 @@ Public Class ActionDispatcher
 
         OpenGLControlProfessional1.InitZoomRect()
 
-        If type = 1 Then
+        If activeFormMode = MainForm.ViewMode.Story Then
             CustomOpenGL.Draw.DrawStory(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
-        ElseIf type = 2 Then
+        ElseIf activeFormMode = MainForm.ViewMode.Elevation Then
             CustomOpenGL.Draw.DrawElev(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
-        ElseIf type = 3 Then
+        ElseIf activeFormMode = MainForm.ViewMode.ThreeD Then
             CustomOpenGL.Draw.Draw3D(OpenGLControlProfessional1, MainForm.Model)
-            If j = 1 Then
+            If otherFormMode = MainForm.ViewMode.Story Then
                 CustomOpenGL.Draw.Story(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
-            ElseIf j = 2 Then
+            ElseIf otherFormMode = MainForm.ViewMode.Elevation Then
                 ' Only a valid index into DevelopedElevations is drawn; -1 is rejected.
                 If MainForm.story < MainForm.Model.DevelopedElevations.Count And MainForm.story <> -1 Then
                     CustomOpenGL.Draw.Elevation(OpenGLControlProfessional1, MainForm.story, MainForm.Model)
@@ -219,17 +220,17 @@ Public Class ActionDispatcher
        
         OpenGLControlProfessional1.Invalidate()
 
-        Dim obj2 As CustomEntity
+        Dim controlEntity As CustomEntity
         Dim i = 0
         For Each obj As CustomEntity In MainForm.entities
             ' Selection is restored by position, so the rebuilt control entities must come out in
             ' the same order as MainForm.entities, and there must be at least as many of them.
             If obj.Selected = True And i < MainForm.entities.Count Then
-                obj2 = OpenGLControlProfessional1.entities(i)
-                obj2.Selected = True
+                controlEntity = OpenGLControlProfessional1.entities(i)
+                controlEntity.Selected = True
             ElseIf i < MainForm.entities.Count Then
-                obj2 = OpenGLControlProfessional1.entities(i)
-                obj2.Selected = False
+                controlEntity = OpenGLControlProfessional1.entities(i)
+                controlEntity.Selected = False
             End If
             i += 1
         Next
@@ -238,21 +239,21 @@ Public Class ActionDispatcher
         ' j is an Object, so comparisons, arithmetic and indexing on it are late-bound;
         ' RightClickObject at the end of the loop gets it converted to Integer.
         Dim j As Object = 0
-        Dim flag1 As Boolean
-        Dim st As New ArrayList
+        Dim beamPicked As Boolean
+        Dim toSelect As New ArrayList
         Dim selectedObjs As ArrayList
-        Dim temp As New ArrayList
+        Dim toDeselect As New ArrayList
         Dim area As Boolean = False
         Dim line As Boolean = False
         Dim node As Boolean = False
-        Dim prop2 As frmPropertiesArea
+        Dim propArea As frmPropertiesArea
         Dim propForm As frmProperties
         Dim propNode As frmPropertiesNode
         Dim mbr As ModelDB.LinearMember
         ' New dialog instances are created on every mouse-up, whichever button was pressed.
         propForm = New frmProperties
         propNode = New frmPropertiesNode
-        prop2 = New frmPropertiesArea
+        propArea = New frmPropertiesArea
         ' Snapshot the previous selection before clearing it, so the loop below can tell old picks
         ' from new ones.
         selectedObjs = MainForm.SelectedObjects.Clone()
@@ -272,61 +273,61 @@ Public Class ActionDispatcher
                     If MainForm.entities(j).GetType.Name = "Bar" Then
                         If MainForm.tsbSelectLine.Checked Then
                             line = True
-                            st.Add(j)
+                            toSelect.Add(j)
                         Else
                             ' With the line toggle off, a picked bar stays selected only if it was
                             ' already selected before this click; a new pick is undone.
                             If selectedObjs.Contains(j) Then
                                 line = True
-                                st.Add(j)
+                                toSelect.Add(j)
                             Else
                                 entity.Selected = False
-                                temp.Add(j)
+                                toDeselect.Add(j)
                             End If
                         End If
                     End If
                     If MainForm.entities(j).GetType.Name = "Quad" Or MainForm.entities(j).GetType.Name = "Triangle" Or MainForm.entities(j).GetType.Name = "Polygon" Then
                         If MainForm.tsbSelectArea.Checked Then
                             area = True
-                            st.Add(j)
+                            toSelect.Add(j)
                         Else
                             If selectedObjs.Contains(j) Then
                                 area = True
-                                st.Add(j)
+                                toSelect.Add(j)
                             Else
                                 entity.Selected = False
-                                temp.Add(j)
+                                toDeselect.Add(j)
                             End If
                         End If
                     End If
                     If MainForm.entities(j).GetType.Name = "Joint" Then
                         If MainForm.tsbSelectNode.Checked Then
                             node = True
-                            st.Add(j)
+                            toSelect.Add(j)
                         Else
                             If selectedObjs.Contains(j) Then
                                 node = True
-                                st.Add(j)
+                                toSelect.Add(j)
                             Else
                                 entity.Selected = False
-                                temp.Add(j)
+                                toDeselect.Add(j)
                             End If
                         End If
                     End If
-                    If flag1 = False Then
+                    If beamPicked = False Then
                         If MainForm.entities(j).GetType.Name = "Bar" Then
                             ' MainForm.entities is indexed with nodes first, then linear members,
                             ' then area elements, so subtracting Nodes.Count turns j into a
                             ' LinearMemberList index.
                             mbr = MainForm.Model.LinearMemberList.Item(j - MainForm.Model.Nodes.Count)
                             If mbr.Type = "Beam" Then
-                                flag1 = True
+                                beamPicked = True
                             End If
                         End If
                     End If
                 ElseIf j < OpenGLControlProfessional1.entities.Count Then
                     ' An entity unpicked by this click but selected before stays selected unless
-                    ' its kind's selection toggle is on; in that case it goes to temp to be
+                    ' its kind's selection toggle is on; in that case it goes to toDeselect to be
                     ' deselected.
                     If selectedObjs.Contains(j) Then
                         ' Each clause tests the index range of one entity kind. The area clause
@@ -335,20 +336,20 @@ Public Class ActionDispatcher
                         If (j < MainForm.Model.Nodes.Count And MainForm.tsbSelectNode.Checked) Or _
                         (j < MainForm.Model.Nodes.Count + MainForm.Model.LinearMemberList.Count And MainForm.tsbSelectLine.Checked) Or _
                         MainForm.tsbSelectArea.Checked Then
-                            temp.Add(j)
+                            toDeselect.Add(j)
                         Else
                             entity.Selected = True
-                            st.Add(j)
+                            toSelect.Add(j)
                         End If
                     End If
                 End If
                 j = j + 1
             Next
-            ' temp holds indices to deselect and st holds indices to select; st also becomes the
-            ' previous selection for the next click.
-            MainForm.SelectObjects(True, temp)
-            MainForm.SelectObjects(False, st)
-            MainForm.SelectedObjects = st.Clone()
+            ' toDeselect holds indices to deselect and toSelect holds indices to select; toSelect
+            ' also becomes the previous selection for the next click.
+            MainForm.SelectObjects(True, toDeselect)
+            MainForm.SelectObjects(False, toSelect)
+            MainForm.SelectedObjects = toSelect.Clone()
         ElseIf e.Button = System.Windows.Forms.MouseButtons.Right Then
             For Each entity In OpenGLControlProfessional1.entities
                 ' A dialog opens only when the clicked entity's kind matches the active selection
@@ -382,11 +383,11 @@ Public Class ActionDispatcher
                             MainForm.RightClickObject(1, j, False)
                             ' Area elements come after all nodes and linear members, so both
                             ' counts are subtracted to get the AreaElementList index.
-                            Dim prop = MainForm.Model.AreaElementList.Item(j - MainForm.Model.Nodes.Count - MainForm.Model.LinearMemberList.Count)
-                            prop2.SelectedObject = prop
-                            prop2.SetData()
+                            Dim areaProp = MainForm.Model.AreaElementList.Item(j - MainForm.Model.Nodes.Count - MainForm.Model.LinearMemberList.Count)
+                            propArea.SelectedObject = areaProp
+                            propArea.SetData()
                             MainForm.OutputLine(MainForm.resMan.GetString("ObjPropertiesOpened", MainForm.language))
-                            prop2.ShowDialog()
+                            propArea.ShowDialog()
                         Else
                             entity.SelectedRight = False
                         End If
@@ -416,13 +417,13 @@ Public Class ActionDispatcher
         ' Rotate, any other value picks Pan. Every form not named "Form1" reads Form2Mode.
         If e.Button = System.Windows.Forms.MouseButtons.Middle Then
             If OpenGLControlProfessional1.ParentForm.Name = "Form1" Then
-                If MainForm.Form1Mode = 3 Then
+                If MainForm.Form1Mode = MainForm.ViewMode.ThreeD Then
                     Rotate()
                 Else
                     Pan()
                 End If
             Else
-                If MainForm.Form2Mode = 3 Then
+                If MainForm.Form2Mode = MainForm.ViewMode.ThreeD Then
                     Rotate()
                 Else
                     Pan()
@@ -434,13 +435,13 @@ Public Class ActionDispatcher
         ' Sets the same tool on press so that a middle-button drag starts in that mode.
         If e.Button = System.Windows.Forms.MouseButtons.Middle Then
             If OpenGLControlProfessional1.ParentForm.Name = "Form1" Then
-                If MainForm.Form1Mode = 3 Then
+                If MainForm.Form1Mode = MainForm.ViewMode.ThreeD Then
                     Rotate()
                 Else
                     Pan()
                 End If
             Else
-                If MainForm.Form2Mode = 3 Then
+                If MainForm.Form2Mode = MainForm.ViewMode.ThreeD Then
                     Rotate()
                 Else
                     Pan()

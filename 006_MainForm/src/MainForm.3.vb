@@ -148,8 +148,8 @@ Partial Public Class MainForm
         Me.Form1.Activate()
         tsbZoom.Checked = False
         Me.Form1.DrawControl1.Rotate()
-        Form1Mode = 3
-        Form2Mode = 1
+        Form1Mode = ViewMode.ThreeD
+        Form2Mode = ViewMode.Story
         Me.Form1.Text = "3D"
         Me.Form2.Text = resMan.GetString("Stories", language)
         ArrangeWindows(ClientSize.Width)

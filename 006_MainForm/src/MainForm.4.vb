@@ -34,7 +34,7 @@ Partial Public Class MainForm
 
         printForm.ECPraxis3JFolder = Me.ECPraxis3JFolder
         printForm.LanguageIsGreek = params.LanguageIsGreek
-        printForm.Connections = CType(params.Connections, String(,)).Clone
+        printForm.Connections = params.Connections.Clone
         printForm.FolderName = params.UserOptions.OutputFolder
         ' The report templates are read from the mdb_templates subfolder of the program folder.
         printForm.RPT_folder = ECPraxis3JFolder & "\mdb_templates"
@@ -58,7 +58,7 @@ Partial Public Class MainForm
             area = CType(Model.AreaElementList(i), ModelDB.AreaElement)
             ' Area elements follow the nodes and linear members in the entity list, so area i is
             ' selected at this offset. SectionType 3 marks walls here, 1 decks and 2 slabs.
-            If area.SectionType = 3 Then li.Add(Model.LinearMemberList.Count + Model.Nodes.Count + i)
+            If area.SectionType = ModelDB.eAreaElementSectionType.Wall Then li.Add(Model.LinearMemberList.Count + Model.Nodes.Count + i)
         Next
         SelectObjects(False, li)
 
@@ -70,7 +70,7 @@ Partial Public Class MainForm
         Dim i As Integer
         For i = 0 To Model.AreaElementList.Count - 1
             area = CType(Model.AreaElementList(i), ModelDB.AreaElement)
-            If area.SectionType = 1 Then li.Add(Model.LinearMemberList.Count + Model.Nodes.Count + i)
+            If area.SectionType = ModelDB.eAreaElementSectionType.Decking Then li.Add(Model.LinearMemberList.Count + Model.Nodes.Count + i)
         Next
         SelectObjects(False, li)
 
@@ -82,7 +82,7 @@ Partial Public Class MainForm
         Dim i As Integer
         For i = 0 To Model.AreaElementList.Count - 1
             area = CType(Model.AreaElementList(i), ModelDB.AreaElement)
-            If area.SectionType = 2 Then li.Add(Model.LinearMemberList.Count + Model.Nodes.Count + i)
+            If area.SectionType = ModelDB.eAreaElementSectionType.Slab Then li.Add(Model.LinearMemberList.Count + Model.Nodes.Count + i)
         Next
         SelectObjects(False, li)
 
@@ -171,7 +171,7 @@ Partial Public Class MainForm
             item = Model.AreaElementList.Item(i)
 
             ' Walls (SectionType 3) are left out of area assignment.
-            If (item.IsSelected And (Not (item.SectionType = 3))) Then
+            If (item.IsSelected And (Not (item.SectionType = ModelDB.eAreaElementSectionType.Wall))) Then
                 'area
                 areas.Add(i)
             End If
@@ -202,7 +202,7 @@ Partial Public Class MainForm
             End If
         End If
 
-        form.Visible = False
+        stressDistForm.Visible = False
 
 
         ' Areas and beams are synced with 0 before the design and with 1 after it, bracketing the
@@ -210,14 +210,14 @@ Partial Public Class MainForm
         SyncAreasWithBeams(0)
 
         Dim BeamsToDesignCount As Integer = 0
-        Dim Dead As Boolean = False
-        Dim Store As Integer = -1
+        Dim DeadOrLive As Boolean = False
+        Dim StoreDead As Integer = -1
         Dim forces As ModelDB.Force
         Dim DeadForce As ModelDB.Force = Nothing
         Dim DeadForceStart As ModelDB.Force = Nothing
         Dim DeadForceEnd As ModelDB.Force = Nothing
         Dim StoreLive As Integer = -1
-        Dim LiveForce As ModelDB.Force = Nothing
+        Dim LiveForceStart As ModelDB.Force = Nothing
         Dim LiveForceEnd As ModelDB.Force = Nothing
 
 
@@ -230,9 +230,9 @@ Partial Public Class MainForm
                 forces = lm.Forces(0)
                 Select Case forces.Load
                     Case "DEAD"
-                        Dead = True
+                        DeadOrLive = True
                     Case "LIVE"
-                        Dead = True
+                        DeadOrLive = True
                 End Select
                 If lm.IsComposite Then
                     BeamsToDesignCount += 1
@@ -247,7 +247,7 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        If Not Dead AndAlso MessageBox.Show(resMan.GetString("DeadOrLive", language), resMan.GetString("Warning"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
+        If Not DeadOrLive AndAlso MessageBox.Show(resMan.GetString("DeadOrLive", language), resMan.GetString("Warning"), MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = Windows.Forms.DialogResult.No Then
             Exit Sub
         End If
 
@@ -327,14 +327,14 @@ Partial Public Class MainForm
 
                         Select Case forces.Load
                             Case "DEAD"
-                                Store = m
+                                StoreDead = m
                                 ' These are the first and last location of the DEAD block, so the
                                 ' shears taken here are those at the two beam ends.
                                 DeadForceStart = lm.Forces(m * lm.Forces.Count / Model.Loads.Count)
                                 DeadForceEnd = lm.Forces((m + 1) * lm.Forces.Count / Model.Loads.Count - 1)
                             Case "LIVE"
                                 StoreLive = m
-                                LiveForce = lm.Forces(m * lm.Forces.Count / Model.Loads.Count)
+                                LiveForceStart = lm.Forces(m * lm.Forces.Count / Model.Loads.Count)
                                 LiveForceEnd = lm.Forces((m + 1) * lm.Forces.Count / Model.Loads.Count - 1)
                         End Select
                     Next
@@ -428,7 +428,7 @@ Partial Public Class MainForm
                         Next
 
                         Const nonZero As Double = 0.0000000001
-                        If Store > -1 Then
+                        If StoreDead > -1 Then
                             ' The end shears are summed and divided by the length to give a line
                             ' load. A simply supported beam under uniform load w has wL/2 at each
                             ' end, so 30 + 30 over L = 600 gives 0.1. Max with nonZero keeps the
@@ -442,7 +442,7 @@ Partial Public Class MainForm
                         'επικόλλησεις δεν τα έχουν συγχρονισμένα(ποσοστό διαφοράς 20%)
 
                         If StoreLive > -1 Then
-                            .LiveLoad = Math.Max((Math.Abs(LiveForce.V2) + Math.Abs(LiveForceEnd.V2)) / (lm.Length * 100), nonZero)
+                            .LiveLoad = Math.Max((Math.Abs(LiveForceStart.V2) + Math.Abs(LiveForceEnd.V2)) / (lm.Length * 100), nonZero)
                         Else
                             .LiveLoad = nonZero
                         End If
@@ -540,8 +540,8 @@ Partial Public Class MainForm
         Form2.DrawControl1.Refresh()
         mnuItemCompBeamResults.Enabled = True
         ECPFileChanged = True
-        form.Dispose()
-        form.Close()
+        stressDistForm.Dispose()
+        stressDistForm.Close()
         DesignReload()
         ClearSelection()
         ShowCompositeBeamDesignResults()
@@ -597,9 +597,9 @@ Partial Public Class MainForm
             Exit Sub
         End If
 
-        Dim CompositeForm As frmBeamSectionGeometry = New frmBeamSectionGeometry
-        CompositeForm.indexes = li
-        CompositeForm.ShowDialog()
+        Dim geometryForm As frmBeamSectionGeometry = New frmBeamSectionGeometry
+        geometryForm.indexes = li
+        geometryForm.ShowDialog()
         ECPFileChanged = True
     End Sub
     Private Sub mnuItemDesignLocs1Member_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuItemDesignLocs1Member.Click
@@ -633,7 +633,7 @@ Partial Public Class MainForm
         Dim helpPath As String
         ' The culture is compared by reference with el to pick the Greek help file. Any other
         ' culture gets the English one.
-        If CType(language, System.Globalization.CultureInfo) Is el Then
+        If language Is el Then
             helpPath = Application.StartupPath & "\Help\ECPraxisHelp.chm"
         Else
             helpPath = Application.StartupPath & "\Help\ECPraxisHelpEN.chm"
@@ -660,8 +660,8 @@ Partial Public Class MainForm
             '
             ' Rewinds previous model and all its renderings
             '
-            CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entities.Clear()
-            CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entities.Clear()
+            Form1.DrawControl1.OpenGLControlProfessional1.entities.Clear()
+            Form2.DrawControl1.OpenGLControlProfessional1.entities.Clear()
             ' Both views are emptied before the model is dropped, so no entity refers to the old
             ' model.
             Model = Nothing
@@ -734,19 +734,19 @@ Partial Public Class MainForm
                 ' "C:\x\Tower.mdb" gives "Tower.mdb".
                 Me.Text = "EC Praxis - " & dbPath.Substring(dbPath.LastIndexOf("\") + 1, dbPath.Length - dbPath.LastIndexOf("\") - 1)
 
-                If Form1Mode = 1 Then
+                If Form1Mode = ViewMode.Story Then
                     ' Stories are indexed from the top, so the position is counted back from the
                     ' end of the list.
-                    DirectCast(Form1, Form1).Text = resMan.GetString("Stories", language) & " " & DirectCast(Model.Stories(Model.Stories.Count - story - 1), ModelDB.Story).Name
+                    Form1.Text = resMan.GetString("Stories", language) & " " & DirectCast(Model.Stories(Model.Stories.Count - story - 1), ModelDB.Story).Name
                 End If
-                If Form2Mode = 1 Then
-                    DirectCast(Form2, Form2).Text = resMan.GetString("Stories", language) & " " & DirectCast(Model.Stories(Model.Stories.Count - story - 1), ModelDB.Story).Name
+                If Form2Mode = ViewMode.Story Then
+                    Form2.Text = resMan.GetString("Stories", language) & " " & DirectCast(Model.Stories(Model.Stories.Count - story - 1), ModelDB.Story).Name
                 End If
-                If Form1Mode = 2 Then
-                    DirectCast(Form1, Form1).Text = resMan.GetString("Elevations", language) & " " & DirectCast(Model.DevelopedElevations(story), ModelDB.DevelopedElevation).Name
+                If Form1Mode = ViewMode.Elevation Then
+                    Form1.Text = resMan.GetString("Elevations", language) & " " & DirectCast(Model.DevelopedElevations(story), ModelDB.DevelopedElevation).Name
                 End If
-                If Form2Mode = 2 Then
-                    DirectCast(Form2, Form2).Text = resMan.GetString("Elevations", language) & " " & DirectCast(Model.DevelopedElevations(story), ModelDB.DevelopedElevation).Name
+                If Form2Mode = ViewMode.Elevation Then
+                    Form2.Text = resMan.GetString("Elevations", language) & " " & DirectCast(Model.DevelopedElevations(story), ModelDB.DevelopedElevation).Name
                 End If
 
 

@@ -31,12 +31,12 @@ Partial Public Class MainForm
 
             ' SaveOpen writes the design parameters together with the model, so params must belong
             ' to the loaded model.
-            Dim Tmp As New SaveOpen
-            Tmp.Params = params
-            Tmp.Model = Model
+            Dim project As New SaveOpen
+            project.Params = params
+            project.Model = Model
             CurrentECPFileName = ECPraxisSave.FileName
             ECPFileChanged = False
-            Tmp.Save(ECPraxisSave.FileName)
+            project.Save(ECPraxisSave.FileName)
 
             AddHandler Model.Increment, AddressOf IncrementProgressBar
 
@@ -326,16 +326,16 @@ Partial Public Class MainForm
             ' Selection is read from entities but written to Form1's entity list at the same
             ' index, so both lists must hold the same entities in the same order.
             For Each entity1 As CustomEntity In entities
-                If CType(entity1, EntityStandard).Selected = True And i < entities.Count Then
+                If entity1.Selected = True And i < entities.Count Then
                     entity = Form1.DrawControl1.OpenGLControlProfessional1.entities(i)
-                    CType(entity, EntityStandard).Selected = False
+                    entity.Selected = False
                     ' sel must have at least as many slots as there are entities; OpenECPFile
                     ' sizes it to entities.Count.
                     sel(i) = True
                 ElseIf i < entities.Count Then
                     entity = Form1.DrawControl1.OpenGLControlProfessional1.entities(i)
-                    CType(entity, EntityStandard).Selected = False
-                    CType(entity, EntityStandard).ChangeColor(System.Drawing.Color.DarkSlateGray)
+                    entity.Selected = False
+                    entity.ChangeColor(System.Drawing.Color.DarkSlateGray)
                     sel(i) = False
                 End If
                 i += 1
@@ -343,7 +343,7 @@ Partial Public Class MainForm
         Else
             For i = 0 To sel.Length - 1 Step 1
                 entity = Form1.DrawControl1.OpenGLControlProfessional1.entities(i)
-                CType(entity, EntityStandard).Selected = sel(i)
+                entity.Selected = sel(i)
             Next
             Form1.DrawControl1.reload(Form1Mode, Form2Mode)
         End If
@@ -391,7 +391,7 @@ Partial Public Class MainForm
         ' Mode 3 is the only mode with rotation; up and down are enabled only in the other modes.
         ' Rotate is unchecked when it is disabled so the tool does not stay active.
         Select Case Form1Mode
-            Case 3
+            Case ViewMode.ThreeD
                 tsbRotate.Enabled = True
                 tsbUp.Enabled = False
                 tsbDown.Enabled = False
@@ -417,7 +417,7 @@ Partial Public Class MainForm
         ActiveForm = 2
 
         Select Case Form2Mode
-            Case 3
+            Case ViewMode.ThreeD
                 tsbRotate.Enabled = True
                 tsbUp.Enabled = False
                 tsbDown.Enabled = False
@@ -480,9 +480,9 @@ Partial Public Class MainForm
         ToolStrip1.Enabled = False
         ToolStrip2.Enabled = False
 
-        Dim Tmp As New SaveOpen
+        Dim project As New SaveOpen
         Try
-            Tmp.Open(path)
+            project.Open(path)
             CurrentECPFileName = path
             ECPFileChanged = False
 
@@ -502,8 +502,8 @@ Partial Public Class MainForm
             Exit Sub
         End Try
 
-        Model = Tmp.Model
-        params = Tmp.Params
+        Model = project.Model
+        params = project.Params
 
         ' The current language is applied again so the newly loaded params get a matching
         ' LanguageIsGreek.
@@ -519,15 +519,15 @@ Partial Public Class MainForm
         '------------------------------------------ calculate model bounds -----------------------------------------
 
         For i = 0 To Model.Nodes.Count - 1 Step 1
-            Dim l As ModelDB.Node = Model.Nodes.Item(i)
+            Dim nd As ModelDB.Node = Model.Nodes.Item(i)
 
-            Xmin = Math.Min(Xmin, l.X)
-            Ymin = Math.Min(Ymin, l.Y)
-            Zmin = Math.Min(Zmin, l.Z)
+            Xmin = Math.Min(Xmin, nd.X)
+            Ymin = Math.Min(Ymin, nd.Y)
+            Zmin = Math.Min(Zmin, nd.Z)
 
-            Xmax = Math.Max(Xmax, l.X)
-            Ymax = Math.Max(Ymax, l.Y)
-            Zmax = Math.Max(Zmax, l.Z)
+            Xmax = Math.Max(Xmax, nd.X)
+            Ymax = Math.Max(Ymax, nd.Y)
+            Zmax = Math.Max(Zmax, nd.Z)
         Next
 
         ' The length of the bounding-box diagonal; spans of 3, 4 and 12 give 13.
@@ -541,21 +541,21 @@ Partial Public Class MainForm
 
             Me.Text = "EC Praxis - " & path.Substring(path.LastIndexOf("\") + 1, path.Length - path.LastIndexOf("\") - 1)
 
-            If Form1Mode = 1 Then
+            If Form1Mode = ViewMode.Story Then
                 ' story counts stories in reverse order of the Stories collection: with 5 stories,
                 ' story 0 is item 4. Elevations use story as a direct index.
                 Form1.Text = resMan.GetString("Stories", language) & " " & CType(Model.Stories.Item(Model.Stories.Count - story - 1), ModelDB.Story).Name
             End If
 
-            If Form2Mode = 1 Then
+            If Form2Mode = ViewMode.Story Then
                 Form2.Text = resMan.GetString("Stories", language) & " " & CType(Model.Stories.Item(Model.Stories.Count - story - 1), ModelDB.Story).Name
             End If
 
-            If Form1Mode = 2 Then
+            If Form1Mode = ViewMode.Elevation Then
                 Form1.Text = resMan.GetString("Elevations", language) & " " & CType(Model.DevelopedElevations.Item(story), ModelDB.DevelopedElevation).Name
             End If
 
-            If Form2Mode = 2 Then
+            If Form2Mode = ViewMode.Elevation Then
                 Form2.Text = resMan.GetString("Elevations", language) & " " & CType(Model.DevelopedElevations.Item(story), ModelDB.DevelopedElevation).Name
             End If
 
@@ -660,12 +660,12 @@ Partial Public Class MainForm
 
                 RemoveHandler Model.Increment, AddressOf IncrementProgressBar
 
-                Dim Tmp As New SaveOpen
-                Tmp.Params = params
-                Tmp.Model = Model
+                Dim project As New SaveOpen
+                project.Params = params
+                project.Model = Model
                 ' The changed flag is cleared and the file name recorded before Save is called.
                 ECPFileChanged = False
-                Tmp.Save(CurrentECPFileName)
+                project.Save(CurrentECPFileName)
 
                 AddHandler Model.Increment, AddressOf IncrementProgressBar
 
@@ -689,12 +689,12 @@ Partial Public Class MainForm
 
                     RemoveHandler Model.Increment, AddressOf IncrementProgressBar
 
-                    Dim Tmp As New SaveOpen
-                    Tmp.Params = params
-                    Tmp.Model = Model
+                    Dim project As New SaveOpen
+                    project.Params = params
+                    project.Model = Model
                     CurrentECPFileName = ECPraxisSave.FileName
                     ECPFileChanged = False
-                    Tmp.Save(ECPraxisSave.FileName)
+                    project.Save(ECPraxisSave.FileName)
 
                     AddHandler Model.Increment, AddressOf IncrementProgressBar
 
@@ -771,8 +771,8 @@ Partial Public Class MainForm
         If Not Form1.MdiParent Is Nothing Then
             Form1.Location = New System.Drawing.Point(0, 0)
             For Each c In Me.Controls
-                Dim [ctype] As String = c.GetType.Name
-                If [ctype] = "ToolStrip" Or [ctype] = "MenuStrip" Or [ctype] = "StatusStrip" Or [ctype] = "RichTextBox" Or [ctype] = "Splitter" Then
+                Dim controlType As String = c.GetType.Name
+                If controlType = "ToolStrip" Or controlType = "MenuStrip" Or controlType = "StatusStrip" Or controlType = "RichTextBox" Or controlType = "Splitter" Then
                     h += c.Height
                 End If
             Next
@@ -790,8 +790,8 @@ Partial Public Class MainForm
             ' Form2 is placed right after Form1, so Form1 must be sized and positioned first.
             Form2.Location = New System.Drawing.Point(Form1.Location.X + Form1.Width + 1, Form1.Location.Y)
             For Each c In Me.Controls
-                Dim [ctype] As String = c.GetType.Name
-                If [ctype] = "ToolStrip" Or [ctype] = "MenuStrip" Or [ctype] = "StatusStrip" Or [ctype] = "RichTextBox" Or [ctype] = "Splitter" Then
+                Dim controlType As String = c.GetType.Name
+                If controlType = "ToolStrip" Or controlType = "MenuStrip" Or controlType = "StatusStrip" Or controlType = "RichTextBox" Or controlType = "Splitter" Then
                     h += c.Height
                 End If
             Next

@@ -41,7 +41,7 @@ Partial Public Class MainForm
 
 
         If ActiveForm = 1 Then
-            Form1Mode = 3
+            Form1Mode = ViewMode.ThreeD
             Form1.Text = "3D"
 
             Form1.DrawControl1.FrontView()
@@ -49,13 +49,13 @@ Partial Public Class MainForm
 
             Form1.DrawControl1.reload(Form1Mode, Form2Mode)
             Form1.DrawControl1.reload(Form1Mode, Form2Mode)
-            CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entitiesStor.Clear()
-            CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entitiesElev.Clear()
+            Form1.DrawControl1.OpenGLControlProfessional1.entitiesStor.Clear()
+            Form1.DrawControl1.OpenGLControlProfessional1.entitiesElev.Clear()
             Form1.DrawControl1.ZoomFit()
             Form1.DrawControl1.ZoomFit()
             Form1.DrawControl1.ZoomFit()
         ElseIf ActiveForm = 2 Then
-            Form2Mode = 3
+            Form2Mode = ViewMode.ThreeD
             Form2.Text = "3D"
             perspectiveMode2 = True
 
@@ -64,8 +64,8 @@ Partial Public Class MainForm
 
             Form2.DrawControl1.reload(Form2Mode, Form1Mode)
             Form2.DrawControl1.reload(Form2Mode, Form1Mode)
-            CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entitiesStor.Clear()
-            CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entitiesElev.Clear()
+            Form2.DrawControl1.OpenGLControlProfessional1.entitiesStor.Clear()
+            Form2.DrawControl1.OpenGLControlProfessional1.entitiesElev.Clear()
             Form2.DrawControl1.ZoomFit()
             Form2.DrawControl1.ZoomFit()
             Form2.DrawControl1.ZoomFit()
@@ -199,16 +199,16 @@ Partial Public Class MainForm
         Dim j As Integer
         Dim node1, Node2, Node3, Node4 As Node
         Dim area As AreaElement
-        Dim list1 As New ArrayList
+        Dim iNodeAreas As New ArrayList
         Dim k1 As Integer
-        Dim list2 As New ArrayList
+        Dim jNodeAreas As New ArrayList
         Dim k2 As Integer
 
         ''Corrección: La viga debe buscar el área mas cercana al nodo I y el J y no a cualquier nodo de la viga
 
         For j = 0 To Model.LinearMemberList.Count - 1
-            list1.Clear()
-            list2.Clear()
+            iNodeAreas.Clear()
+            jNodeAreas.Clear()
             Dim member As LinearMember = CType(Model.LinearMemberList(j), LinearMember)
             node1 = New Node
             Node2 = New Node
@@ -275,10 +275,10 @@ Partial Public Class MainForm
                                 ' is not normalised, so the tolerance scales with the edge lengths
                                 ' of the area.
                                 If Math.Round(t * member.INode.X + g * member.INode.Y + h * member.INode.Z + i, 3) = 0 AndAlso member.INode.X >= a AndAlso member.INode.X <= d AndAlso member.INode.Y >= b AndAlso member.INode.Y <= e AndAlso member.INode.Z >= c AndAlso member.INode.Z <= f Then
-                                    list1.Add(k1)
+                                    iNodeAreas.Add(k1)
                                 End If
                                 If Math.Round(t * member.JNode.X + g * member.JNode.Y + h * member.JNode.Z + i, 3) = 0 AndAlso member.JNode.X >= a AndAlso member.JNode.X <= d AndAlso member.JNode.Y >= b AndAlso member.JNode.Y <= e AndAlso member.JNode.Z >= c AndAlso member.JNode.Z <= f Then
-                                    list2.Add(k1)
+                                    jNodeAreas.Add(k1)
                                 End If
 
                             End If
@@ -291,28 +291,28 @@ Partial Public Class MainForm
                 Dim found As Boolean = False
                 Dim m1 As Integer = 0
                 Dim m2 As Integer = 0
-                Dim areaList As AreaElement
+                Dim sharedArea As AreaElement
                 Dim areaIndex As Integer
                 ' Both lists hold area indices in ascending order, so this finds the lowest-index
                 ' area that contains both ends. Both nodes and one BeamList entry then point to
                 ' that area.
-                If list1.Count > 0 And list2.Count > 0 Then
+                If iNodeAreas.Count > 0 And jNodeAreas.Count > 0 Then
                     Do
-                        If CInt(list1(m1)) = CInt(list2(m2)) Then
+                        If CInt(iNodeAreas(m1)) = CInt(jNodeAreas(m2)) Then
                             'Hay areas para ambos nodos
-                            areaIndex = CInt(list1(m1))
-                            areaList = CType(Model.AreaElementList(areaIndex), AreaElement)
+                            areaIndex = CInt(iNodeAreas(m1))
+                            sharedArea = CType(Model.AreaElementList(areaIndex), AreaElement)
                             member.INode.Area = areaIndex   'Asigno al nodo I
                             member.JNode.Area = areaIndex   'Asigno al nodo J
-                            areaList.BeamList.Add(j)
+                            sharedArea.BeamList.Add(j)
                             found = True
 
                         End If
                         m2 += 1
-                        If m2 >= list2.Count Or found = True Then
+                        If m2 >= jNodeAreas.Count Or found = True Then
                             m1 += 1
                             m2 = 0
-                            If m1 >= list1.Count Or found = True Then
+                            If m1 >= iNodeAreas.Count Or found = True Then
 
                                 Exit Do
                             End If
@@ -325,18 +325,18 @@ Partial Public Class MainForm
                 ' spanning two areas is then added to both BeamLists, and an end with no candidate
                 ' keeps its previous Area.
                 If Not found Then
-                    If list1.Count > 0 Then
-                        Dim areaIndex1 As Integer = CInt(list1(0))
-                        Dim areaList1 As AreaElement = CType(Model.AreaElementList(areaIndex1), AreaElement)
+                    If iNodeAreas.Count > 0 Then
+                        Dim areaIndex1 As Integer = CInt(iNodeAreas(0))
+                        Dim iArea As AreaElement = CType(Model.AreaElementList(areaIndex1), AreaElement)
                         member.INode.Area = areaIndex1   'Asigno al nodo I
-                        areaList1.BeamList.Add(j)
+                        iArea.BeamList.Add(j)
                     End If
-                    If list2.Count > 0 Then
+                    If jNodeAreas.Count > 0 Then
 
-                        Dim areaIndex2 As Integer = CInt(list2(0))
-                        Dim areaList2 As AreaElement = CType(Model.AreaElementList(areaIndex2), AreaElement)
+                        Dim areaIndex2 As Integer = CInt(jNodeAreas(0))
+                        Dim jArea As AreaElement = CType(Model.AreaElementList(areaIndex2), AreaElement)
                         member.JNode.Area = areaIndex2   'Asigno al nodo J
-                        areaList2.BeamList.Add(j)
+                        jArea.BeamList.Add(j)
                     End If
 
                 End If
@@ -488,10 +488,10 @@ Partial Public Class MainForm
         SelectedObjects.Clear()
         Form1.Refresh()
         Form2.Refresh()
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, Control).Invalidate()
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, Control).Invalidate()
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, Control).Refresh()
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, Control).Refresh()
+        Form1.DrawControl1.OpenGLControlProfessional1.Invalidate()
+        Form2.DrawControl1.OpenGLControlProfessional1.Invalidate()
+        Form1.DrawControl1.OpenGLControlProfessional1.Refresh()
+        Form2.DrawControl1.OpenGLControlProfessional1.Refresh()
 
     End Sub
 
@@ -676,8 +676,8 @@ Partial Public Class MainForm
         End With
 
         Dim force As Force
-        Dim M2max As Double = Double.MinValue
-        Dim M3max As Double = Double.MinValue
+        Dim MyMax As Double = Double.MinValue
+        Dim MzMax As Double = Double.MinValue
         For Each force In member.Forces
             ' Forces are converted from kN to N and from kN·m to N·mm, and the sign of the axial
             ' force is reversed.
@@ -686,8 +686,8 @@ Partial Public Class MainForm
             myMember.Loads.Mz = force.M2 * 1000000.0#
             myMember.Loads.Vy = force.V3 * 1000.0#
             myMember.Loads.Vz = force.V2 * 1000.0#
-            If myMember.Loads.My > M2max Then M2max = myMember.Loads.My
-            If myMember.Loads.Mz > M3max Then M3max = myMember.Loads.Mz
+            If myMember.Loads.My > MyMax Then MyMax = myMember.Loads.My
+            If myMember.Loads.Mz > MzMax Then MzMax = myMember.Loads.Mz
         Next
 
         myMember.ShowReport(Application.StartupPath & "\Ec3Report.rpt")

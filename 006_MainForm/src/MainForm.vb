@@ -205,7 +205,7 @@ Partial Public Class MainForm
     ''' opened with Show disposes it, so it can only be shown again if it was opened with ShowDialog
     ''' or replaced with a new instance.
     ''' </summary>
-    Private form As New frmStressDist
+    Private stressDistForm As New frmStressDist
 
 #End Region
 

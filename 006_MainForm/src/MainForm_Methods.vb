@@ -33,13 +33,13 @@ Partial Public Class MainForm
         Form1.DrawControl1.ActionDispatcher.OpenGLControlProfessional1 = Form1.DrawControl1.OpenGLControlProfessional1
         ' The list is cleared before drawing so it holds only this model's entities, in the order
         ' that selection indexes expect.
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entities.Clear()
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).InitZoomRect()
-        CustomOpenGL.Draw.Draw3D(CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl), Model)
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).LoadTextures()
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).UpdateRefinement()
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).UpdateModelSize()
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, Control).Invalidate(False)
+        Form1.DrawControl1.OpenGLControlProfessional1.entities.Clear()
+        Form1.DrawControl1.OpenGLControlProfessional1.InitZoomRect()
+        CustomOpenGL.Draw.Draw3D(Form1.DrawControl1.OpenGLControlProfessional1, Model)
+        Form1.DrawControl1.OpenGLControlProfessional1.LoadTextures()
+        Form1.DrawControl1.OpenGLControlProfessional1.UpdateRefinement()
+        Form1.DrawControl1.OpenGLControlProfessional1.UpdateModelSize()
+        Form1.DrawControl1.OpenGLControlProfessional1.Invalidate(False)
         ' This copy is taken right after Draw3D, so it holds the full 3D model's entities in node,
         ' linear member, area order. SelectObjects and RightClickObject index into it.
         entities = CType(CType(Form1.DrawControl1.openglcontrolprofessional1, CustomOpenGL.OpenGLControl).entities.Clone, ArrayList)
@@ -47,14 +47,14 @@ Partial Public Class MainForm
 
 
         Form2.DrawControl1.ActionDispatcher.OpenGLControlProfessional1 = Form2.DrawControl1.OpenGLControlProfessional1
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entities.Clear()
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).InitZoomRect()
+        Form2.DrawControl1.OpenGLControlProfessional1.entities.Clear()
+        Form2.DrawControl1.OpenGLControlProfessional1.InitZoomRect()
         ' Form2 always starts on story 0, matching the reset of story above.
-        CustomOpenGL.Draw.DrawStory(CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl), 0, Model)
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).LoadTextures()
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).UpdateRefinement()
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).UpdateModelSize()
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, Control).Invalidate(False)
+        CustomOpenGL.Draw.DrawStory(Form2.DrawControl1.OpenGLControlProfessional1, 0, Model)
+        Form2.DrawControl1.OpenGLControlProfessional1.LoadTextures()
+        Form2.DrawControl1.OpenGLControlProfessional1.UpdateRefinement()
+        Form2.DrawControl1.OpenGLControlProfessional1.UpdateModelSize()
+        Form2.DrawControl1.OpenGLControlProfessional1.Invalidate(False)
         Form2.DrawControl1.TopView()
         Form2.DrawControl1.ZoomFit()
 
@@ -64,13 +64,13 @@ Partial Public Class MainForm
 
         ' Modes are 1 = story, 2 = elevation, 3 = 3D. The active form's current mode is re-applied
         ' to the new drawing.
-        If (Form1Mode = 3 And ActiveForm = 1) Or (Form2Mode = 3 And ActiveForm = 2) Then
+        If (Form1Mode = ViewMode.ThreeD And ActiveForm = 1) Or (Form2Mode = ViewMode.ThreeD And ActiveForm = 2) Then
             tsbUp.Enabled = False
             tsbDown.Enabled = False
             Click3D()
-        ElseIf (Form1Mode = 1 And ActiveForm = 1) Or (Form2Mode = 1 And ActiveForm = 2) Then
+        ElseIf (Form1Mode = ViewMode.Story And ActiveForm = 1) Or (Form2Mode = ViewMode.Story And ActiveForm = 2) Then
             StoryClick()
-        ElseIf (Form1Mode = 2 And ActiveForm = 1) Or (Form2Mode = 2 And ActiveForm = 2) Then
+        ElseIf (Form1Mode = ViewMode.Elevation And ActiveForm = 1) Or (Form2Mode = ViewMode.Elevation And ActiveForm = 2) Then
             ElevClick()
         End If
 
@@ -162,11 +162,11 @@ Partial Public Class MainForm
         ' Design results are offered only once a connection analysis has been run.
         tsbDesignResults.Enabled = ConnectionAnalysisPerformed
 
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, Control).Refresh()
-        CType(Form1.DrawControl1.OpenGLControlProfessional1, Control).Refresh()
+        Form1.DrawControl1.OpenGLControlProfessional1.Refresh()
+        Form1.DrawControl1.OpenGLControlProfessional1.Refresh()
 
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, Control).Refresh()
-        CType(Form2.DrawControl1.OpenGLControlProfessional1, Control).Refresh()
+        Form2.DrawControl1.OpenGLControlProfessional1.Refresh()
+        Form2.DrawControl1.OpenGLControlProfessional1.Refresh()
 
 
     End Sub
@@ -226,13 +226,13 @@ Partial Public Class MainForm
 
         ' Only the mode word is set here. StoryClick, ElevClick and UpDownClick append the story
         ' or elevation name.
-        If Form1Mode = 1 Then Form1.Text = resMan.GetString("Stories", language)
+        If Form1Mode = ViewMode.Story Then Form1.Text = resMan.GetString("Stories", language)
 
-        If Form2Mode = 1 Then Form2.Text = resMan.GetString("Stories", language)
+        If Form2Mode = ViewMode.Story Then Form2.Text = resMan.GetString("Stories", language)
 
-        If Form1Mode = 2 Then Form1.Text = resMan.GetString("Elevations", language)
+        If Form1Mode = ViewMode.Elevation Then Form1.Text = resMan.GetString("Elevations", language)
 
-        If Form2Mode = 2 Then Form2.Text = resMan.GetString("Elevations", language)
+        If Form2Mode = ViewMode.Elevation Then Form2.Text = resMan.GetString("Elevations", language)
 
         cmdCancel.Text = resMan.GetString("cmdCancel", language)
 
@@ -318,21 +318,21 @@ Partial Public Class MainForm
 
         Dim NodeCount, LinMemCount
         Dim Obj As CustomOpenGL.CustomEntity
-        Dim Obj2 As CustomOpenGL.CustomEntity
+        Dim SharedObj As CustomOpenGL.CustomEntity
 
         NodeCount = Model.Nodes.Count
         LinMemCount = Model.LinearMemberList.Count
 
         If ActiveForm = 1 Then
-            Obj = CType(CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entities(Index), CustomOpenGL.CustomEntity)
+            Obj = CType(Form1.DrawControl1.OpenGLControlProfessional1.entities(Index), CustomOpenGL.CustomEntity)
             Obj.SelectedRight = Not Unselect
-            Obj2 = CType(entities.Item(Index), CustomOpenGL.CustomEntity)
-            Obj2.SelectedRight = Not Unselect
+            SharedObj = CType(entities.Item(Index), CustomOpenGL.CustomEntity)
+            SharedObj.SelectedRight = Not Unselect
         Else
-            Obj = CType(CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entities(Index), CustomOpenGL.CustomEntity)
+            Obj = CType(Form2.DrawControl1.OpenGLControlProfessional1.entities(Index), CustomOpenGL.CustomEntity)
             Obj.SelectedRight = Not Unselect
-            Obj2 = CType(entities.Item(Index), CustomOpenGL.CustomEntity)
-            Obj2.SelectedRight = Not Unselect
+            SharedObj = CType(entities.Item(Index), CustomOpenGL.CustomEntity)
+            SharedObj.SelectedRight = Not Unselect
         End If
 
     End Sub
@@ -345,9 +345,9 @@ Partial Public Class MainForm
         ' for Unselect.
 
         Dim NodeCount, LinMemCount
-        Dim LinMemCount2 As Boolean = False
+        Dim beamInBatch As Boolean = False
         Dim Obj As CustomOpenGL.CustomEntity
-        Dim Obj2 As CustomOpenGL.CustomEntity
+        Dim SharedObj As CustomOpenGL.CustomEntity
         Dim I As Integer
 
         Dim Node As Node
@@ -377,14 +377,14 @@ Partial Public Class MainForm
 
             ' The same index is applied to Form1's entities, the shared entities copy and Form2's
             ' entities, so all three lists must keep the same order.
-            Obj = CType(CType(Form1.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entities(CInt(Indexes(I))), CustomOpenGL.CustomEntity)
-            CType(Obj, Standard.EntityStandard).Selected = Not Unselect
+            Obj = CType(Form1.DrawControl1.OpenGLControlProfessional1.entities(CInt(Indexes(I))), CustomOpenGL.CustomEntity)
+            Obj.Selected = Not Unselect
 
-            Obj2 = CType(entities.Item(CInt(Indexes(I))), CustomOpenGL.CustomEntity)
-            CType(Obj2, Standard.EntityStandard).Selected = Not Unselect
+            SharedObj = CType(entities.Item(CInt(Indexes(I))), CustomOpenGL.CustomEntity)
+            SharedObj.Selected = Not Unselect
 
-            Obj = CType(CType(Form2.DrawControl1.OpenGLControlProfessional1, CustomOpenGL.OpenGLControl).entities(CInt(Indexes(I))), CustomOpenGL.CustomEntity)
-            CType(Obj, Standard.EntityStandard).Selected = Not Unselect
+            Obj = CType(Form2.DrawControl1.OpenGLControlProfessional1.entities(CInt(Indexes(I))), CustomOpenGL.CustomEntity)
+            Obj.Selected = Not Unselect
 
 
             ' This splits the index back into its range: below NodeCount is a node, below
@@ -399,7 +399,7 @@ Partial Public Class MainForm
                 ' Option Compare Text makes this match case-insensitive. The flag is set only by
                 ' beams in this call's Indexes, not by beams selected earlier.
                 If LinMem.Type = "Beam" Then
-                    LinMemCount2 = True
+                    beamInBatch = True
                 End If
                 LinMem.IsSelected = Not Unselect
 
@@ -459,8 +459,8 @@ Partial Public Class MainForm
                 mnuItemCompositeData.Enabled = True
                 ' The composite beam design and removal items are only enabled when this batch
                 ' holds a beam. They are not reset when no linear members are selected.
-                mnuItemDesignCompBeam.Enabled = LinMemCount2
-                mnuItemRemoveCompBeam.Enabled = LinMemCount2
+                mnuItemDesignCompBeam.Enabled = beamInBatch
+                mnuItemRemoveCompBeam.Enabled = beamInBatch
             Else
                 mnuItemDesignLocs1Member.Enabled = False
                 mnuItemLinearMember.Enabled = False
@@ -594,9 +594,9 @@ Partial Public Class MainForm
         Dim maxUp As Integer
         ' maxUp is only set for modes 1 and 2. In any other mode it stays 0.
         If ActiveForm = 1 Then
-            If Form1Mode = 1 Then
+            If Form1Mode = ViewMode.Story Then
                 maxUp = Model.Stories.Count - 1
-            ElseIf Form1Mode = 2 Then
+            ElseIf Form1Mode = ViewMode.Elevation Then
                 maxUp = Model.DevelopedElevations.Count - 1
             End If
 
@@ -613,27 +613,27 @@ Partial Public Class MainForm
                     story = maxUp
                 End If
             End If
-            If Form1Mode = 1 Then
+            If Form1Mode = ViewMode.Story Then
                 ' Story lists are walked in reverse, so story 0 names the last entry. With 4
                 ' stories, story 0 shows item 3. Elevations below use story directly.
                 Form1.Text = resMan.GetString("Stories", language) _
                   + " " + CType(Model.Stories.Item(Model.Stories.Count - story - 1), Story).Name
-            ElseIf Form1Mode = 2 Then
+            ElseIf Form1Mode = ViewMode.Elevation Then
                 Form1.Text = resMan.GetString("Elevations", language) _
                   + " " + CType(Model.DevelopedElevations.Item(story), DevelopedElevation).Name
             End If
 
             ' This redraws the active form for the newly chosen story or elevation.
             Select Case Form1Mode
-                Case 1
+                Case ViewMode.Story
                     StoryClick()
-                Case 2
+                Case ViewMode.Elevation
                     ElevClick()
             End Select
         ElseIf ActiveForm = 2 Then
-            If Form2Mode = 1 Then
+            If Form2Mode = ViewMode.Story Then
                 maxUp = Model.Stories.Count - 1
-            ElseIf Form2Mode = 2 Then
+            ElseIf Form2Mode = ViewMode.Elevation Then
                 maxUp = Model.DevelopedElevations.Count - 1
             End If
 
@@ -652,18 +652,18 @@ Partial Public Class MainForm
             End If
 
 
-            If Form2Mode = 1 Then
+            If Form2Mode = ViewMode.Story Then
                 Form2.Text = resMan.GetString("Stories", language) _
                 + " " + CType(Model.Stories.Item(Model.Stories.Count - story - 1), Story).Name
-            ElseIf Form2Mode = 2 Then
+            ElseIf Form2Mode = ViewMode.Elevation Then
                 Form2.Text = resMan.GetString("Elevations", language) _
                 + " " + CType(Model.DevelopedElevations.Item(story), DevelopedElevation).Name
             End If
 
             Select Case Form2Mode
-                Case 1
+                Case ViewMode.Story
                     StoryClick()
-                Case 2
+                Case ViewMode.Elevation
                     ElevClick()
             End Select
 
@@ -678,7 +678,7 @@ Partial Public Class MainForm
             ' A story left from another mode or model is clamped to the last valid one. With no
             ' stories, max and story become -1, and the title and Up/Down updates are skipped.
             If story > max Then story = max
-            Form1Mode = 1
+            Form1Mode = ViewMode.Story
             Form1.DrawControl1.TopView()
             If story <> -1 Then Form1.Text = resMan.GetString("Stories", language) + " " + CType(Model.Stories.Item(Model.Stories.Count - story - 1), Story).Name
             Form1.DrawControl1.Pan()
@@ -689,7 +689,7 @@ Partial Public Class MainForm
         ElseIf ActiveForm = 2 Then
             max = Model.Stories.Count - 1
             If story > max Then story = max
-            Form2Mode = 1
+            Form2Mode = ViewMode.Story
             Form2.DrawControl1.TopView()
             If story <> -1 Then Form2.Text = resMan.GetString("Stories", language) + " " + CType(Model.Stories.Item(Model.Stories.Count - story - 1), Story).Name
             Form2.DrawControl1.Pan()
@@ -724,7 +724,7 @@ Partial Public Class MainForm
         If ActiveForm = 1 Then
             max = Model.DevelopedElevations.Count - 1
             If story > max Then story = max
-            Form1Mode = 2
+            Form1Mode = ViewMode.Elevation
             Form1.DrawControl1.FrontView()
             If story <> -1 Then Form1.Text = resMan.GetString("Elevations", language) + " " + CType(Model.DevelopedElevations.Item(story), DevelopedElevation).Name
             Form1.DrawControl1.Pan()
@@ -734,7 +734,7 @@ Partial Public Class MainForm
         ElseIf ActiveForm = 2 Then
             max = Model.DevelopedElevations.Count - 1
             If story > max Then story = max
-            Form2Mode = 2
+            Form2Mode = ViewMode.Elevation
             Form2.DrawControl1.FrontView()
             If story <> -1 Then Form2.Text = resMan.GetString("Elevations", language) + " " + CType(Model.DevelopedElevations.Item(story), DevelopedElevation).Name
             Form2.DrawControl1.Pan()

@@ -9,7 +9,7 @@ Imports ZalneLix
 ''' </summary>
 Public Class frmAssignArea
     Public indexes As ArrayList
-    Private deck As New DeckSectionGeometry(11.6, 1.2, 13.8, 5, 10, CType(1, DeckType))
+    Private deck As New DeckSectionGeometry(11.6, 1.2, 13.8, 5, 10, DeckType.Floor)
     Private slab As New SlabSectionGeometry
 
     Private Sub frmAssignArea_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

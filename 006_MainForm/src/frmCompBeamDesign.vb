@@ -35,20 +35,20 @@ Public Class frmCompBeamDesign
 
     Private Sub RefreshSelection(ByVal add As Boolean)
         Dim counter As Integer = 0
-        Dim scounter As Integer = 0
-        ' This loop variable hides the field of the same name, so this method never changes the
-        ' member on display.
-        For Each lm As ModelDB.LinearMember In CompositeLinearMembers
-            If add Then ComboBox1.Items.Add(lm.CompositeBeam.Beam.ID)
+        Dim showIndex As Integer = 0
+        ' The loop variable is a local, not the lm field, so this method never changes the member
+        ' on display.
+        For Each member As ModelDB.LinearMember In CompositeLinearMembers
+            If add Then ComboBox1.Items.Add(member.CompositeBeam.Beam.ID)
             ' With duplicate IDs the last match sets the index, but the selection handler takes
             ' the first member with that text.
-            If lm.CompositeBeam.Beam.ID = ShowCompositeBeamID Then scounter = counter
+            If member.CompositeBeam.Beam.ID = ShowCompositeBeamID Then showIndex = counter
             counter += 1
         Next
         ' Setting SelectedIndex to its current value raises no event, so the form is redrawn only
         ' when the index actually changes. There must be at least one member, because index 0 does
         ' not exist in an empty list.
-        ComboBox1.SelectedIndex = scounter
+        ComboBox1.SelectedIndex = showIndex
     End Sub
 
     Private Sub ShowSelectedBeamResults()
@@ -480,10 +480,10 @@ Public Class frmCompBeamDesign
 
     Private Sub ComboBox1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBox1.SelectedIndexChanged
         Dim comboSelection As String = ComboBox1.Text
-        For Each l As ModelDB.LinearMember In CompositeLinearMembers
+        For Each member As ModelDB.LinearMember In CompositeLinearMembers
             ' The first member whose ID matches the combo text is used.
-            If l.CompositeBeam.Beam.ID = comboSelection Then
-                lm = l
+            If member.CompositeBeam.Beam.ID = comboSelection Then
+                lm = member
                 Exit For
             End If
         Next

@@ -132,7 +132,6 @@ Public Class frmCompositeReport
 
         Dim _connection As OleDbConnection
         Dim _stringTemplatePath As String
-        Dim _stringWorkingPath As String
         Dim _stringTemplateMDBFileName As String
         Dim _templateMDBFullName As String
         Dim _workingMDBFullName As String
@@ -155,30 +154,28 @@ Public Class frmCompositeReport
 
         ' The connection opens the underscore-prefixed working file beside the template. The
         ' existence check above covers only the template, not this file.
-        _stringWorkingPath = _workingMDBFullName
-
         Try
             'Connection to MDB
             _connection = New OleDbConnection( _
             "Provider=Microsoft.Jet.OLEDB.4.0;" & _
-            "Data Source=" & _stringWorkingPath)
+            "Data Source=" & _workingMDBFullName)
             _connection.Open()
-            Dim _String As String
+            Dim _countQuery As String
             Dim _Dataset As DataSet
             Dim _DataAdapter As OleDbDataAdapter
             Dim _Command As OleDbCommand
-            Dim _SString As String
-            _String = "SELECT COUNT(*) FROM [PrintData]"
+            Dim _insertQuery As String
+            _countQuery = "SELECT COUNT(*) FROM [PrintData]"
             _Dataset = New DataSet
-            _DataAdapter = New OleDbDataAdapter(_String, _connection)
+            _DataAdapter = New OleDbDataAdapter(_countQuery, _connection)
             _DataAdapter.Fill(_Dataset, "PrintData")
             ' Only a count of exactly one ends the write here, so an existing row keeps its stored
             ' values. Zero rows, or more than one, go on to the insert. Exit Sub still runs the
             ' Finally block, so the connection is closed.
             If _Dataset.Tables(0).Rows(0)(0).ToString = "1" Then Exit Sub
-            _SString = _
+            _insertQuery = _
                    "INSERT INTO [PrintData] ([ID],[ProjectName],[EmployerName],[EngineerName],[Location],[Date],[PrintGeneralData],[PrintProjectElements],[PrintAnalysisDescription],[PrintAnalysisResults]) VALUES (?,?,?,?,?,?,?,?,?,?)"
-            _Command = New OleDbCommand(_SString, _connection)
+            _Command = New OleDbCommand(_insertQuery, _connection)
             _Command.CommandType = CommandType.Text
             With _Command.Parameters
                 ' OLE DB binds each ? by position and ignores the empty names, so the order of

@@ -134,7 +134,7 @@ Public Class frmProperties
         Dim ForceText As String
         ' Items are added in Forces order, so a list index equals the matching Forces index.
         For I = 0 To lm.Forces.Count - 1
-            ForceText = "Load: " & CType(CType(lm.Forces(I), Force).Load, String) & ", Loc: " & Math.Round(CType(lm.Forces(I), Force).Loc, 3)
+            ForceText = "Load: " & CType(lm.Forces(I), Force).Load & ", Loc: " & Math.Round(CType(lm.Forces(I), Force).Loc, 3)
             lstForces.Items.Add(ForceText)
         Next
 

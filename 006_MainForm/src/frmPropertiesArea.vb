@@ -114,10 +114,10 @@ Public Class frmPropertiesArea
     Public Sub GetLocale()
         Me.Text = MainForm.resMan.GetString("ObjectProperties", MainForm.language)
         Dim ctrl As Control
-        Dim tpnages As TabPage
-        For Each tpnages In Tabs.TabPages
-            tpnages.Text = MainForm.resMan.GetString(tpnages.Name, MainForm.language)
-            For Each ctrl In tpnages.Controls
+        Dim tempTabPage As TabPage
+        For Each tempTabPage In Tabs.TabPages
+            tempTabPage.Text = MainForm.resMan.GetString(tempTabPage.Name, MainForm.language)
+            For Each ctrl In tempTabPage.Controls
                 ' Labels tagged "No" keep their designer text, such as the axis and As/Zs names.
                 ' Every other label on a tab gets its text from resources, looked up by control
                 ' name.

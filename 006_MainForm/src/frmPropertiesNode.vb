@@ -7,11 +7,11 @@ Public Class frmPropertiesNode
     End Sub
     Private Sub GetLocale()
         Me.Text = MainForm.resMan.GetString("ObjectProperties", MainForm.language)
-        For Each reacall As Control In Me.Controls
+        For Each ctrl As Control In Me.Controls
             ' Labels tagged "No" keep their designer text; other labels are translated using their
             ' control name as the key. Only controls of exact type Label are included.
-            If reacall.GetType().Name = "Label" And Not (reacall.Tag = "No") Then
-                reacall.Text = MainForm.resMan.GetString(reacall.Name, MainForm.language)
+            If ctrl.GetType().Name = "Label" And Not (ctrl.Tag = "No") Then
+                ctrl.Text = MainForm.resMan.GetString(ctrl.Name, MainForm.language)
             End If
         Next
     End Sub

@@ -1,27 +1,27 @@
 Public Class frmStressDist
-    Dim b As ZalneLix.BeamSectionResults
+    Dim sectionResults As ZalneLix.BeamSectionResults
     Public beam As ModelDB.LinearMember
 
     ''' <summary>
-    ''' Nothing is drawn until Draw or closing the station list has set b. Any paint before that
-    ''' does nothing.
+    ''' Nothing is drawn until Draw or closing the station list has set sectionResults. Any paint
+    ''' before that does nothing.
     ''' </summary>
     Private Sub Form1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
-        If Not b Is Nothing Then
+        If Not sectionResults Is Nothing Then
             ' Selecting station 0 here raises SelectedIndexChanged, which runs Draw again.
             If cmbStation.SelectedIndex = -1 Then cmbStation.SelectedIndex = 0
             ' CurrentBeff holds the selected station only while this paint runs. It goes back to 0
             ' afterwards.
-            b.CurrentBeff = cmbStation.SelectedIndex
-            b.Draw("Holorib")
+            sectionResults.CurrentBeff = cmbStation.SelectedIndex
+            sectionResults.Draw("Holorib")
             If cmbLoad.SelectedIndex >= 0 And cmbStation.SelectedIndex >= 0 Then
                 Dim pd As ZalneLix.PlotData
                 ' PlotDataList is flat and load-major, with Stations entries per load. For
                 ' example, 5 stations, load 2 and station 3 give index 2*5+3 = 13.
                 pd = beam.CompositeBeam.Beam.PlotDataList(cmbLoad.SelectedIndex * beam.CompositeBeam.Beam.Stations + cmbStation.SelectedIndex)
-                b.CreateGraph(pd.Points)
+                sectionResults.CreateGraph(pd.Points)
             End If
-            b.CurrentBeff = 0
+            sectionResults.CurrentBeff = 0
         End If
     End Sub
 
@@ -58,11 +58,11 @@ Public Class frmStressDist
     End Sub
 
     Private Sub cmbLoad_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbLoad.DropDownClosed
-        Dim temp As Integer
-        temp = cmbStation.SelectedIndex
+        Dim stationIndex As Integer
+        stationIndex = cmbStation.SelectedIndex
         ' Assigning the same index raises no event, so passing through -1 forces a redraw.
         cmbStation.SelectedIndex = -1
-        cmbStation.SelectedIndex = temp
+        cmbStation.SelectedIndex = stationIndex
         BeamSectionResults1.Focus()
     End Sub
 
@@ -73,9 +73,9 @@ Public Class frmStressDist
     End Sub
 
     Private Sub cmbStation_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmbStation.DropDownClosed
-        b = BeamSectionResults1
-        b.beam = beam.CompositeBeam
-        b.Draw("Holorib")
+        sectionResults = BeamSectionResults1
+        sectionResults.beam = beam.CompositeBeam
+        sectionResults.Draw("Holorib")
         BeamSectionResults1.Focus()
     End Sub
 
@@ -84,15 +84,15 @@ Public Class frmStressDist
     End Sub
 
     Private Sub Draw()
-        b = BeamSectionResults1
-        b.beam = beam.CompositeBeam
+        sectionResults = BeamSectionResults1
+        sectionResults.beam = beam.CompositeBeam
         If cmbLoad.SelectedIndex >= 0 And cmbStation.SelectedIndex >= 0 Then
             Dim pd As ZalneLix.PlotData
             pd = beam.CompositeBeam.Beam.PlotDataList(cmbLoad.SelectedIndex * beam.CompositeBeam.Beam.Stations + cmbStation.SelectedIndex)
-            b.CreateGraph(pd.Points)
+            sectionResults.CreateGraph(pd.Points)
         End If
-        b.Draw("Holorib")
-        b.Refresh()
+        sectionResults.Draw("Holorib")
+        sectionResults.Refresh()
     End Sub
 
     Private Sub GetLocale()
