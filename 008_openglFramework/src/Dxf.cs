@@ -407,12 +407,12 @@ namespace openglFramework
 		}
 
 		/// <summary>
-		/// The variable named layer holds the code 62 colour number.
+		/// colorCode holds the code 62 colour number, as in the other readers.
 		/// </summary>
 		public string ReadARC (TextReader tr, System.Collections.ArrayList entityArray)
 		{
 			string line;
-			int layer = 7;
+			int colorCode = 7;
 			float[] center = new float[3];
 			float r = 0;
 			float sAngle = 0;
@@ -425,14 +425,14 @@ namespace openglFramework
 				line = tr.ReadLine();
 				if (line.Trim() == "0")  //End of this entity.
 				{
-					entityArray.Add(new Arc(center[0], center[1], center[2], r, sAngle, eAngle, extrusion, GetStandardColor(layer)));
+					entityArray.Add(new Arc(center[0], center[1], center[2], r, sAngle, eAngle, extrusion, GetStandardColor(colorCode)));
 					return line;
 				}
 
 				switch (line.Trim())
 				{
 					case "62":
-						layer = Convert.ToInt32(tr.ReadLine());
+						colorCode = Convert.ToInt32(tr.ReadLine());
 						break;
 					case "10":
 						center[0] = Convert.ToSingle(tr.ReadLine());
@@ -708,9 +708,9 @@ namespace openglFramework
 				int greenDifference;
 				int blueDifference;
 
-				redDifference = (int)originalColor.R - indexColor.R;
-				greenDifference = (int)originalColor.G - indexColor.G;
-				blueDifference = (int)originalColor.B - indexColor.B;
+				redDifference = originalColor.R - indexColor.R;
+				greenDifference = originalColor.G - indexColor.G;
+				blueDifference = originalColor.B - indexColor.B;
 
 				//Use Pythagoras to see how far *away* from the requested colour it is.
 				double distance = System.Math.Sqrt(redDifference * redDifference + greenDifference * greenDifference + blueDifference * blueDifference);

@@ -272,7 +272,7 @@ namespace openglFramework
 			rotAxis.y = (float)-0.7;
 			rotAxis.z = (float)-0.2;
 			rotAxis.Normalize();
-			rotAngle = (float)MU.degToRad(45);
+			rotAngle = MU.degToRad(45);
 
 			UpdateCameraQuat(false);
 			ZoomFit();
@@ -283,7 +283,7 @@ namespace openglFramework
 			rotAxis.x = 1;
 			rotAxis.y = 0;
 			rotAxis.z = 0;
-			rotAngle = (float)MU.degToRad(90);
+			rotAngle = MU.degToRad(90);
 
 			UpdateCameraQuat(false);
 			ZoomFit();
@@ -305,7 +305,7 @@ namespace openglFramework
 			rotAxis.x = 0;
 			rotAxis.y = 1;
 			rotAxis.z = 0;
-			rotAngle = (float)MU.degToRad(-90);
+			rotAngle = MU.degToRad(-90);
 
 			UpdateCameraQuat(false);
 			ZoomFit();
@@ -376,11 +376,11 @@ namespace openglFramework
 			
 			if(e.Button == MouseButtons.Left)
 			{
-				float left= (float)lastPoint.x;
+				float left= lastPoint.x;
 				// Mouse Y runs down from the top, while OpenGL window Y runs up from the bottom.
-				float bottom = (float)this.Height - (float)lastPoint.y;
-				float right = (float)curPoint.x;
-				float top = (float)this.Height - (float)curPoint.y;
+				float bottom = this.Height - lastPoint.y;
+				float right = curPoint.x;
+				float top = this.Height - curPoint.y;
 
 				NormalizeBox(ref left,ref bottom,ref right,ref top);
 
@@ -457,7 +457,7 @@ namespace openglFramework
 						for (int i = 0; i < totalLoopCounts; i++)
 						{
 							int dataIndex = i * 3;
-							int currentFace = (int)pixelData[dataIndex] + (int)(pixelData[dataIndex + 1] << 8) + (int)(pixelData[dataIndex + 2] << 16);
+							int currentFace = pixelData[dataIndex] + (pixelData[dataIndex + 1] << 8) + (pixelData[dataIndex + 2] << 16);
 
 							// Decoded values at or above entities.Count do not name an entity and
 							// are skipped. lastFace skips runs of the same colour before the
@@ -738,10 +738,10 @@ namespace openglFramework
 
 		protected override void  DrawSelectionBox(byte r, byte g, byte b)
 		{
-			float left= (float)curPoint.x;
-			float bottom = (float)this.Height - (float)curPoint.y;
-			float right = (float)lastPoint.x;
-			float top = (float)this.Height - (float)lastPoint.y;
+			float left= curPoint.x;
+			float bottom = this.Height - curPoint.y;
+			float right = lastPoint.x;
+			float top = this.Height - lastPoint.y;
 
 			NormalizeBox(ref left,ref bottom,ref right,ref top);
 

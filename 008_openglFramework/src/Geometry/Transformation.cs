@@ -87,16 +87,14 @@ namespace openglFramework.Geometry {
 		/// </summary>
 		public void ApplyRot(ref float x,ref float y,ref float z) {
 
-			float[] _array,_array2;
-			float[] _array1 = new float[]{x,y,z};
-			_array = _array1;
-			_array2 = new float[3];
+			float[] p = new float[]{x,y,z};
+			float[] result = new float[3];
 			for (byte i=0;i<3;i++) {
-				for (byte j=0;j<3;j++) { _array2[i] += (float)(_array[j]*R[j,i]); }
+				for (byte j=0;j<3;j++) { result[i] += (float)(p[j]*R[j,i]); }
 			}
-			x = _array2[0];
-			y = _array2[1];
-			z = _array2[2];
+			x = result[0];
+			y = result[1];
+			z = result[2];
 		}
 
 		/// <summary>
@@ -105,18 +103,16 @@ namespace openglFramework.Geometry {
 		/// </summary>
 		public void ApplyRotInv(ref float x,ref float y,ref float z) {
 
-			float[] _array,_array2;
-			float[] _array1 = new float[]{x,y,z};
-			_array = _array1;
-			_array2 = new float[3];
+			float[] p = new float[]{x,y,z};
+			float[] result = new float[3];
 			for (byte i=0;i<3;i++) {
 				for (byte j=0;j<3;j++) {
-					_array2[i] += (float)(_array[j]*R[i,j]);
+					result[i] += (float)(p[j]*R[i,j]);
 				}
 			}
-			x = _array2[0];
-			y = _array2[1];
-			z = _array2[2];
+			x = result[0];
+			y = result[1];
+			z = result[2];
 		}
 
 		public void ApplyTrasl(ref float x,ref float y,ref float z) {
@@ -131,40 +127,36 @@ namespace openglFramework.Geometry {
 		/// </summary>
 		public void Apply(ref float x,ref float y,ref float z) {
 
-			float[] _array,_array2;
-			float[] _array1 = new float[]{x,y,z};
-			_array = _array1;
-			_array2 = new float[3];
+			float[] p = new float[]{x,y,z};
+			float[] result = new float[3];
 			for (byte i=0;i<3;i++) {
-				for (byte j=0;j<3;j++) { _array2[i] += (float)(_array[j]*R[i,j]); }
+				for (byte j=0;j<3;j++) { result[i] += (float)(p[j]*R[i,j]); }
 			}
-			x = _array2[0]+(float)T[0];
-			y = _array2[1]+(float)T[1];
-			z = _array2[2]+(float)T[2];
+			x = result[0]+(float)T[0];
+			y = result[1]+(float)T[1];
+			z = result[2]+(float)T[2];
 		}
 
 		public void ApplyInv(ref float x,ref float y,ref float z) {
-			float[] _array,_array2;
-			float[] _array1 = new float[]{x-(float)T[0],y-(float)T[1],z-(float)T[2]};
-			_array = _array1;
-			_array2 = new float[3];
+			float[] p = new float[]{x-(float)T[0],y-(float)T[1],z-(float)T[2]};
+			float[] result = new float[3];
 			for (byte i=0;i<3;i++) {
 				for (byte j=0;j<3;j++) {
-					_array2[i] += (float)(_array[j]*R[j,i]);
+					result[i] += (float)(p[j]*R[j,i]);
 				}
 			}
-			x = _array2[0];
-			y = _array2[1];
-			z = _array2[2];
+			x = result[0];
+			y = result[1];
+			z = result[2];
 		}
 
 		public Transformation Duplicate() {
-			Transformation _transformation = new Transformation();
+			Transformation copy = new Transformation();
 
-			_transformation.R = (double[,])this.R.Clone();
-			_transformation.T = (double[])this.T.Clone();
+			copy.R = (double[,])this.R.Clone();
+			copy.T = (double[])this.T.Clone();
 
-			return _transformation;
+			return copy;
 		}
 
 		/// <summary>
@@ -173,12 +165,12 @@ namespace openglFramework.Geometry {
 		/// rotating t.T.
 		/// </summary>
 		public void Add(Transformation t) {
-			double[,] _array = (double[,])R.Clone();
+			double[,] oldR = (double[,])R.Clone();
 			Array.Clear(R,0,9);
 			for (byte i=0;i<3;i++) {
 				for (byte j=0;j<3;j++) {
 					for (byte k=0;k<3;k++) {
-						R[i,j] += _array[i,k]*t.R[k,j];
+						R[i,j] += oldR[i,k]*t.R[k,j];
 					}
 				}
 			}

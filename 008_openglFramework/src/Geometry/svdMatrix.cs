@@ -194,11 +194,9 @@ namespace openglFramework.Geometry {
                         double y = s_j_minus_1*sin_ph;
                         s_j_minus_1 *= cos_ph;
                         rotate(V,j,j-1,cos_ph,sin_ph);
-                        double temp = x;
-                        double temp2 = y;
 
                         // set sig[j-1] to the 2-D norm of (x,y)
-                        sig[j-1] = hypot(temp,temp2);
+                        sig[j-1] = hypot(x,y);
                         double stpinv,stp;
                         // If x and y are both zero, the previous rotation is reused to avoid 0/0.
                         if (sig[j-1] == 0.0) {
@@ -206,8 +204,8 @@ namespace openglFramework.Geometry {
                             stp = sin_ph;
                         }
                         else {
-                            stpinv = temp/sig[j-1];
-                            stp = temp2/sig[j-1];
+                            stpinv = x/sig[j-1];
+                            stp = y/sig[j-1];
                         }
                         x = stpinv*s_j+stp*s_j_minus_1;
                         c_j_minus_1 = -stp*s_j+stpinv*s_j_minus_1;
@@ -282,7 +280,7 @@ namespace openglFramework.Geometry {
             if (tau == 0.0) {			// Use this estimate of the machine precision if nothing has been passed in.
                 // Example: N = 3 and max_sig = 10 give tau ≈ 4.2e-44, so only zero or subnormal
                 // singular values are dropped.
-                tau = V.GetLength(0)*max_sig*1.401298464324817e-45;
+                tau = V.GetLength(0)*max_sig*float.Epsilon;
             }
             int r = 1;
             double[] y = new double[sig.Length];
@@ -316,7 +314,7 @@ namespace openglFramework.Geometry {
         }
 
         private double sqr(double a) {return a*a;}
-        private double hypot(double cos_ph, double sin_ph) {return Math.Sqrt(cos_ph*cos_ph+sin_ph*sin_ph);}
+        private double hypot(double a, double b) {return Math.Sqrt(a*a+b*b);}
 
     }
 }

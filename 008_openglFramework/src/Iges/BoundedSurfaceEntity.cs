@@ -57,8 +57,8 @@ namespace openglFramework.Iges
 		{
 			// Child 0 is the color added in CreateChildren, so that method must run first. The ID
 			// is negated as a color pointer.
-			int pd = -((Entity) (this.GetChildren(0))).EntityID;
-			this.WriteFormattedDataEntry(tw,this.parameterLineIndex,0,0,0,0,0,0,lineCount,0,pd,0);
+			int colorPointer = -this.GetChildren(0).EntityID;
+			this.WriteFormattedDataEntry(tw,this.parameterLineIndex,0,0,0,0,0,0,lineCount,0,colorPointer,0);
 			lineCount = lineCount+2;
 		}
 	}

@@ -23,9 +23,9 @@ namespace openglFramework.Iges
 			base.BuildParameterString();
 
 			// Scales each channel to 0..100. For example, R = 128 gives 50.196.
-			float r = 100.0f * (float)color.R / 255.0f;
-			float g = 100.0f * (float)color.G / 255.0f;
-			float b = 100.0f * (float)color.B / 255.0f;
+			float r = 100.0f * color.R / 255.0f;
+			float g = 100.0f * color.G / 255.0f;
+			float b = 100.0f * color.B / 255.0f;
 
 			AddFloatingPointParameter(r, ',');
 			AddFloatingPointParameter(g, ',');

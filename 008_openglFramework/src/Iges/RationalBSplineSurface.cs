@@ -39,13 +39,13 @@ namespace openglFramework.Iges
 			this.entityLabel = "NurbsSur";
 		}
 
-		public RationalBSplineSurface(float[] uKnots,float[] vKnots,int uOrder,int vOrder,float[,,] ctrlPoints,int form,
+		public RationalBSplineSurface(float[] uKnots,float[] vKnots,int uDegree,int vDegree,float[,,] ctrlPoints,int form,
 									  bool closedInU,bool closedInV,int prop3,bool periodicInU,bool periodicInV,string statusNumber) : base(statusNumber)
 		{
 			this.uKnots = uKnots;
 			this.vKnots = vKnots;
-			this.uDegree = uOrder;
-			this.vDegree = vOrder;
+			this.uDegree = uDegree;
+			this.vDegree = vDegree;
 			this.ctrlPoints = ctrlPoints;
 			this.form = form;
 			this.closedInU = closedInU;
@@ -113,10 +113,10 @@ namespace openglFramework.Iges
 					// Cartesian points, so each coordinate is divided by w. With w = 2 and a
 					// stored x of 6, this writes 3. A zero weight gives an infinite or NaN float,
 					// not an exception.
-					float iOverW = this.ctrlPoints[k,j,3];
-					this.AddFloatingPointParameter(this.ctrlPoints[k,j,0]/iOverW,','); // x
-					this.AddFloatingPointParameter(this.ctrlPoints[k,j,1]/iOverW,','); // y
-					this.AddFloatingPointParameter(this.ctrlPoints[k,j,2]/iOverW,','); // z
+					float w = this.ctrlPoints[k,j,3];
+					this.AddFloatingPointParameter(this.ctrlPoints[k,j,0]/w,','); // x
+					this.AddFloatingPointParameter(this.ctrlPoints[k,j,1]/w,','); // y
+					this.AddFloatingPointParameter(this.ctrlPoints[k,j,2]/w,','); // z
 				}
 			}
 
@@ -130,12 +130,12 @@ namespace openglFramework.Iges
 
 		public override void WriteDataEntry(TextWriter tw, ref int lineCount)
 		{
-			int pd = 0;
+			int colorPointer = 0;
 			// A negative color number in the directory entry points to a color definition entity,
 			// so the color child's ID is negated.
 			if(children != null)
-				pd = -((Entity) (this.GetChildren(0))).EntityID;
-			this.WriteFormattedDataEntry(tw,this.parameterLineIndex,0,0,0,0,0,0,lineCount,0,pd,0);
+				colorPointer = -this.GetChildren(0).EntityID;
+			this.WriteFormattedDataEntry(tw,this.parameterLineIndex,0,0,0,0,0,0,lineCount,0,colorPointer,0);
 			// Each directory entry takes two lines.
 			lineCount = lineCount+2;
 		}

@@ -142,19 +142,17 @@ namespace openglFramework.Nurbs
 			// control points including the first and the last.
 			// The knots won't change.
 
-			int degree = nm1;
-
-			// The local degree is the last data index, n - 1, so A is n by n. The field receives
-			// the real degree p only at the end.
-			float[,] A = new float[degree + 1, degree + 1];
+			// nm1 is the last data index, n - 1, so A is n by n. The degree field receives the
+			// real degree p only at the end.
+			float[,] A = new float[nm1 + 1, nm1 + 1];
 			float[] N = new float[order];
 			int p = order - 1;
 
 			// Rows 1 to n - 2 hold the basis values at each inner parameter. Rows 0 and n - 1 are
 			// pinned below so the curve passes exactly through the end points.
-			for (k = 1; k < degree; k++)
+			for (k = 1; k < nm1; k++)
 			{
-				int s = FindSpan(degree, p, U[k], knots);
+				int s = FindSpan(nm1, p, U[k], knots);
 				this.BasisFuns(s, U[k], p, knots, ref N);
 				for (i = 0; i <= p; i++)
 				{
@@ -163,23 +161,23 @@ namespace openglFramework.Nurbs
 			}
 
 			A[0, 0] = 1;                  // Constraint first point
-			A[degree, degree] = 1;        // Constraint last point
+			A[nm1, nm1] = 1;              // Constraint last point
 
 			//Solve the equations
 
-			int[] pivot = new int[degree + 1];
+			int[] pivot = new int[nm1 + 1];
 
 			// A is replaced in place by its inverse. The control points are then A⁻¹·Q per
 			// coordinate, all with weight 1.
-			LUDecompose(degree + 1, A, pivot);
-			LUInvert(degree + 1, A, pivot);
+			LUDecompose(nm1 + 1, A, pivot);
+			LUInvert(nm1 + 1, A, pivot);
 
-			for (int r = 0; r < degree + 1; r++)
+			for (int r = 0; r < nm1 + 1; r++)
 			{
 				for (int j = 0; j < 3; j++)
 				{
 					float temp = 0;
-					for (int c = 0; c < degree + 1; c++)
+					for (int c = 0; c < nm1 + 1; c++)
 					{
 						temp = temp + A[r, c] * Q[c, j]; // mult A with data points in each component
 					}
@@ -933,26 +931,26 @@ namespace openglFramework.Nurbs
 		/// </summary>
 		public void Revert()
 		{
-			float[,] newCtrlPoints = (float[,])ctrlPoints.Clone();
+			float[,] oldCtrlPoints = (float[,])ctrlPoints.Clone();
 			int s = ctrlPoints.GetLength(0) - 1;
 			int nCtrl;
 
 			for (nCtrl = 0; nCtrl < ctrlPoints.GetLength(0); nCtrl++)
 			{
-				ctrlPoints[s, 0] = newCtrlPoints[nCtrl, 0];
-				ctrlPoints[s, 1] = newCtrlPoints[nCtrl, 1];
-				ctrlPoints[s, 2] = newCtrlPoints[nCtrl, 2];
-				ctrlPoints[s, 3] = newCtrlPoints[nCtrl, 3];
+				ctrlPoints[s, 0] = oldCtrlPoints[nCtrl, 0];
+				ctrlPoints[s, 1] = oldCtrlPoints[nCtrl, 1];
+				ctrlPoints[s, 2] = oldCtrlPoints[nCtrl, 2];
+				ctrlPoints[s, 3] = oldCtrlPoints[nCtrl, 3];
 				s--;
 			}
 
-			float[] newKnots = (float[])knots.Clone();
+			float[] oldKnots = (float[])knots.Clone();
 			s = knots.Length - 2;
 			for (nCtrl = 1; nCtrl < knots.Length - 1; nCtrl++)
 			{
 				// Reflects the knots as new[i] = first + last - old[len-1-i], keeping the end
 				// knots. Example: 0,0,0,0.3,1,1,1 becomes 0,0,0,0.7,1,1,1.
-				knots[nCtrl] = knots[0] + (knots[knots.Length - 1] - newKnots[s]);
+				knots[nCtrl] = knots[0] + (knots[knots.Length - 1] - oldKnots[s]);
 				s--;
 			}
 		}//revert

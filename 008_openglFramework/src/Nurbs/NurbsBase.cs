@@ -177,15 +177,15 @@ namespace openglFramework.Nurbs
             }
 
             /* Multiply through by the correct factors */
-            int ppp = p;
+            int factor = p;
             // Row k is scaled by p!/(p-k)!. For example, with p=3 the factors are 3, 6 and 6.
             for (k = 1; k <= n; ++k)
             {
                 for (j = 0; j <= p; j++)
                 {
-                    ders[(k) * (p + 1) + (j)] *= ppp;
+                    ders[(k) * (p + 1) + (j)] *= factor;
                 }
-                ppp *= (p - k);
+                factor *= (p - k);
             }
         }
 

@@ -482,8 +482,8 @@ namespace openglFramework.Nurbs
 			{
 				for (i = 0; i < this.uSubdivisions + 1; i++)
 				{
-					u = ((float)i) / ((float)this.uSubdivisions);
-					v = ((float)j) / ((float)this.vSubdivisions);
+					u = ((float)i) / this.uSubdivisions;
+					v = ((float)j) / this.vSubdivisions;
 					AddVertex(u , v);
 				}
 			}
@@ -533,10 +533,10 @@ namespace openglFramework.Nurbs
 			float XC, YC;
 			bool[] evaluated;
 			float[,] der;
-			float[] tmp1, tmp2, tmp3;
+			float[] origin, derV, derU;
 			int[,] tempIV;
 			float[,] txCoord = null;
-			float servSpan = 1.0f;
+			float maxSpan = 1.0f;
 			object []trimmingLoops = null;
 			int numberOfLoops;
 
@@ -577,7 +577,7 @@ namespace openglFramework.Nurbs
 			{
 				txCoord = new float[dvIndex, 2];
 				// max span size
-				servSpan = Math.Max(this.uSpan, this.vSpan);
+				maxSpan = Math.Max(this.uSpan, this.vSpan);
 			}
 
 			// mark all triangles as outside
@@ -629,10 +629,10 @@ namespace openglFramework.Nurbs
 								delaunayVertices[index , 1], 
 								ref der);
 							// Do cross product on tangent vectors
-							tmp1 = new float[3]{0,0,0};
-							tmp2 = new float[3]{der[1,0],der[1,1],der[1,2]};
-							tmp3 = new float[3]{der[2,0],der[2,1],der[2,2]};
-							normal = Vector.Normal(tmp1, tmp2, tmp3);
+							origin = new float[3]{0,0,0};
+							derV = new float[3]{der[1,0],der[1,1],der[1,2]};
+							derU = new float[3]{der[2,0],der[2,1],der[2,2]};
+							normal = Vector.Normal(origin, derV, derU);
 							Vector.Normalize(ref normal);
 							// assign vertices and normals
 							vert[index , 0] = der[0,0];
@@ -647,8 +647,8 @@ namespace openglFramework.Nurbs
 								// Both directions are scaled by the longer span so the texture
 								// keeps its aspect ratio. With uSpan 200 and vSpan 100, the corner
 								// (1, 1) maps to (1, 0.5).
-								txCoord[index , 0] = delaunayVertices[index , 0] * this.uSpan / servSpan;
-								txCoord[index , 1] = delaunayVertices[index , 1] * this.vSpan / servSpan;
+								txCoord[index , 0] = delaunayVertices[index , 0] * this.uSpan / maxSpan;
+								txCoord[index , 1] = delaunayVertices[index , 1] * this.vSpan / maxSpan;
 							}
 							evaluated[index] = true;
 							nvert++;
@@ -786,25 +786,25 @@ namespace openglFramework.Nurbs
 				// draw U+ edge
 				for(int i = 0; i < uSubdivisions; i++)
 				{
-					float[] temp = SurfacePoint((float)i / (float)uSubdivisions, 0.0f);
+					float[] temp = SurfacePoint((float)i / uSubdivisions, 0.0f);
 					OpenGL.gl.Vertex3fv(temp);
 				}
 				// draw V+ edge
 				for(int i = 0; i < vSubdivisions; i++)
 				{
-					float[] temp = SurfacePoint(1.0f, (float)i / (float)vSubdivisions);
+					float[] temp = SurfacePoint(1.0f, (float)i / vSubdivisions);
 					OpenGL.gl.Vertex3fv(temp);
 				}
 				// draw U- edge
 				for(int i = uSubdivisions; i > 0; i--)
 				{
-					float[] temp = SurfacePoint((float)i / (float)uSubdivisions, 1.0f);
+					float[] temp = SurfacePoint((float)i / uSubdivisions, 1.0f);
 					OpenGL.gl.Vertex3fv(temp);
 				}
 				// draw V- edge
 				for(int i = vSubdivisions; i > -1; i--)
 				{
-					float[] temp = SurfacePoint(0.0f, (float)i / (float)vSubdivisions);
+					float[] temp = SurfacePoint(0.0f, (float)i / vSubdivisions);
 					OpenGL.gl.Vertex3fv(temp);
 				}
 				OpenGL.gl.End();
@@ -1487,8 +1487,8 @@ namespace openglFramework.Nurbs
 		{
 			bool isClosedU = false;
 			bool isClosedV = false;
-			bool isRationnal = true;
-			// isRationnal stays true only when every weight equals the first one, and it is
+			bool isPolynomial = true;
+			// isPolynomial stays true only when every weight equals the first one, and it is
 			// written as 1. IGES entity 128 uses 1 to mean polynomial.
 			float W = ctrlPoints[0,0,3];
 			for (int q = 0; q < this.ctrlPoints.GetLength(1); q++)
@@ -1497,7 +1497,7 @@ namespace openglFramework.Nurbs
 				{
 					if (this.ctrlPoints[p, q, 3] != W)
 					{
-						isRationnal = false;
+						isPolynomial = false;
 					}
 				}
 			}
@@ -1514,7 +1514,7 @@ namespace openglFramework.Nurbs
 					0,
 					isClosedU,
 					isClosedV,
-					System.Convert.ToInt32(isRationnal),
+					System.Convert.ToInt32(isPolynomial),
 					false,
 					false,
 					"01010000");
@@ -1530,7 +1530,7 @@ namespace openglFramework.Nurbs
 					0,
 					isClosedU,
 					isClosedV,
-					System.Convert.ToInt32(isRationnal),
+					System.Convert.ToInt32(isPolynomial),
 					false,
 					false,
 					this.color);

@@ -58,11 +58,11 @@ namespace openglFramework.Nurbs
 			{
 				// i/segments runs from 0 to 1 inclusive, so both endpoints are included, giving
 				// segments+1 nodes.
-				float[] p = na.CurvePoint((float)i/(float)segments);
-				float[] x = s.SurfacePoint(p[0]/uSpan, p[1]/vSpan);
-				nodes[i,0] = x[0];
-				nodes[i,1] = x[1];
-				nodes[i,2] = x[2];
+				float[] p = na.CurvePoint((float)i/segments);
+				float[] sp = s.SurfacePoint(p[0]/uSpan, p[1]/vSpan);
+				nodes[i,0] = sp[0];
+				nodes[i,1] = sp[1];
+				nodes[i,2] = sp[2];
 			}
 
 			return new CopiousDataEntity3D(nodes);
@@ -75,7 +75,7 @@ namespace openglFramework.Nurbs
 			float[,] nodes = new float[segments+1,2];
 			for (int i=0;i<=segments;i++)
 			{
-				float[] p = na.CurvePoint((float)i/(float)segments);
+				float[] p = na.CurvePoint((float)i/segments);
 				nodes[i,0] = p[0]/uSpan;
 				nodes[i,1] = p[1]/vSpan;
 			}

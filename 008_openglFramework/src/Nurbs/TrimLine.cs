@@ -62,7 +62,7 @@ namespace openglFramework.Nurbs
 			// ends are included.
 			for(int i=0;i<=st;i++)
 			{
-				float[] r = this.nl.CurvePoint(((float) i)/((float) st));
+				float[] r = this.nl.CurvePoint(((float) i)/st);
 				// Each parametric sample is evaluated on the surface to give a model-space curve
 				// point.
 				float[] sp = s.SurfacePoint(r[0]/uSpan,r[1]/vSpan);
@@ -79,7 +79,7 @@ namespace openglFramework.Nurbs
 			float[,] pnts = new float[st+1,2];
 			for(int i=0;i<=st;i++)
 			{
-				float[] tmp = this.nl.CurvePoint(((float) i)/((float) st));
+				float[] tmp = this.nl.CurvePoint(((float) i)/st);
 				pnts[i,0] = tmp[0]/uSpan;
 				pnts[i,1] = tmp[1]/vSpan;
 			}

@@ -99,11 +99,11 @@ namespace openglFramework.Standard {
 		/// the parent.
 		/// </summary>
 		public override void AddIgesEntities(ArrayList igesEntities,ref int index) {
-			Iges.Line _line = new Iges.Line(vertices[0,0],vertices[0,1],vertices[0,2],
+			Iges.Line igesLine = new Iges.Line(vertices[0,0],vertices[0,1],vertices[0,2],
                                           vertices[1,0],vertices[1,1],vertices[1,2],this.color);
-			_line.CreateChildren(ref index);
-			_line.AssignID(ref index);
-			_line.AddToTheList(igesEntities);
+			igesLine.CreateChildren(ref index);
+			igesLine.AssignID(ref index);
+			igesLine.AddToTheList(igesEntities);
 		}
 
 		public override void WriteDXF(Dxf dxf,TextWriter tw) {

@@ -328,8 +328,7 @@ namespace openglFramework.Standard
         {
             // The diffuse components are taken as 0..1 and scaled with truncation, so 0.5 gives
             // 127. Values above 1 make Color.FromArgb throw.
-            Color c = Color.FromArgb(255, (int)(mat.diffuse[0] * 255), (int)(mat.diffuse[1] * 255), (int)(mat.diffuse[2] * 255));
-            color = c;
+            color = Color.FromArgb(255, (int)(mat.diffuse[0] * 255), (int)(mat.diffuse[1] * 255), (int)(mat.diffuse[2] * 255));
 
             if (mat.texture != null)
             {
@@ -916,12 +915,12 @@ namespace openglFramework.Standard
 
             for (int i = 0; i < numVertices; i++)
             {
-                Node n1 = nodes[i];
+                Node node = nodes[i];
                 bool averaging = false;
                 float[] n = new float[] { 0, 0, 0 };
-                for (; n1 != null; n1 = n1.next)
+                for (; node != null; node = node.next)
                 {
-                    float[] u = { faceNormals[n1.index, 0], faceNormals[n1.index, 1], faceNormals[n1.index, 2] };
+                    float[] u = { faceNormals[node.index, 0], faceNormals[node.index, 1], faceNormals[node.index, 2] };
                     // The reference is always the list head. The head is compared with itself,
                     // giving a dot product of about 1, so it is averaged whenever cosAngle is
                     // below that. Grouping therefore depends on triangle order.
@@ -931,21 +930,21 @@ namespace openglFramework.Standard
 
                     if (dot > cosAngle)
                     {
-                        n1.averaged = true;
-                        n[0] += faceNormals[n1.index, 0];
-                        n[1] += faceNormals[n1.index, 1];
-                        n[2] += faceNormals[n1.index, 2];
+                        node.averaged = true;
+                        n[0] += faceNormals[node.index, 0];
+                        n[1] += faceNormals[node.index, 1];
+                        n[2] += faceNormals[node.index, 2];
                         averaging = true;
                     }
                     else
                     {
-                        n1.averaged = false;
+                        node.averaged = false;
                     }
                 }
 
                 // Slot of this vertex's averaged normal. For example, with four touching faces of
                 // which three pass, one averaged slot and one face-normal slot are written.
-                int l = 0;
+                int averagedSlot = 0;
 
                 // Average:
                 if (averaging)
@@ -954,48 +953,48 @@ namespace openglFramework.Standard
                     normalsMax[numNormals, 0] = n[0];
                     normalsMax[numNormals, 1] = n[1];
                     normalsMax[numNormals, 2] = n[2];
-                    l = numNormals;
+                    averagedSlot = numNormals;
                     numNormals++;
                 }
 
-                // Second walk: averaged corners share slot l, and each other corner gets a new
-                // slot holding its face normal.
-                n1 = nodes[i];
-                for (; n1 != null; n1 = n1.next)
+                // Second walk: averaged corners share slot averagedSlot, and each other corner gets
+                // a new slot holding its face normal.
+                node = nodes[i];
+                for (; node != null; node = node.next)
                 {
-                    if (n1.averaged)
+                    if (node.averaged)
                     {
-                        if (vIndices[n1.index, 0] == i)
+                        if (vIndices[node.index, 0] == i)
                         {
-                            nIndices[n1.index, 0] = l;
+                            nIndices[node.index, 0] = averagedSlot;
                         }
-                        else if (vIndices[n1.index, 1] == i)
+                        else if (vIndices[node.index, 1] == i)
                         {
-                            nIndices[n1.index, 1] = l;
+                            nIndices[node.index, 1] = averagedSlot;
                         }
-                        else if (vIndices[n1.index, 2] == i)
+                        else if (vIndices[node.index, 2] == i)
                         {
-                            nIndices[n1.index, 2] = l;
+                            nIndices[node.index, 2] = averagedSlot;
                         }
                     }
                     else
                     {
                         // Copies the face normal unchanged; it is already unit length.
-                        normalsMax[numNormals, 0] = faceNormals[n1.index, 0];
-                        normalsMax[numNormals, 1] = faceNormals[n1.index, 1];
-                        normalsMax[numNormals, 2] = faceNormals[n1.index, 2];
+                        normalsMax[numNormals, 0] = faceNormals[node.index, 0];
+                        normalsMax[numNormals, 1] = faceNormals[node.index, 1];
+                        normalsMax[numNormals, 2] = faceNormals[node.index, 2];
 
-                        if (vIndices[n1.index, 0] == i)
+                        if (vIndices[node.index, 0] == i)
                         {
-                            nIndices[n1.index, 0] = numNormals;
+                            nIndices[node.index, 0] = numNormals;
                         }
-                        else if (vIndices[n1.index, 1] == i)
+                        else if (vIndices[node.index, 1] == i)
                         {
-                            nIndices[n1.index, 1] = numNormals;
+                            nIndices[node.index, 1] = numNormals;
                         }
-                        else if (vIndices[n1.index, 2] == i)
+                        else if (vIndices[node.index, 2] == i)
                         {
-                            nIndices[n1.index, 2] = numNormals;
+                            nIndices[node.index, 2] = numNormals;
                         }
                         numNormals++;
                     }

@@ -402,39 +402,38 @@ namespace openglFramework.Standard
 			
 			// Each IXLATO facet is a normal, three vertices and a 2-byte attribute, which is 50 bytes
 			// in all.
-			bw.Write((float)nn[0]);
-			bw.Write((float)nn[1]);
-			bw.Write((float)nn[2]);
+			bw.Write(nn[0]);
+			bw.Write(nn[1]);
+			bw.Write(nn[2]);
 			
-			bw.Write((float)(vertices[0, 0]));
-			bw.Write((float)(vertices[0, 1]));
-			bw.Write((float)(vertices[0, 2]));
-			bw.Write((float)(vertices[1, 0]));
-			bw.Write((float)(vertices[1, 1]));
-			bw.Write((float)(vertices[1, 2]));
-			bw.Write((float)(vertices[2, 0]));
-			bw.Write((float)(vertices[2, 1]));
-			bw.Write((float)(vertices[2, 2]));
-			short uint2 = 0;
+			bw.Write(vertices[0, 0]);
+			bw.Write(vertices[0, 1]);
+			bw.Write(vertices[0, 2]);
+			bw.Write(vertices[1, 0]);
+			bw.Write(vertices[1, 1]);
+			bw.Write(vertices[1, 2]);
+			bw.Write(vertices[2, 0]);
+			bw.Write(vertices[2, 1]);
+			bw.Write(vertices[2, 2]);
 			// Each channel is scaled from 0-255 down to 0-31. For example, R=255, G=128, B=0 gives
 			// 31 + (15<<5) = 511. The largest value, 32767, leaves the top bit at 0.
-			uint2 = (short)((color.B*31/255 << 10) + (color.G*31/255 << 5) + color.R*31/255); // this is boolean + BBBBBGGGGGRRRRR
-			bw.Write(uint2);
+			short colorAttribute = (short)((color.B*31/255 << 10) + (color.G*31/255 << 5) + color.R*31/255); // this is boolean + BBBBBGGGGGRRRRR
+			bw.Write(colorAttribute);
 			
 			// Second triangle formed from points 1,3,4
-			bw.Write((float)nn[0]);
-			bw.Write((float)nn[1]);
-			bw.Write((float)nn[2]);
-			bw.Write((float)vertices[0, 0]);
-			bw.Write((float)vertices[0, 1]);
-			bw.Write((float)vertices[0, 2]);
-			bw.Write((float)vertices[2, 0]);
-			bw.Write((float)vertices[2, 1]);
-			bw.Write((float)vertices[2, 2]);
-			bw.Write((float)vertices[3, 0]);
-			bw.Write((float)vertices[3, 1]);
-			bw.Write((float)vertices[3, 2]);
-			bw.Write((short)uint2);
+			bw.Write(nn[0]);
+			bw.Write(nn[1]);
+			bw.Write(nn[2]);
+			bw.Write(vertices[0, 0]);
+			bw.Write(vertices[0, 1]);
+			bw.Write(vertices[0, 2]);
+			bw.Write(vertices[2, 0]);
+			bw.Write(vertices[2, 1]);
+			bw.Write(vertices[2, 2]);
+			bw.Write(vertices[3, 0]);
+			bw.Write(vertices[3, 1]);
+			bw.Write(vertices[3, 2]);
+			bw.Write(colorAttribute);
 		}
 		
 		public override void WriteDXF(Dxf dxf, TextWriter tw)
