@@ -5,6 +5,6 @@ set -u
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build Build.sln -nologo -clp:ErrorsOnly || exit 1
-cd 006_MainForm/src/bin/Debug/net48
+cd MainForm/bin/Debug/net48
 if [ -n "${DISPLAY:-}" ]; then exec mono MainForm.exe "$@"; fi
 exec xvfb-run -a -s "-screen 0 1280x1024x24" mono MainForm.exe "$@"

@@ -13,7 +13,7 @@ namespace ADODB
 {
     public enum SchemaEnum { adSchemaTables = 20 }
 
-    // Only imported by name (006 frmReport.vb); no member is used.
+    // Only imported by name (MainForm's frmReport.vb); no member is used.
     public enum DataTypeEnum { adEmpty = 0 }
 
     public class Connection

@@ -5,7 +5,7 @@ Imports ModelDB
 Imports Xunit
 
 ''' <summary>
-''' The connection jobs of part 005 on the test model, with the connection library's stand-in
+''' The connection jobs of ECPraxis3JForEtabs on the test model, with the connection library's stand-in
 ''' install folder (stubs/ECPraxis3J/bin/install).
 ''' </summary>
 Public Class ConnectionTests

@@ -8,14 +8,14 @@ Imports Xunit
 
 Public Class LanguageTests
     ''' <summary>
-    ''' Every key parts 005 and 006 read by name, and every menu item of the main window (read by its
+    ''' Every key ECPraxis3JForEtabs and MainForm read by name, and every menu item of the main window (read by its
     ''' control name), has a text in the English and in the Greek language file.
     ''' </summary>
     <Fact> Public Sub EveryKeyTheCodeReadsIsInBothLanguageFiles()
         Dim dir As String = Path.GetDirectoryName(GetType(LanguageTests).Assembly.Location)
         Dim keys As New HashSet(Of String)
-        For Each part As String In {"005_ECPraxis3JForEtabs", "006_MainForm"}
-            For Each source As String In Directory.GetFiles(Path.Combine(dir, "..", "..", "..", "..", "..", part, "src"), "*.vb")
+        For Each part As String In {"ECPraxis3JForEtabs", "MainForm"}
+            For Each source As String In Directory.GetFiles(Path.Combine(dir, "..", "..", "..", "..", "..", part), "*.vb")
                 For Each m As Match In Regex.Matches(File.ReadAllText(source), "GetString\(""([^""]+)""")
                     keys.Add(m.Groups(1).Value)
                 Next

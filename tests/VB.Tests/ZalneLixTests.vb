@@ -12,7 +12,7 @@ Imports ZalneLix
 Public Class ZalneLixTests
     ''' <summary>
     ''' A 6 m IPE 300 (S235, root radius left out) under a 12 cm C25 slab on a 5 cm deck with ribs
-    ''' across the beam, built in the order 007 LinearMember builds it. The narrow slab (beff 18)
+    ''' across the beam, built in the order ModelDB's LinearMember builds it. The narrow slab (beff 18)
     ''' puts the plastic neutral axis in the web.
     ''' </summary>
     Friend Shared Function NewBeam(ByVal concrete As String, ByVal compositeSlab As Boolean) As Beam

@@ -1,4 +1,4 @@
-// Stand-in for the connection library's ECPraxis3JSolver.dll: the geometry helpers part 005 calls.
+// Stand-in for the connection library's ECPraxis3JSolver.dll: the geometry helpers ECPraxis3JForEtabs calls.
 using System;
 
 namespace ECPraxis3JSolver

@@ -1,4 +1,4 @@
-// Stand-in for the connection library's UILibrary.dll: the value classes and load-case classes part 005 fills and reads.
+// Stand-in for the connection library's UILibrary.dll: the value classes and load-case classes ECPraxis3JForEtabs fills and reads.
 using System;
 
 namespace UILibrary

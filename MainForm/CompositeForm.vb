@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The stud placement window: the steel beam of a composite beam with its shear studs, drawn in 3D
-''' by part 001 (CompositeForm.DrawForm). Each window keeps the beam it was opened with.
+''' by the CompositeForm project (CompositeForm.DrawForm). Each window keeps the beam it was opened with.
 ''' </summary>
 Public Class CompositeForm
     Private beam As ZalneLix.Beam
@@ -11,7 +11,7 @@ Public Class CompositeForm
     End Sub
 
     Private Sub CompositeForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        ' Inside this class the name CompositeForm is the form itself, so 001's namespace is
+        ' Inside this class the name CompositeForm is the form itself, so the CompositeForm project's namespace is
         ' reached through Global.
         Global.CompositeForm.DrawForm.JetComposite(OpenGLControlStandard1, beam)
         OpenGLControlStandard1.LoadTextures()
