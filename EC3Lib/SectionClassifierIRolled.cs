@@ -305,8 +305,8 @@ namespace EC3Lib{
            
             FlangeClass = EC3_Class.Invalid;
             // Flange outstand limits are 9, 10 and 14 times Epsilon, tested with <=. Case 5 uses
-            // strict < instead.
-            if (Loads.N <= 0)
+            // strict < instead. They also apply under loading case 3, where N is not positive.
+            if (Loads.N <= 0 && Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdNZ_MysdPN_MzsdZ_3)
                 return;
 
             if (this.FlangeRatio <= 9.0 * Epsilon)
@@ -376,20 +376,9 @@ namespace EC3Lib{
         /// </summary>
         protected override void ClassifyFlange_LCase3()
         {
-            // For rolled sections the flange limits in case 3 are the same as in case 1, but they
-            // are applied here without the N > 0 requirement of case 1.
-            FlangeClass = EC3_Class.Invalid;
-            if (Loads.GetLoadingCase(Tolerance) != LoadingCase.NsdNZ_MysdPN_MzsdZ_3)
-                return;
-
-            if (this.FlangeRatio <= 9.0 * Epsilon)
-                FlangeClass = EC3_Class.Class_1;
-            else if (this.FlangeRatio <= 10.0 * Epsilon)
-                FlangeClass = EC3_Class.Class_2;
-            else if (this.FlangeRatio <= 14.0 * Epsilon)
-                FlangeClass = EC3_Class.Class_3;
-            else
-                FlangeClass = EC3_Class.Class_4;
+            // For rolled sections the flange limits in case 3 are the same as in case 1, so this
+            // delegates.
+            ClassifyFlange_LCase1();
         }
 
 
