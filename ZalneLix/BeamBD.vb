@@ -212,7 +212,7 @@ Class StudStrConverter
         If destinationType Is GetType(StudActionsCalculationParams) Then
             Return True
         End If
-        Return MyBase.CanConvertFrom(context, destinationType)
+        Return MyBase.CanConvertTo(context, destinationType)
     End Function
     Public Overrides Function CanConvertFrom(ByVal context As ComponentModel.ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
         If sourceType Is GetType(String) Then
@@ -246,7 +246,7 @@ Class BeamConverter
         If destinationType Is GetType(Beam) Then
             Return True
         End If
-        Return MyBase.CanConvertFrom(context, destinationType)
+        Return MyBase.CanConvertTo(context, destinationType)
     End Function
     Public Overrides Function CanConvertFrom(ByVal context As ComponentModel.ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
         If sourceType Is GetType(String) Then
@@ -336,7 +336,7 @@ Class MaterialConverter
         If destinationType Is GetType(Material) Then
             Return True
         End If
-        Return MyBase.CanConvertFrom(context, destinationType)
+        Return MyBase.CanConvertTo(context, destinationType)
     End Function
     Public Overrides Function CanConvertFrom(ByVal context As ComponentModel.ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
         If sourceType Is GetType(String) Then
@@ -366,7 +366,7 @@ Class SafetyFactorsConverter
         If destinationType Is GetType(SafetyFactors) Then
             Return True
         End If
-        Return MyBase.CanConvertFrom(context, destinationType)
+        Return MyBase.CanConvertTo(context, destinationType)
     End Function
     Public Overrides Function CanConvertFrom(ByVal context As ComponentModel.ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
         If sourceType Is GetType(String) Then
@@ -396,7 +396,7 @@ Class StudConverter
         If destinationType Is GetType(Stud) Then
             Return True
         End If
-        Return MyBase.CanConvertFrom(context, destinationType)
+        Return MyBase.CanConvertTo(context, destinationType)
     End Function
     Public Overrides Function CanConvertFrom(ByVal context As ComponentModel.ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
         If sourceType Is GetType(String) Then
@@ -446,7 +446,7 @@ Class AnalysisParametersConverter
         If destinationType Is GetType(AnalysisParameters) Then
             Return True
         End If
-        Return MyBase.CanConvertFrom(context, destinationType)
+        Return MyBase.CanConvertTo(context, destinationType)
     End Function
     Public Overrides Function CanConvertFrom(ByVal context As ComponentModel.ITypeDescriptorContext, ByVal sourceType As Type) As Boolean
         If sourceType Is GetType(String) Then
