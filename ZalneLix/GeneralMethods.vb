@@ -72,7 +72,7 @@ Public Class GeneralMethods
                 a = section.c + section.tfo
             End If
 
-            Sigma1_web = (CompZone_z - (section.DeckSection.hp + section.d - a))
+            Sigma1_web = (CompZone_z - (section.DeckSection.hp + section.d + a))
 
             ' Sigma2_web is used as the fraction of c_web in compression. A neutral axis above the
             ' web's flat part gives the full web, 1.
@@ -180,7 +180,7 @@ Public Class GeneralMethods
                 a = section.c + section.tfo
             End If
 
-            Sigma1_web = (CompZone_z - (section.DeckSection.hp + section.d - a))
+            Sigma1_web = (CompZone_z - (section.DeckSection.hp + section.d + a))
 
             If Sigma1_web < 0 Then
                 ' Zero here drives the 0.5-side limits to positive infinity, so a web fully in
@@ -407,7 +407,7 @@ Public Class GeneralMethods
                     ' When zi reaches the bfu flange, only the flange strip below zi keeps the
                     ' original sign. The rest of Aa takes the other sign.
                     sigma_fba = -(section.h + (section.d + section.DeckSection.hp) - zi) * section.bfu * fyd
-                    sigma_fba_o = -(section.Aa * fyd + sigma_fba)
+                    sigma_fba_o = section.Aa * fyd + sigma_fba
                     z_fba = (section.h + (section.d + section.DeckSection.hp) - zi) / 2
                     z_fba_o = -(zi - (GetCenterOfMass_z(section) - (section.h + (section.d + section.DeckSection.hp) - zi) * section.bfu / section.Aa) - (section.d + section.DeckSection.hp))
                 End If
@@ -1013,15 +1013,17 @@ Public Class GeneralMethods
         End If
 
         'Criterion for the beam to RUPTURE, condition for strength
-        sigma_sup = W_sup * (fyd - NEd / Ae)
+        sigma_sup = W_sup * (Sign(W_sup) * If(NegativeMoment, -fyd, fyd) - NEd / Ae)
         ' Each candidate, like sigma_sup above it, is the moment that brings one fibre to its
-        ' design strength after the axial part NEd / Ae is taken off. For example, W = 1.0E6 with
-        ' fyd - NEd / Ae = 300 gives 3.0E8.
-        sigma_inf = y_inf * (fyd - NEd / Ae)
-        sigma_s1 = sign_factor_web * (fsd - NEd / Ae)
-        sigma_s2 = sign_factor_web2 * (fsd - NEd / Ae)
-        sigma_fba = sign_factor_web3 * (fcd - NEd / (Ae * n))
-        sigma_fbp = sign_factor_web4 * (fcd - NEd / (Ae * n))
+        ' design strength after the axial part NEd / Ae is taken off, in tension or in compression
+        ' as the signs of its modulus and of the moment give. For example, W = 1.0E6 with fyd -
+        ' NEd / Ae = 300 gives 3.0E8 in sagging, and W = -1.0E6 gives the same for a compressed
+        ' top fibre with NEd = 0.
+        sigma_inf = y_inf * (Sign(y_inf) * If(NegativeMoment, -fyd, fyd) - NEd / Ae)
+        sigma_s1 = sign_factor_web * (Sign(sign_factor_web) * If(NegativeMoment, -fsd, fsd) - NEd / Ae)
+        sigma_s2 = sign_factor_web2 * (Sign(sign_factor_web2) * If(NegativeMoment, -fsd, fsd) - NEd / Ae)
+        sigma_fba = sign_factor_web3 * (Sign(sign_factor_web3) * If(NegativeMoment, -fcd, fcd) - NEd / (Ae * n))
+        sigma_fbp = sign_factor_web4 * (Sign(sign_factor_web4) * If(NegativeMoment, -fcd, fcd) - NEd / (Ae * n))
 
         If NegativeMoment Then
             ' For hogging the smallest magnitude is the largest negative value, so wrong-sign

@@ -99,7 +99,7 @@ Public Class ZalneLixTests
 
     ''' <summary>
     ''' Forcing elastic analysis on the same class 1 beam gives a lower moment resistance than
-    ''' the plastic one, and the studs take the elastic shear flow; a long-term case lowers it.
+    ''' the plastic one, and the studs take the elastic shear flow; a long-term case changes it.
     ''' </summary>
     <Fact> Public Sub ElasticAnalysisWhenChosen()
         Dim plastic As Beam = NewBeam("C25", True)
@@ -112,11 +112,12 @@ Public Class ZalneLixTests
         Assert.True(elastic.AnalysisParams.ElasticAnalysis)
         Assert.True(elastic.MomentResistances(0, 1) < 0.95 * plastic.MomentResistances(0, 1))
         Assert.NotEqual(plastic.Vl(0), elastic.Vl(0))
-        ' A long-term case takes the long-term modular ratio: less concrete, less resistance.
+        ' A long-term case takes the long-term modular ratio: the concrete of this narrow slab,
+        ' which limits the resistance, is less stressed, so the resistance rises.
         Dim shortTerm As Double = elastic.MomentResistances(0, 1)
         elastic.LongTermLoads.Add("COMB1")
         elastic.CheckBeam()
-        Assert.True(elastic.MomentResistances(0, 1) < shortTerm)
+        Assert.True(elastic.MomentResistances(0, 1) > shortTerm)
     End Sub
 
     ''' <summary>
