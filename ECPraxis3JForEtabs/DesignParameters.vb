@@ -195,7 +195,7 @@ Public Class ConvertToIXLATOTypes
                 .SteelQuality = "S235"
             ElseIf fy <= 315000 Then
                 fy = 275
-                fu = 460
+                fu = 430
                 .SteelQuality = "S275"
             ElseIf fy <= 387500 Then
                 fy = 355
@@ -295,7 +295,7 @@ Public Class ConvertToIXLATOTypes
                 .SteelQuality = "S235"
             ElseIf fy <= 315000 Then
                 fy = 275
-                fu = 460
+                fu = 430
                 .SteelQuality = "S275"
             ElseIf fy <= 387500 Then
                 fy = 355
