@@ -162,16 +162,14 @@ Public Class Geometry
         Dim dy As Double = beam.JNode.Y - beam.INode.Y
         ' Only the plan (X, Y) direction counts; Z is ignored.
         Dim dx As Double = beam.JNode.X - beam.INode.X
-        ' Abs keeps th in 0..90 degrees. The 0.001 floor keeps th at least about 0.057 degrees,
-        ' and dx = 0 makes the ratio infinite, giving th = 90. Example: dy = 3, dx = 3 gives tanth
-        ' = 1, th = 45.
-        Dim tanth As Double = Math.Max(Math.Abs(dy / dx), 0.001)
-        Dim th As Double = Math.Atan(tanth) / Math.PI * 180
+        ' th is the plan direction in -180..180 degrees. Example: dy = 3, dx = 3 gives th = 45.
+        Dim th As Double = Math.Atan2(dy, dx) / Math.PI * 180
 
-        ' Since th is at most 90, th Mod 180 is th itself. VB Mod keeps the sign of the dividend,
-        ' so a negative LocalAxisAngle stays negative. Example: th = 45 with angle 0 gives 45 <
+        ' The difference is taken modulo 180 and folded into 0..90, so opposite directions count
+        ' as the same axis. Example: th = 45 with angle 0 gives 45 <
         ' 60, True; th = 10 with angle 90 gives 80, False.
-        If Math.Abs(th Mod 180 - col.LocalAxisAngle Mod 180) < 60 Then
+        Dim dth As Double = Math.Abs(th - col.LocalAxisAngle) Mod 180
+        If Math.Min(dth, 180 - dth) < 60 Then
             Return True
         End If
 
@@ -271,11 +269,15 @@ Public Class Geometry
             ' beam1 for single members.
             column1 = column2
             column2 = ""
+            Column1Story = Column2Story
+            Column2Story = ""
         End If
 
         If beam1 = "" And beam2 <> "" Then
             beam1 = beam2
             beam2 = ""
+            Beam1Story = Beam2Story
+            Beam2Story = ""
         End If
 
         '--- Find which Member is which
@@ -363,6 +365,10 @@ Public Class Geometry
             ' These compare tangents of the plan angles, not the angles. tan(30°) ≈ 0.577 and
             ' tan(2°) ≈ 0.035. Example: tanth1 = 0 and tanth2 = 0.5 differ by 0.5 < 0.577.
             Dim tanth2 As Double = Math.Abs((bb2.INode.Y - bb2.JNode.Y) / (bb2.INode.X - bb2.JNode.X))
+            If Double.IsInfinity(tanth1) And Double.IsInfinity(tanth2) Then
+                tanth1 = 0
+                tanth2 = 0
+            End If
 
             ' Order matters. A same-section pair whose beam1 changes more than 0.2 in Z gets an
             ' end plate splice before the tighter 2° test is reached, so only flatter same-section

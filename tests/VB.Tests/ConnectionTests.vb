@@ -155,5 +155,8 @@ Public Class ConnectionTests
         Assert.Equal(Connection.BeamOnBeam, Geometry.DecideConnection(m, "7", "B12", "", "", "", "STORY1", "STORY1", "", "", "", o, Nothing, Nothing))
         Assert.Equal(Connection.FlangeWebPlatesSplices, Geometry.DecideConnection(m, "7", "B1", "B2", "", "", "STORY1", "STORY1", "STORY1", "", "", o, Nothing, Nothing))
         Assert.Equal(Connection.BasePlate, Geometry.DecideConnection(m, "1", "", "", "C1", "", "BASE", "", "", "STORY1", "", o, Nothing, Nothing))
+        ' A beam and a column given in the second slots alone, with their stories, count as the first.
+        Assert.Equal(Connection.EndPlateBeamColumn, Geometry.DecideConnection(m, "1", "", "B9", "", "C1", "STORY1", "", "STORY1", "", "STORY1", o, Nothing, Nothing))
+        Assert.Equal(Connection.BeamOnBeam, Geometry.DecideConnection(m, "7", "", "B12", "", "", "STORY1", "", "STORY1", "", "", o, Nothing, Nothing))
     End Sub
 End Class
