@@ -72,6 +72,7 @@ Public Class OptionsForm
             ' set here by name.
             cmdChange.Text = resMan.GetString("cmdChange", language)
         Next
+        resMan.ReleaseAllResources()
 
         ' A grade not in this list leaves the combo with no selection, and Closing then keeps the
         ' stored grade.
