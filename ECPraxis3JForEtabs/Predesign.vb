@@ -332,7 +332,7 @@ exitfor:
 
                 For fi = 5 To 30 Step 5
                     For hpl = (hb + h_over + 20) To 3.3 * hb Step 10
-                        For columns = 1 To (h_over - 2 * e2) / bp
+                        For columns = 1 To (hpl - hb - h_over - 2 * e2) / bp
 
                             For rows = 1 To (hb - 2 * tfb - 2 * e2) / bp
                                 Ft_Rd = 0
@@ -707,7 +707,7 @@ exitfor:
                                 leff2 = Math.Min(Math.Min(4 * Math.PI * Mp1 + 1.25 * e2up, e1 + 2 * Mp1 + 0.625 * e2up), Math.Min(0.5 * B, 0.5 * B_3 + 2 * Mp1 + 0.625 * e2up))
                                 leff = Math.Min(leff1, leff2)
 
-                                Mpl = (0.25 * leff * (tf ^ 2) * .Column.fy / 1100)
+                                Mpl = (0.25 * leff * (tf ^ 2) * basedata.fy / 1100)
                                 Btrd = (1.26 * fub * Ab / 1.25)
 
                                 mode1 = (4 * Mpl) / l2
@@ -747,8 +747,8 @@ exitfor:
                                     .BasePlate.hcolumn = .Column.h
                                     .BasePlate.tfcolumn = .Column.tf
                                     .BasePlate.bcolumn = .Column.b
-                                    ' At least 2. B = 350 and d0 = 22 store 3.
-                                    Dim Columns1 = Math.Max(CInt((B - 3 * d0) / (3 * d0)) - 1, 2)
+                                    ' At least 2. B = 350 and d0 = 22 store 4.
+                                    Dim Columns1 = Math.Max(CInt((B - 3 * d0) / (3 * d0)), 2)
                                     .BasePlate.SymmetricHor = True
                                     .BasePlate.SymmetricVer = True
                                     .BasePlate.e1 = Math.Round(1.5 * d0, 0)
@@ -762,7 +762,7 @@ exitfor:
 
 
                                     If CInt((.Column.h - 2 * .Column.tf) / (2.2 * d0)) > 1 Then
-                                        .BasePlate.RowsBeside = CInt((.Column.h - 2 * .Column.tf) / (2.2 * d0)) - 1
+                                        .BasePlate.RowsBeside = CInt((.Column.h - 2 * .Column.tf) / (2.2 * d0))
                                     Else
                                         .BasePlate.RowsBeside = 1
                                     End If
@@ -909,10 +909,9 @@ exitfor:
                             Else
                                 istrue = False
                             End If
-                            ' MinBolt is lowered before the test, so dw = MinBolt holds only for
-                            ' the smallest diameter seen so far. The matrix starts with M12, so
-                            ' only M12 entries can pass.
-                            If dw < MinBolt Then MinBolt = CInt(dw)
+                            ' MinBolt is lowered only by a layout that passes the checks, so dw =
+                            ' MinBolt holds for the smallest passing diameter seen so far.
+                            If issatisfy And istrue And dw < MinBolt Then MinBolt = CInt(dw)
                             If fu < thick Then thick = fu
 
                             If issatisfy And Ft_Rd > MinK And istrue And dw = MinBolt And (row * column = Minbolts Or Not Minctgorias) Then
