@@ -62,6 +62,7 @@ Public Class PrintForm1
 
         PrintForm.LoadRptN()
         PrintForm.ShowDialog()
+        PrintForm.Dispose()
 
     End Sub
 
