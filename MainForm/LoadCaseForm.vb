@@ -22,6 +22,9 @@ Public Class LoadCaseForm
         End If
         e.Cancel = Not Oktoclose
     End Sub
+    Private Sub LoadCaseForm_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+        If resMan IsNot Nothing Then resMan.ReleaseAllResources()
+    End Sub
     Private Sub LoadCaseForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim ctr As New Control
         Dim textname As String
@@ -81,7 +84,7 @@ Public Class LoadCaseForm
 
 
     ''' <summary>
-    ''' CheckedListBox2 is rebuilt on mouse release, after CheckOnClick has toggled the item. The
+    ''' CheckedListBox2 is rebuilt on mouse or space release, after the item has been toggled. The
     ''' rebuild clears any long-term ticks.
     ''' </summary>
     Private Sub CheckedListBox1_SelectedValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CheckedListBox1.MouseUp
@@ -90,5 +93,9 @@ Public Class LoadCaseForm
         For i = 0 To CheckedListBox1.Items.Count - 1
             If CheckedListBox1.CheckedIndices.IndexOf(i) >= 0 Then CheckedListBox2.Items.Add(AllLoadCases(i))
         Next i
+    End Sub
+
+    Private Sub CheckedListBox1_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CheckedListBox1.KeyUp
+        If e.KeyCode = Keys.Space Then CheckedListBox1_SelectedValueChanged(sender, Nothing)
     End Sub
 End Class
