@@ -105,7 +105,7 @@ Partial Public Class MainForm
             ' Any failure reading version.dat or copying one of the three DLLs marks the library
             ' as not installed for this session.
             Try
-                versionStream = New FileStream(params.ECPraxis3JFolder & "\version.dat", FileMode.Open)
+                versionStream = New FileStream(params.ECPraxis3JFolder & "\version.dat", FileMode.Open, FileAccess.Read)
                 versionReader = New StreamReader(versionStream)
                 ' The whole file content is taken as the version, prefixed with "v". For example,
                 ' "3.2" becomes "v3.2".
