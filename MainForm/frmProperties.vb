@@ -133,6 +133,7 @@ Public Class frmProperties
         Dim I As Integer
         Dim ForceText As String
         ' Items are added in Forces order, so a list index equals the matching Forces index.
+        lstForces.Items.Clear()
         For I = 0 To lm.Forces.Count - 1
             ForceText = "Load: " & CType(lm.Forces(I), Force).Load & ", Loc: " & Math.Round(CType(lm.Forces(I), Force).Loc, 3)
             lstForces.Items.Add(ForceText)
@@ -188,6 +189,7 @@ Public Class frmProperties
         'of negative one (-1) is returned if no item is currently selected.
 
         select_index = lstForces.SelectedIndex
+        If select_index < 0 Then Exit Sub
         ' The selected index is used directly as the Forces index, which depends on the order used
         ' when filling the list.
         f = lm.Forces(select_index)
