@@ -20,16 +20,22 @@ Public Class frmReport
 
         'Get loads from template
         Dim sql As String = "SELECT COUNT(*) FROM [Developed Elevations]"
-        TablesTemp = MainForm.Model.GetTableNames(iConn, sql)
-        TablesTemp.Sort()
-        iConn.Close()
+        Try
+            TablesTemp = MainForm.Model.GetTableNames(iConn, sql)
+            TablesTemp.Sort()
+        Finally
+            iConn.Close()
+        End Try
 
         'Get loads from model
         iConn.Open("DRIVER={Microsoft Access Driver (*.mdb)};DBQ=" + MainForm.dbPath)
         sql = "SELECT COUNT(*) FROM [Developed Elevations]"
-        Tables = MainForm.Model.GetTableNames(iConn, sql)
-        Tables.Sort()
-        iConn.Close()
+        Try
+            Tables = MainForm.Model.GetTableNames(iConn, sql)
+            Tables.Sort()
+        Finally
+            iConn.Close()
+        End Try
 
         ' Filtering a clone while looping over the original keeps the indexes steady. Only
         ' template tables also found in the model remain, and they end up back in TablesTemp.
