@@ -259,7 +259,7 @@ Imports ZalneLix
         dbRdr.Open()
         Dbtable = dbRdr.GetTable()
         ' Only the first matching row is used.
-        LocalAxisAngle = CDbl(Dbtable(0, 0))
+        If Not Dbtable Is Nothing Then LocalAxisAngle = CDbl(Dbtable(0, 0))
 
         dbRdr.Close()
 
