@@ -19,6 +19,7 @@
         dbRdr = New dbReader(cn, sql)
         dbRdr.Open()
         dbMaterial = dbRdr.GetTable()
+        dbRdr.Close()
         ' With no result, every property keeps its prior value, which is zero or Nothing on a new
         ' object, and Material is not set.
         If dbMaterial Is Nothing Then
@@ -38,8 +39,6 @@
         SteelFu = CDbl(dbMaterial(0, 7))
         ConcFc = CDbl(dbMaterial(0, 8))
         RebarFys = CDbl(dbMaterial(0, 9))
-
-        dbRdr.Close()
     End Sub
 
     Public Property Material() As String
