@@ -76,13 +76,6 @@ Imports System.Windows.Forms
         Stories = New ArrayList
         AreaElementList = New ArrayList
 
-        ' --- Return count-records of Developed Elevations
-        If dbCountingRecords = True Then
-            countQuery = "SELECT COUNT(*) FROM [Developed Elevations]"
-        Else
-            countQuery = "SELECT [Developed Elevations].[ElevName] FROM [Developed Elevations]"
-        End If
-
         ' --- Build a string array of the Story Data table ---
 
         dbSqlString = "SELECT COUNT(*) FROM [Story Data]"
@@ -102,7 +95,11 @@ Imports System.Windows.Forms
 
         ' --- Extrapolate data from selection variable to Stories object
 
-        If dbStories Is Nothing = True Then Exit Sub
+        If dbStories Is Nothing = True Then
+            dbRow.Close()
+            dbConnect.Close()
+            Exit Sub
+        End If
 
         For i = 0 To dbStories.Count - 1
             ts = New Story(dbStories(i))
@@ -142,7 +139,7 @@ Imports System.Windows.Forms
         ' -------------------------------------
         ' --- Check if the database has developed elevations ---
 
-        dbRow = New dbReader(dbConnect, countQuery)
+        dbRow = New dbReader(dbConnect, "SELECT DISTINCT [Developed Elevations].[ElevName] FROM [Developed Elevations]")
         ' The table list is reused below for the "Frame Design Procedure" and connectivity-table
         ' checks.
         dbLocalTablenames = dbRow.GetTableNames
@@ -154,7 +151,7 @@ Imports System.Windows.Forms
             NurbsTable = dbRow.GetTable
             dbRow.Close()
 
-            For i = 0 To UBound(NurbsTable) Step 2
+            For i = 0 To UBound(NurbsTable)
 
                 ' --- Create DevelopedElevation object ---
 
@@ -219,10 +216,12 @@ Imports System.Windows.Forms
 
         ' --- Read out LOADS ---
 
-        For j = 0 To ForcesTable.GetLength(0) - 1
-            ' Keeps each load name once, in first-seen order.
-            If Not Loads.Contains(CStr(ForcesTable(j, 0))) Then Loads.Add(CStr(ForcesTable(j, 0)))
-        Next
+        If ForcesTable Is Nothing = False Then
+            For j = 0 To ForcesTable.GetLength(0) - 1
+                ' Keeps each load name once, in first-seen order.
+                If Not Loads.Contains(CStr(ForcesTable(j, 0))) Then Loads.Add(CStr(ForcesTable(j, 0)))
+            Next
+        End If
         ' --- Return count-records of LINEAR MEMBERS ---
 
 counter:
@@ -253,7 +252,10 @@ counter:
                 dbNurbsRow.Close()
             Else
 
-                If ForcesTable Is Nothing Then Continue For
+                If ForcesTable Is Nothing Then
+                    dbRow.Close()
+                    Continue For
+                End If
 
                 For j = 0 To UBound(ForcesTable)
                     lm = New LinearMember
@@ -295,6 +297,7 @@ counter:
                     Application.DoEvents()
                     If StopAction = True Then
                         dbRow.Close()
+                        dbConnect.Close()
                         Exit Sub
                     End If
 
@@ -305,9 +308,9 @@ counter:
 
         Next
 
-        If dbCounting = False Then
+        If dbCounting = False And MaxX >= MinX Then
             ' Diagonal of the bounding box. Example: spans of 30, 40 and 0 give 50. Being Shared,
-            ' it holds the last loaded model's value.
+            ' it holds the value of the last loaded model that had linear members.
             MaxModelDistance = Math.Sqrt((MaxX - MinX) ^ 2 + (MaxY - MinY) ^ 2 + (MaxZ - MinZ) ^ 2)
         End If
         ' --- Only for beams ---
@@ -364,7 +367,10 @@ counter:
                 dbRow.Open()
                 areaTable = dbRow.GetTable
                 ts = Stories(iStory)
-                If areaTable Is Nothing = True Then Continue For
+                If areaTable Is Nothing = True Then
+                    dbRow.Close()
+                    Continue For
+                End If
 
                 Dim areaElementType As String = ""
 
@@ -404,7 +410,6 @@ counter:
 
                 Next
 
-                If dbCounting = False Then RaiseEvent Increment(dbRow.GetRowCount)
                 dbRow.Close()
             End If
         Next

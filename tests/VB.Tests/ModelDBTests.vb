@@ -45,12 +45,13 @@ Public Class ModelDBTests
         Dim m As New Model, increments As Integer
         AddHandler m.Increment, Sub(v) increments += v
         m.Read(dbPath, True, Nothing)
-        ' Stories, members and areas; Model.Read's count of the developed elevations adds nothing.
-        Assert.Equal(3 + 41 + 5, m.dbCount)
+        ' Stories, the points of the two developed elevations, members and areas.
+        Assert.Equal(3 + 4 + 41 + 5, m.dbCount)
         Assert.Equal(0, m.LinearMemberList.Count)
         Assert.Equal(0, increments)
 
         m.Read(dbPath, False, Nothing)
+        Assert.Equal(m.dbCount, increments)
         Assert.Equal(41, m.LinearMemberList.Count)
         Assert.Equal(5, m.AreaElementList.Count)
         Assert.Equal(New String() {"DEAD", "LIVE", "COMB1"}, m.Loads.ToArray(GetType(String)))
