@@ -571,7 +571,7 @@ exitfor:
 
         With data
             Dim bolt As BoltTypeAndQualities
-            Dim Minthick, Mintf, Minfub As Double
+            Dim Minthick, MinArea, Minfub As Double
             Dim tf As Double
             Dim Minctgorias As Boolean
             Dim H, B As Double
@@ -734,10 +734,10 @@ exitfor:
                                 Ft_Rd = Math.Abs(((ef_Rdb * Zf) / ((L1Mf / YF) + 1)))
 
                                 ' Uses a strict > here, unlike the <= in the end plate searches.
-                                If 1.1 * Ft_Rd / 1000 > [My] And (Not Minctgorias Or Math.Abs(Mintf - H * B) < 15 And fub = Minfub And tf = Minthick) Then
+                                If 1.1 * Ft_Rd / 1000 > [My] And (Not Minctgorias Or Math.Abs(MinArea - H * B) < 15 And fub = Minfub And tf = Minthick) Then
                                     basedata.CopyTo(data.BasePlate)
                                     Minctgorias = True
-                                    If H * B < Mintf Then Mintf = H * B
+                                    If H * B < MinArea Then MinArea = H * B
                                     If fub < Minfub Then Minfub = fub
                                     If tf < Minthick Then Minthick = tf
                                     .Bolts = ConvertToIXLATOTypes.GetBolt(bolt.Type, bolt.Quality)
@@ -808,8 +808,6 @@ exitfor:
 
         Dim Minbolts As Integer = 100
         Dim MinBolt As Integer = 100
-
-        Dim thick As Double = 0.4
 
         Dim Es1, Es2, e1, e2, bp, Ft_Rd As Double
         Dim i As Integer
@@ -912,7 +910,6 @@ exitfor:
                             ' MinBolt is lowered only by a layout that passes the checks, so dw =
                             ' MinBolt holds for the smallest passing diameter seen so far.
                             If issatisfy And istrue And dw < MinBolt Then MinBolt = CInt(dw)
-                            If fu < thick Then thick = fu
 
                             If issatisfy And Ft_Rd > MinK And istrue And dw = MinBolt And (row * column = Minbolts Or Not Minctgorias) Then
                                 Minctgorias = True
