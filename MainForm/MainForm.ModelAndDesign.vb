@@ -202,7 +202,6 @@ Partial Public Class MainForm
         Dim iNodeAreas As New ArrayList
         Dim k1 As Integer
         Dim jNodeAreas As New ArrayList
-        Dim k2 As Integer
 
         ''Corrección: La viga debe buscar el área mas cercana al nodo I y el J y no a cualquier nodo de la viga
 
