@@ -50,7 +50,7 @@ Imports System.Windows.Forms
         dbCounting = dbCountingRecords
 
         Dim dbConnect As New ADODB.Connection
-        Dim Table(,) As Object, NurbsTable(,) As Object, ForcesTable(,) As Object
+        Dim Table(,) As Object, ElevationNames(,) As Object, ForcesTable(,) As Object
         Dim dbSqlString As String
         Dim dbStories As ArrayList, dbRow As dbReader, dbNurbsRow As dbReader
         Dim dbPoints As ArrayList
@@ -64,7 +64,7 @@ Imports System.Windows.Forms
         Dim dev As DevelopedElevation, i As Integer, iStory, j As Integer
         Dim highest As Double, lowest As Double
         Dim ts As Story, topStory As Story, bottomStory As Story
-        Dim SqlObject As Object
+        Dim PointCount As Integer
 
         Dim linearMemberKeyWord As String
 
@@ -148,33 +148,33 @@ Imports System.Windows.Forms
 
         If dbLocalTablenames.Contains("Developed Elevations") Then
             dbRow.Open()
-            NurbsTable = dbRow.GetTable
+            ElevationNames = dbRow.GetTable
             dbRow.Close()
 
-            For i = 0 To UBound(NurbsTable)
+            For i = 0 To UBound(ElevationNames)
 
                 ' --- Create DevelopedElevation object ---
 
                 If dbCountingRecords = True Then
                     ' Names go through SqlText so quotes inside them stay within the literal.
-                    countQuery = "SELECT COUNT(*) FROM [Developed Elevations] WHERE [Developed Elevations].[ElevName]='" & SqlText(NurbsTable(i, 0)) & "'"
+                    countQuery = "SELECT COUNT(*) FROM [Developed Elevations] WHERE [Developed Elevations].[ElevName]='" & SqlText(ElevationNames(i, 0)) & "'"
                 Else
-                    countQuery = "SELECT [Developed Elevations].[PointOrder], [Developed Elevations].[X], [Developed Elevations].[Y] FROM [Developed Elevations] WHERE [Developed Elevations].[ElevName]='" & SqlText(NurbsTable(i, 0)) & "'"
+                    countQuery = "SELECT [Developed Elevations].[PointOrder], [Developed Elevations].[X], [Developed Elevations].[Y] FROM [Developed Elevations] WHERE [Developed Elevations].[ElevName]='" & SqlText(ElevationNames(i, 0)) & "'"
                 End If
                 dbNurbsRow = New dbReader(dbConnect, countQuery)
                 dbNurbsRow.Open()
                 tmpRow = dbNurbsRow.GetTable()
-                SqlObject = dbNurbsRow.GetRowCount
+                PointCount = dbNurbsRow.GetRowCount
 
                 If dbCountingRecords = True Then
                     dbCount += CInt(tmpRow(0, 0))
                 Else
                     dev = New DevelopedElevation(tmpRow)
-                    dev.Name = NurbsTable(i, 0)
+                    dev.Name = ElevationNames(i, 0)
 
                     DevelopedElevations.Add(dev)
 
-                    RaiseEvent Increment(SqlObject)
+                    RaiseEvent Increment(PointCount)
                 End If
 
                 dbNurbsRow.Close()
