@@ -26,7 +26,7 @@ Public Class LoadCaseForm
         If resMan IsNot Nothing Then resMan.ReleaseAllResources()
     End Sub
     Private Sub LoadCaseForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim ctr As New Control
+        Dim ctr As Control
         Dim textname As String
         resMan = ResourceManager.CreateFileBasedResourceManager("Languages", My.Application.Info.DirectoryPath, Nothing)
         Me.Text = resMan.GetString(Me.Name, MainForm.language)

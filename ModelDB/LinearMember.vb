@@ -154,7 +154,7 @@ Imports ZalneLix
         Dim sql, sqlChk As String
         Dim dbRdr As dbReader
         Dim tableName As String
-        Dim tableNames As New ArrayList
+        Dim tableNames As ArrayList
         Dim chkrdr As dbReader
         Dim lf As Force
         Dim rws As ArrayList

@@ -53,12 +53,11 @@ Imports System.Windows.Forms
         Dim Table(,) As Object, ElevationNames(,) As Object, ForcesTable(,) As Object
         Dim dbSqlString As String
         Dim dbStories As ArrayList, dbRow As dbReader, dbNurbsRow As dbReader
-        Dim dbPoints As ArrayList
         Dim tmpRow(,) As Object
         Dim startNode As Node, endNode As Node
         Dim areaTable As Object
-        Dim dbLocalTablenames As New ArrayList
-        Dim dbTablenames As New ArrayList
+        Dim dbLocalTablenames As ArrayList
+        Dim dbTablenames As ArrayList
         Dim countQuery As String
         Dim dbDBVersion As Integer
         Dim dev As DevelopedElevation, i As Integer, iStory, j As Integer
@@ -68,17 +67,14 @@ Imports System.Windows.Forms
 
         Dim linearMemberKeyWord As String
 
-        dbStories = New ArrayList
         Nodes = New ArrayList
         LinearMemberList = New ArrayList
-        dbPoints = New ArrayList
         DevelopedElevations = New ArrayList
         Stories = New ArrayList
         AreaElementList = New ArrayList
 
         ' --- Build a string array of the Story Data table ---
 
-        dbSqlString = "SELECT COUNT(*) FROM [Story Data]"
         dbSqlString = "SELECT [Story Data].Story, [Story Data].Elevation FROM [Story Data]"
 
         ' --- Open the connection to the database ---
@@ -375,7 +371,7 @@ counter:
                 Dim areaElementType As String = ""
 
 
-                Dim Node As New Node
+                Dim Node As Node
                 For j = 0 To UBound(areaTable)
                     ' --- Define the type of element ---
                     Select Case CStr(areaTable(j, 0))(0)
@@ -432,7 +428,7 @@ counter:
     ''' Only table names are needed, so the query text is empty.
     ''' </summary>
     Private Function GetDBVersion(ByVal dbConnect As ADODB.Connection) As Integer
-        Dim dbLocalTablenames As New ArrayList
+        Dim dbLocalTablenames As ArrayList
         Dim dbTable As New dbReader(dbConnect, "")
 
         dbLocalTablenames = dbTable.GetTableNames
