@@ -50,35 +50,31 @@ Imports System.Windows.Forms
         dbCounting = dbCountingRecords
 
         Dim dbConnect As New ADODB.Connection
-        Dim Table(,) As Object, NurbsTable(,) As Object, ForcesTable(,) As Object
+        Dim Table(,) As Object, ElevationNames(,) As Object, ForcesTable(,) As Object
         Dim dbSqlString As String
         Dim dbStories As ArrayList, dbRow As dbReader, dbNurbsRow As dbReader
-        Dim dbPoints As ArrayList
         Dim tmpRow(,) As Object
         Dim startNode As Node, endNode As Node
         Dim areaTable As Object
-        Dim dbLocalTablenames As New ArrayList
-        Dim dbTablenames As New ArrayList
+        Dim dbLocalTablenames As ArrayList
+        Dim dbTablenames As ArrayList
         Dim countQuery As String
         Dim dbDBVersion As Integer
         Dim dev As DevelopedElevation, i As Integer, iStory, j As Integer
         Dim highest As Double, lowest As Double
         Dim ts As Story, topStory As Story, bottomStory As Story
-        Dim SqlObject As Object
+        Dim PointCount As Integer
 
         Dim linearMemberKeyWord As String
 
-        dbStories = New ArrayList
         Nodes = New ArrayList
         LinearMemberList = New ArrayList
-        dbPoints = New ArrayList
         DevelopedElevations = New ArrayList
         Stories = New ArrayList
         AreaElementList = New ArrayList
 
         ' --- Build a string array of the Story Data table ---
 
-        dbSqlString = "SELECT COUNT(*) FROM [Story Data]"
         dbSqlString = "SELECT [Story Data].Story, [Story Data].Elevation FROM [Story Data]"
 
         ' --- Open the connection to the database ---
@@ -148,33 +144,33 @@ Imports System.Windows.Forms
 
         If dbLocalTablenames.Contains("Developed Elevations") Then
             dbRow.Open()
-            NurbsTable = dbRow.GetTable
+            ElevationNames = dbRow.GetTable
             dbRow.Close()
 
-            For i = 0 To UBound(NurbsTable)
+            For i = 0 To UBound(ElevationNames)
 
                 ' --- Create DevelopedElevation object ---
 
                 If dbCountingRecords = True Then
                     ' Names go through SqlText so quotes inside them stay within the literal.
-                    countQuery = "SELECT COUNT(*) FROM [Developed Elevations] WHERE [Developed Elevations].[ElevName]='" & SqlText(NurbsTable(i, 0)) & "'"
+                    countQuery = "SELECT COUNT(*) FROM [Developed Elevations] WHERE [Developed Elevations].[ElevName]='" & SqlText(ElevationNames(i, 0)) & "'"
                 Else
-                    countQuery = "SELECT [Developed Elevations].[PointOrder], [Developed Elevations].[X], [Developed Elevations].[Y] FROM [Developed Elevations] WHERE [Developed Elevations].[ElevName]='" & SqlText(NurbsTable(i, 0)) & "'"
+                    countQuery = "SELECT [Developed Elevations].[PointOrder], [Developed Elevations].[X], [Developed Elevations].[Y] FROM [Developed Elevations] WHERE [Developed Elevations].[ElevName]='" & SqlText(ElevationNames(i, 0)) & "'"
                 End If
                 dbNurbsRow = New dbReader(dbConnect, countQuery)
                 dbNurbsRow.Open()
                 tmpRow = dbNurbsRow.GetTable()
-                SqlObject = dbNurbsRow.GetRowCount
+                PointCount = dbNurbsRow.GetRowCount
 
                 If dbCountingRecords = True Then
                     dbCount += CInt(tmpRow(0, 0))
                 Else
                     dev = New DevelopedElevation(tmpRow)
-                    dev.Name = NurbsTable(i, 0)
+                    dev.Name = ElevationNames(i, 0)
 
                     DevelopedElevations.Add(dev)
 
-                    RaiseEvent Increment(SqlObject)
+                    RaiseEvent Increment(PointCount)
                 End If
 
                 dbNurbsRow.Close()
@@ -375,7 +371,7 @@ counter:
                 Dim areaElementType As String = ""
 
 
-                Dim Node As New Node
+                Dim Node As Node
                 For j = 0 To UBound(areaTable)
                     ' --- Define the type of element ---
                     Select Case CStr(areaTable(j, 0))(0)
@@ -432,7 +428,7 @@ counter:
     ''' Only table names are needed, so the query text is empty.
     ''' </summary>
     Private Function GetDBVersion(ByVal dbConnect As ADODB.Connection) As Integer
-        Dim dbLocalTablenames As New ArrayList
+        Dim dbLocalTablenames As ArrayList
         Dim dbTable As New dbReader(dbConnect, "")
 
         dbLocalTablenames = dbTable.GetTableNames
