@@ -1013,17 +1013,19 @@ Public Class GeneralMethods
         End If
 
         'Criterion for the beam to RUPTURE, condition for strength
-        sigma_sup = W_sup * (Sign(W_sup) * If(NegativeMoment, -fyd, fyd) - NEd / Ae)
+        ' 1 in sagging and -1 in hogging, the sign of the moments sought.
+        Dim moment_sign As Integer = If(NegativeMoment, -1, 1)
+        sigma_sup = W_sup * (Sign(W_sup) * moment_sign * fyd - NEd / Ae)
         ' Each candidate, like sigma_sup above it, is the moment that brings one fibre to its
         ' design strength after the axial part NEd / Ae is taken off, in tension or in compression
         ' as the signs of its modulus and of the moment give. For example, W = 1.0E6 with fyd -
         ' NEd / Ae = 300 gives 3.0E8 in sagging, and W = -1.0E6 gives the same for a compressed
         ' top fibre with NEd = 0.
-        sigma_inf = y_inf * (Sign(y_inf) * If(NegativeMoment, -fyd, fyd) - NEd / Ae)
-        sigma_s1 = sign_factor_web * (Sign(sign_factor_web) * If(NegativeMoment, -fsd, fsd) - NEd / Ae)
-        sigma_s2 = sign_factor_web2 * (Sign(sign_factor_web2) * If(NegativeMoment, -fsd, fsd) - NEd / Ae)
-        sigma_fba = sign_factor_web3 * (Sign(sign_factor_web3) * If(NegativeMoment, -fcd, fcd) - NEd / (Ae * n))
-        sigma_fbp = sign_factor_web4 * (Sign(sign_factor_web4) * If(NegativeMoment, -fcd, fcd) - NEd / (Ae * n))
+        sigma_inf = y_inf * (Sign(y_inf) * moment_sign * fyd - NEd / Ae)
+        sigma_s1 = sign_factor_web * (Sign(sign_factor_web) * moment_sign * fsd - NEd / Ae)
+        sigma_s2 = sign_factor_web2 * (Sign(sign_factor_web2) * moment_sign * fsd - NEd / Ae)
+        sigma_fba = sign_factor_web3 * (Sign(sign_factor_web3) * moment_sign * fcd - NEd / (Ae * n))
+        sigma_fbp = sign_factor_web4 * (Sign(sign_factor_web4) * moment_sign * fcd - NEd / (Ae * n))
 
         If NegativeMoment Then
             ' For hogging the smallest magnitude is the largest negative value, so wrong-sign
