@@ -151,13 +151,18 @@ namespace EC3Lib
 		}
 
 		/// <summary>
-		/// Recomputed on every read from the current fields.
+		/// After Calculate or CalculateSimply, the moment they cached; otherwise recomputed on every
+		/// read from the current fields.
 		/// </summary>
 		public double Mcr
 		{
             get
             {
                 double retVal = 0;
+                if (this.m_Mcr != 0)
+                {
+                    return this.m_Mcr;
+                }
                 // Returns 0 instead of throwing for non-positive k, kw or L or invalid material or
                 // inertia. Callers treat 0 as "no result". Reading this before Material or Inertia
                 // is set throws, because both start null.

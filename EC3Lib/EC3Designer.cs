@@ -209,7 +209,7 @@ namespace EC3Lib
 			{
 				double res = 0;
 				if ( Anet > 0 && StressParams.Valid ())
-					res = 0.9 * Anet * StressParams.fy / StressParams.gammaM2;
+					res = 0.9 * Anet * StressParams.fu / StressParams.gammaM2;
 				return res;
 			}
 		}
@@ -648,7 +648,8 @@ namespace EC3Lib
 			{
 				double rho = 0;
 				double vyplrd = Vyplrd;
-				if ( vyplrd > 0)
+				// No reduction while the shear is at most half the plastic shear resistance.
+				if ( vyplrd > 0 && Math.Abs (Loads.Vy) > 0.5 * vyplrd)
 					rho = Math.Pow ((Math.Abs (Loads.Vy) / vyplrd) * 2 - 1, 2);
 				return rho;
 			}
@@ -660,7 +661,8 @@ namespace EC3Lib
 			{
 				double rho = 0;
 				double vzplrd = Vzplrd;
-				if ( vzplrd > 0)
+				// No reduction while the shear is at most half the plastic shear resistance.
+				if ( vzplrd > 0 && Math.Abs (Loads.Vz) > 0.5 * vzplrd)
 					rho = Math.Pow ((Math.Abs (Loads.Vz) / vzplrd) * 2 - 1, 2);
 				return rho;
 			}

@@ -61,10 +61,15 @@ namespace CSharp.Tests
                 Assert.Equal(50e6 / (628400 * 275), Cell(report, "ResistanceBendingMoment", "RatioY"), 4);
                 // Av = max(1.04 h tw, η hw tw) = 1.2 · 278.6 · 7.1 = 2373.67 mm², Vpl = Av fy / √3
                 Assert.Equal(2373.67 * 275 / Math.Sqrt(3), Cell(report, "ResistanceShear", "Vzplrd"), 0);
+                // 30 kN is below half of Vpl, so the shear does not reduce the moment resistance
+                Assert.Equal(628400 * 275, Cell(report, "ResistanceBendingShear", "Myvrd"), 0);
                 // λz = 6000 / 33.50 / 86.81 = 2.063, curve b: χ = 0.1982
                 Assert.Equal(0.1982 * 5381 * 275, Cell(report, "ResistanceBuckling", "NzbrdFlexural"), 500.0);
             }
             finally { form.Close(); }
+            // the net section in tension: 0.9 Anet fu / γM2
+            designer.Anet = 4000;
+            Assert.Equal(0.9 * 4000 * 430 / 1.25, designer.Nurd, 6);
         }
 
         [Fact]
@@ -91,6 +96,11 @@ namespace CSharp.Tests
             Assert.Equal(1.136, phi, 3);
             Assert.Equal(0.5970, BucklingReductionFactor.Calculate(phi, 1.0), 4);
             Assert.Equal(1.0, BucklingReductionFactor.Calculate(BucklingReductionFactor.CalcFactor_phi(0.34, 0.1), 0.1), 4);
+            // Mcr gives the moment a calculation with explicit values cached
+            MaterialParams steel = new MaterialParams(210000, 0.3, 12e-6);
+            BucklingMcr mcr = new BucklingMcr();
+            Assert.True(mcr.CalculateSimply(steel, 6000, 603.8e4, 1.26e11, 2.0e5, 0, 0));
+            Assert.Equal(BucklingMcr.CalculateMcrSimply(steel, 6000, 603.8e4, 1.26e11, 2.0e5, 0, 0), mcr.Mcr);
         }
 
         [Fact]
