@@ -556,9 +556,9 @@
         ' A web that is both stiffened and boxed matches no branch, so Needcheck stays False and
         ' ky = 1.
         If Not Me.Section.StiffenedWeb And Not Me.Section.BoxedWeb Then
-            Needcheck = d_over_tw / Me.Section.tw < 69 * eps
+            Needcheck = d_over_tw / Me.Section.tw > 69 * eps
         ElseIf Not Me.Section.StiffenedWeb And Me.Section.BoxedWeb Then
-            Needcheck = d_over_tw / Me.Section.tw < 124 * eps
+            Needcheck = d_over_tw / Me.Section.tw > 124 * eps
         ElseIf Me.Section.StiffenedWeb And Not Me.Section.BoxedWeb Then
             Dim a_over_d As Double = Me.Section.a_between_stiffeners / d_over_tw
             If a_over_d < 1 Then
@@ -568,7 +568,7 @@
             Else
                 ksy = 5.34 + 4 / a_over_d ^ 2
             End If
-            Needcheck = d_over_tw / Me.Section.tw < 30 * eps * Math.Sqrt(ksy)
+            Needcheck = d_over_tw / Me.Section.tw > 30 * eps * Math.Sqrt(ksy)
         End If
         If Not Me.Section.StiffenedWeb Then
             ksy = 5.34

@@ -54,6 +54,12 @@ Public Class ZalneLixTests
         Assert.InRange(b.MomentResistances(0, 1), 20497 * 0.99, 20497 * 1.01)
         Assert.Equal(273.23, b.ShearResistances(0, 1), 2)
         Assert.Equal(55.53, b.Stud.Resistance, 2)
+        ' A 0.35 web (d/tw = 27.86/0.35 = 79.6 > 69ε) buckles in shear: 79.6/(37.4·√5.34) = 0.921,
+        ' so ky = 1 − 0.625·(0.921 − 0.8) = 0.924 of the same Av·fyd/√3.
+        Dim slenderWeb As Beam = NewBeam("C25", True)
+        slenderWeb.Section.tw = 0.35
+        slenderWeb.CheckBeam()
+        Assert.Equal(0.9243 * 273.23, slenderWeb.ShearResistances(0, 1), 0)
         Assert.InRange(b.Vl(0), 250, 258)
         Assert.Equal({5, 5}, {b.StudRows(0) * b.StudColumns(0), b.StudRows(1) * b.StudColumns(1)})
         Assert.Equal(0.5025, b.d_construction_stage_ratio, 4)
