@@ -580,7 +580,7 @@ Public Class STLconnections
             connection.Data.gamaM2 = 1.25
             connection.Data.LeftWelds = Params.UserOptions.LeftWelds
             connection.Data.afl = Math.Max(CInt(0.5 * Math.Min(connection.Data.tplate_flange, connection.Data.Beam.tf)), 3)
-            connection.Data.afl = Math.Max(CInt(0.5 * Math.Min(connection.Data.tplate_web, connection.Data.Beam.tw)), 3)
+            connection.Data.aw = Math.Max(CInt(0.5 * Math.Min(connection.Data.tplate_web, connection.Data.Beam.tw)), 3)
             connection.Calculate()
 
 
@@ -1016,7 +1016,7 @@ Public Class STLconnections
                 Params.Connections(Params.current - 1, 1) = "EndPlateBeamColumn"
                 Params.Connections(Params.current - 1, 2) = Fail_LoadCases
                 Params.Connections(Params.current - 1, 3) = connection.Data.Column.SectionName + "-" + connection.Data.BeamRight.SectionName + "-" + connection.Data.BeamLeft.SectionName
-                Params.Connections(Params.current - 1, 4) = (connection.Data.EndPlateRight.RowsUp + connection.Data.EndPlateRight.ColumnsUp + connection.Data.EndPlateRight.RowsBeside * connection.Data.EndPlateRight.ColumnsBeside + connection.Data.EndPlateRight.RowsBelow * connection.Data.EndPlateRight.ColumnsBelow + (connection.Data.EndPlateLeft.RowsUp + connection.Data.EndPlateLeft.ColumnsUp + connection.Data.EndPlateLeft.RowsBeside * connection.Data.EndPlateLeft.ColumnsBeside + connection.Data.EndPlateLeft.RowsBelow * connection.Data.EndPlateLeft.ColumnsBelow)).ToString
+                Params.Connections(Params.current - 1, 4) = (connection.Data.EndPlateRight.RowsUp * connection.Data.EndPlateRight.ColumnsUp + connection.Data.EndPlateRight.RowsBeside * connection.Data.EndPlateRight.ColumnsBeside + connection.Data.EndPlateRight.RowsBelow * connection.Data.EndPlateRight.ColumnsBelow + (connection.Data.EndPlateLeft.RowsUp * connection.Data.EndPlateLeft.ColumnsUp + connection.Data.EndPlateLeft.RowsBeside * connection.Data.EndPlateLeft.ColumnsBeside + connection.Data.EndPlateLeft.RowsBelow * connection.Data.EndPlateLeft.ColumnsBelow)).ToString
 
             End If
 
@@ -1160,7 +1160,7 @@ Public Class STLconnections
                 Params.Connections(Params.current - 1, 1) = "EndPlate_Beam_Splices"
                 Params.Connections(Params.current - 1, 2) = Fail_LoadCases
                 Params.Connections(Params.current - 1, 3) = connection.Data.Beam.SectionName
-                Params.Connections(Params.current - 1, 4) = (connection.Data.EndPlate.RowsUp + connection.Data.EndPlate.ColumnsUp + connection.Data.EndPlate.RowsBeside * connection.Data.EndPlate.ColumnsBeside + connection.Data.EndPlate.RowsBelow * connection.Data.EndPlate.ColumnsBelow).ToString
+                Params.Connections(Params.current - 1, 4) = (connection.Data.EndPlate.RowsUp * connection.Data.EndPlate.ColumnsUp + connection.Data.EndPlate.RowsBeside * connection.Data.EndPlate.ColumnsBeside + connection.Data.EndPlate.RowsBelow * connection.Data.EndPlate.ColumnsBelow).ToString
             End If
 
         Catch
@@ -1382,7 +1382,7 @@ Public Class STLconnections
                 Params.Connections(Params.current - 1, 1) = "BasePlate"
                 Params.Connections(Params.current - 1, 2) = Fail_LoadCases
                 Params.Connections(Params.current - 1, 3) = connection.Data.Column.SectionName
-                Params.Connections(Params.current - 1, 4) = (connection.Data.BasePlate.RowsUp + connection.Data.BasePlate.ColumnsUp + connection.Data.BasePlate.RowsBeside * connection.Data.BasePlate.ColumnsBeside + connection.Data.BasePlate.RowsBelow * connection.Data.BasePlate.ColumnsBelow).ToString
+                Params.Connections(Params.current - 1, 4) = (connection.Data.BasePlate.RowsUp * connection.Data.BasePlate.ColumnsUp + connection.Data.BasePlate.RowsBeside * connection.Data.BasePlate.ColumnsBeside + connection.Data.BasePlate.RowsBelow * connection.Data.BasePlate.ColumnsBelow).ToString
             End If
 
         Catch

@@ -104,7 +104,7 @@ Public Class ConnectionTests
         Dim row = Function(name As String) Enumerable.Range(0, params.count).First(Function(i) params.Connections(i, 0) = name)
         Dim cleat As Integer = row("HEB240 - IPE300 [double cleat]"), endplate As Integer = row("HEB240 - IPE300 - IPE300 [endplate beam column]")
         Assert.Equal({"-3. COMB1-6. COMB1-9. COMB1", "6"}, {params.Connections(cleat, 2), params.Connections(cleat, 4)})
-        Assert.Equal({"", "14"}, {params.Connections(endplate, 2), params.Connections(endplate, 4)})
+        Assert.Equal({"", "12"}, {params.Connections(endplate, 2), params.Connections(endplate, 4)})
     End Sub
 
     <Fact> Public Sub CancellingTheLoadCasesStopsTheDesign()

@@ -154,7 +154,7 @@ namespace ECPraxis3JSolver
         public PlateBoltsValues WebPlate = new PlateBoltsValues(), FlangePlate = new PlateBoltsValues();
         public Boltvalues WebBolts = new Boltvalues(), FlangeBolts = new Boltvalues();
         public bool LeftWelds;
-        public double gap, aplate_web, bplate_web, tplate_web, aplate_flange, bplate_flange, tplate_flange, afl, gamaM0, gamaM2;
+        public double gap, aplate_web, bplate_web, tplate_web, aplate_flange, bplate_flange, tplate_flange, afl, aw, gamaM0, gamaM2;
     }
 
     [Serializable]
