@@ -72,7 +72,7 @@ namespace openglFramework
 				AutocadColorTable[i*10+8] = Color.FromArgb((int)(AutocadColorTable[i*10].R * 0.3), (int)(AutocadColorTable[i*10].G * 0.3), (int)(AutocadColorTable[i*10].B * 0.3));
 			}
 
-			// Lighter tints at i*10+1. These are not used as inputs by the loop that follows.
+			// Lighter tints at i*10+1. The loop that follows scales them.
 			AutocadColorTable[11] = Color.FromArgb(255, 127, 127);
 			AutocadColorTable[21] = Color.FromArgb(255, 159, 127);
 			AutocadColorTable[31] = Color.FromArgb(255, 191, 127);
@@ -98,14 +98,13 @@ namespace openglFramework
 			AutocadColorTable[231] = Color.FromArgb(255, 127, 191);
 			AutocadColorTable[241] = Color.FromArgb(255, 127, 159);
 
-			// Fills the odd slots i*10+3..+9 with the same factors, still applied to base entry
-			// i*10.
+			// Fills the odd slots i*10+3..+9 with the same factors, applied to tint entry i*10+1.
 			for(int i=1;i<25;i++)
 			{
-				AutocadColorTable[i*10+3] = Color.FromArgb((int)(AutocadColorTable[i*10].R * 0.8), (int)(AutocadColorTable[i*10].G * 0.8), (int)(AutocadColorTable[i*10].B * 0.8));
-				AutocadColorTable[i*10+5] = Color.FromArgb((int)(AutocadColorTable[i*10].R * 0.6), (int)(AutocadColorTable[i*10].G * 0.6), (int)(AutocadColorTable[i*10].B * 0.6));
-				AutocadColorTable[i*10+7] = Color.FromArgb((int)(AutocadColorTable[i*10].R * 0.5), (int)(AutocadColorTable[i*10].G * 0.5), (int)(AutocadColorTable[i*10].B * 0.5));
-				AutocadColorTable[i*10+9] = Color.FromArgb((int)(AutocadColorTable[i*10].R * 0.3), (int)(AutocadColorTable[i*10].G * 0.3), (int)(AutocadColorTable[i*10].B * 0.3));
+				AutocadColorTable[i*10+3] = Color.FromArgb((int)(AutocadColorTable[i*10+1].R * 0.8), (int)(AutocadColorTable[i*10+1].G * 0.8), (int)(AutocadColorTable[i*10+1].B * 0.8));
+				AutocadColorTable[i*10+5] = Color.FromArgb((int)(AutocadColorTable[i*10+1].R * 0.6), (int)(AutocadColorTable[i*10+1].G * 0.6), (int)(AutocadColorTable[i*10+1].B * 0.6));
+				AutocadColorTable[i*10+7] = Color.FromArgb((int)(AutocadColorTable[i*10+1].R * 0.5), (int)(AutocadColorTable[i*10+1].G * 0.5), (int)(AutocadColorTable[i*10+1].B * 0.5));
+				AutocadColorTable[i*10+9] = Color.FromArgb((int)(AutocadColorTable[i*10+1].R * 0.3), (int)(AutocadColorTable[i*10+1].G * 0.3), (int)(AutocadColorTable[i*10+1].B * 0.3));
 			}
 
 			// Grey ramp at 250..255, assigned last.

@@ -1141,12 +1141,12 @@ namespace openglFramework.Standard
 
             m.vertices = (float[,])this.vertices.Clone();
             m.vertices2D = (float[,])this.vertices2D.Clone();
-            m.vertexNormals = (float[,])this.vertexNormals.Clone();
+            if (this.vertexNormals != null) m.vertexNormals = (float[,])this.vertexNormals.Clone();
 
             if (this.faceNormals != null) m.faceNormals = (float[,])this.faceNormals.Clone();
             
             m.vIndices = (int[,])this.vIndices.Clone();
-            m.nIndices = (int[,])this.nIndices.Clone();
+            if (this.nIndices != null) m.nIndices = (int[,])this.nIndices.Clone();
 
             m.smoothingAngle = this.smoothingAngle;
             m.color = color;

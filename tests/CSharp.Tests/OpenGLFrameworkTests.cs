@@ -93,6 +93,8 @@ namespace CSharp.Tests
             Near(Box(written[3]), Box((Entity)read[3]), 0.05f);
             Assert.Equal(polyline.Vertices, ((Entity)read[4]).Vertices);
             Assert.Equal(Color.Yellow.ToArgb(), ((Entity)read[1]).Color.ToArgb());
+            // slot 13 is the tint at 11, (255, 127, 127), scaled by 0.8
+            Assert.Equal(Color.FromArgb(204, 101, 101).ToArgb(), dxf.GetStandardColor(13).ToArgb());
         }
 
         // Entities, their D and P sections written as a file writer would.
@@ -197,6 +199,8 @@ namespace CSharp.Tests
             foreach (string line in obj)
                 if (line.StartsWith("v")) mesh.ReadVertex(line); else mesh.ReadTriangle(line, 0, 0);
             mesh.SetMaterial(new MeshSmoothMaterial { diffuse = new float[] { 1, 0.5f, 0 } });
+            // read without normals, it duplicates before any are calculated
+            Assert.Equal(4, ((MeshSmooth)mesh.Duplicate()).nVertices);
 
             WithViewer(viewer => viewer.AddEntity(mesh), viewer =>
             {
