@@ -224,11 +224,12 @@ Public Class ActionDispatcher
         Dim i = 0
         For Each obj As CustomEntity In MainForm.entities
             ' Selection is restored by position, so the rebuilt control entities must come out in
-            ' the same order as MainForm.entities, and there must be at least as many of them.
-            If obj.Selected = True And i < MainForm.entities.Count Then
+            ' the same order as MainForm.entities. Entities past the end of the control's list are
+            ' skipped.
+            If obj.Selected = True And i < OpenGLControlProfessional1.entities.Count Then
                 controlEntity = OpenGLControlProfessional1.entities(i)
                 controlEntity.Selected = True
-            ElseIf i < MainForm.entities.Count Then
+            ElseIf i < OpenGLControlProfessional1.entities.Count Then
                 controlEntity = OpenGLControlProfessional1.entities(i)
                 controlEntity.Selected = False
             End If

@@ -250,7 +250,7 @@ Partial Public Class MainForm
                                 ' (5,4,3) give t = 0, g = 0, h = -20, i = 60, so any point with z
                                 ' = 3 evaluates to 0.
                                 t = b * f - e * c
-                                g = a * f - c * d
+                                g = c * d - a * f
                                 h = a * e - d * b
                                 i = -(t * Node2.X + g * Node2.Y + h * Node2.Z)
                                 ' con el nodo I calculo si esta dentro del area

@@ -26,7 +26,7 @@ Partial Public Class MainForm
             Me.Cursor = Cursors.WaitCursor
             ' The progress handler is detached for the save, so Increment events raised while
             ' saving do not drive the marquee progress bar; it is attached again once Save
-            ' returns.
+            ' returns, or fails.
             RemoveHandler Model.Increment, AddressOf IncrementProgressBar
 
             ' SaveOpen writes the design parameters together with the model, so params must belong
@@ -34,9 +34,19 @@ Partial Public Class MainForm
             Dim project As New SaveOpen
             project.Params = params
             project.Model = Model
+            Try
+                project.Save(ECPraxisSave.FileName)
+            Catch ex As Exception
+                ' A failed save keeps the file name and the changed flag, as SaveECPFile does.
+                AddHandler Model.Increment, AddressOf IncrementProgressBar
+                StatusProgress.Visible = False
+                StatusProgress.Style = ProgressBarStyle.Blocks
+                OutputLine(resMan.GetString("SaveError", language))
+                Me.Cursor = Cursors.Default
+                Exit Sub
+            End Try
             CurrentECPFileName = ECPraxisSave.FileName
             ECPFileChanged = False
-            project.Save(ECPraxisSave.FileName)
 
             AddHandler Model.Increment, AddressOf IncrementProgressBar
 
@@ -640,8 +650,8 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' ok_to_close is set to False only when the user cancels the Save As dialog; the caller can
-    ''' then abort closing.
+    ''' ok_to_close is set to False when the user cancels the Save As dialog or the save fails; the
+    ''' caller can then abort closing.
     ''' </summary>
     Private Sub SaveECPFile(Optional ByRef ok_to_close As Boolean = True)
         Try
@@ -663,9 +673,9 @@ Partial Public Class MainForm
                 Dim project As New SaveOpen
                 project.Params = params
                 project.Model = Model
-                ' The changed flag is cleared and the file name recorded before Save is called.
-                ECPFileChanged = False
+                ' The changed flag is cleared only once Save returns, so a failed save keeps it.
                 project.Save(CurrentECPFileName)
+                ECPFileChanged = False
 
                 AddHandler Model.Increment, AddressOf IncrementProgressBar
 
@@ -692,9 +702,9 @@ Partial Public Class MainForm
                     Dim project As New SaveOpen
                     project.Params = params
                     project.Model = Model
+                    project.Save(ECPraxisSave.FileName)
                     CurrentECPFileName = ECPraxisSave.FileName
                     ECPFileChanged = False
-                    project.Save(ECPraxisSave.FileName)
 
                     AddHandler Model.Increment, AddressOf IncrementProgressBar
 
@@ -711,6 +721,8 @@ Partial Public Class MainForm
 
             Me.Text = "EC Praxis - " & CurrentECPFileName.Substring(CurrentECPFileName.LastIndexOf("\") + 1, CurrentECPFileName.Length - CurrentECPFileName.LastIndexOf("\") - 1)
         Catch ex As Exception
+            ok_to_close = False
+            AddHandler Model.Increment, AddressOf IncrementProgressBar
             StatusProgress.Visible = False
             StatusProgress.Style = ProgressBarStyle.Blocks
             OutputLine(resMan.GetString("SaveError", language))

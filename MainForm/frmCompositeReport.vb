@@ -169,10 +169,12 @@ Public Class frmCompositeReport
             _Dataset = New DataSet
             _DataAdapter = New OleDbDataAdapter(_countQuery, _connection)
             _DataAdapter.Fill(_Dataset, "PrintData")
-            ' Only a count of exactly one ends the write here, so an existing row keeps its stored
-            ' values. Zero rows, or more than one, go on to the insert. Exit Sub still runs the
-            ' Finally block, so the connection is closed.
-            If _Dataset.Tables(0).Rows(0)(0).ToString = "1" Then Exit Sub
+            ' The row of an earlier click on this working file is deleted, so the insert below
+            ' writes the values entered now.
+            If _Dataset.Tables(0).Rows(0)(0).ToString = "1" Then
+                _Command = New OleDbCommand("DELETE FROM [PrintData]", _connection)
+                _Command.ExecuteNonQuery()
+            End If
             _insertQuery = _
                    "INSERT INTO [PrintData] ([ID],[ProjectName],[EmployerName],[EngineerName],[Location],[Date],[PrintGeneralData],[PrintProjectElements],[PrintAnalysisDescription],[PrintAnalysisResults]) VALUES (?,?,?,?,?,?,?,?,?,?)"
             _Command = New OleDbCommand(_insertQuery, _connection)

@@ -250,8 +250,36 @@ Public Class MainFormTests
                 Click("mnuItemBeams")
                 open(saved)
                 Assert.DoesNotContain(Main.Model.LinearMemberList.Cast(Of LinearMember)(), Function(lm) lm.IsSelected)
+                ' A save that fails (here into a file, not a folder) keeps the changes marked.
+                Dim changed As FieldInfo = GetType(Global.MainForm.MainForm).GetField("ECPFileChanged", BindingFlags.NonPublic Or BindingFlags.Instance)
+                changed.SetValue(Main, True)
+                fileName.SetValue(Main, IO.Path.Combine(saved, "x.ecp"))
+                Click("mnuItemSave")
+                Assert.True(CBool(changed.GetValue(Main)))
                 open(demo)
                 IO.File.Delete(saved)
             End Sub)
+    End Sub
+
+    ''' <summary>
+    ''' A beam across a ramp that rises along Y, z = 3 + y/2, lies on it and is linked to it.
+    ''' </summary>
+    <Fact> Public Sub BeamOnAreaLinksABeamOnAnInclinedRamp()
+        Dim p = Function(x As Double, y As Double, z As Double) New Node With {.X = x, .Y = y, .Z = z}
+        Dim story As New Story({"STORY1", 4.0})
+        Dim beam As New LinearMember With {.Type = "Beam", .Story = story, .INode = p(0, 2, 4), .JNode = p(5, 2, 4)}
+        Dim ramp As New AreaElement With {.Story = "STORY1", .AreaType = "Ramp"}
+        ramp.NodesList.AddRange({p(0, 0, 3), p(5, 0, 3), p(5, 4, 5), p(0, 4, 5)})
+        Run(Sub()
+                Dim demo As Model = Main.Model
+                Main.Model = New Model With {.LinearMemberList = New ArrayList({beam}), .AreaElementList = New ArrayList({ramp})}
+                Try
+                    GetType(Global.MainForm.MainForm).GetMethod("BeamOnArea", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, Nothing)
+                Finally
+                    Main.Model = demo
+                End Try
+            End Sub)
+        Assert.Equal({0, 0}, {beam.INode.Area, beam.JNode.Area})
+        Assert.Equal(New ArrayList({0}), ramp.BeamList)
     End Sub
 End Class

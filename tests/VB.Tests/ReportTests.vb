@@ -79,7 +79,14 @@ Public Class ReportTests
         Dim beam As ZalneLix.Beam = ZalneLixTests.NewBeam("C25", True)
         beam.CheckBeam()
         mf.Model.DesignedCompositeBeams = New ArrayList({beam})
+        Dim first As String = Nothing
         OnceShown(Of Global.MainForm.frmCompositeReport)(Sub(f)
+                                                            Find(Of Button)(f, "btnCompositeBeamResults").PerformClick()
+                                                            ' A second request after an edit shows the edit, not the first one's row.
+                                                            Dim firstPreview As Form = Application.OpenForms.OfType(Of Global.MainForm.frmCompositeReportPreview)().Single()
+                                                            first = Cell(firstPreview, "PrintData", "ProjectName")
+                                                            firstPreview.Close()
+                                                            Find(Of TextBox)(f, "TextBox1").Text = "Renamed frame"
                                                             Find(Of Button)(f, "btnCompositeBeamResults").PerformClick()
                                                             f.Close()
                                                         End Sub)
@@ -89,7 +96,7 @@ Public Class ReportTests
             Assert.Equal({"B1", "STORY1", "False"}, {Cell(preview, "Beam", "Label"), Cell(preview, "Beam", "Story"), Cell(preview, "Results_beam", "HasFailed")})
             ' The governing moment: mid-span, 300 cm from the start.
             Assert.Equal({"COMB1", "300"}, {Cell(preview, "MomentChecking", "Load"), Cell(preview, "MomentChecking", "Loc")})
-            Assert.Equal({"Two-story frame", "True"}, {Cell(preview, "PrintData", "ProjectName"), Cell(preview, "PrintData", "PrintAnalysisResults")})
+            Assert.Equal({"Two-story frame", "Renamed frame", "True"}, {first, Cell(preview, "PrintData", "ProjectName"), Cell(preview, "PrintData", "PrintAnalysisResults")})
         Finally
             preview.Close()
         End Try
