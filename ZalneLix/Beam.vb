@@ -230,6 +230,7 @@
             ' 0.4*-80 = -72. Only the last load's delta survives the loop, and it is used at the
             ' construction-stage check.
             Me.delta = alpha1 * Me.Moments(i - 1, 0) + alpha2 * Me.Moments(i - 1, Me.Moments.GetLength(1) - 1)
+            Dim Mstart As Double = Me.Moments(i - 1, 0)
 
             ' A hogging end moment is cut by alpha, e.g. class 1 turns -100 into -60. Moments is
             ' overwritten in place, so every later step and any repeated CheckBeam call sees the
@@ -244,17 +245,18 @@
 
             M_combined = ((-1) * Me.Moments(i - 1, Me.Moments.GetLength(1) - 1) + Me.Moments(i - 1, 0)) / Me.L
             x = 0
-            ' Only interior stations are adjusted, and x is the distance from the start. A sagging
-            ' moment is lowered by y and clamped at 0; hogging interior moments are left as they
-            ' are.
+            ' Only interior stations are adjusted, and x is the distance from the start. y is the rise
+            ' of the line between the end moments, e.g. ends -100 and -100 cut to -60 give y = 40 at
+            ' every station. A sagging moment is raised by y and clamped at 0; hogging interior
+            ' moments are left as they are.
             For l = 1 To Me.Moments.GetLength(1) - 2
                 x += Me.StationLengths(l - 1)
-                Dim MmaxEstimated As Double = Mmid * x - (Me.Moments(i - 1, 0) / 0.6)
+                Dim MmaxEstimated As Double = Mmid * x - Mstart
                 Dim MminEstimated As Double = M_combined * x - (Me.Moments(i - 1, 0))
                 y = MmaxEstimated - MminEstimated
 
                 If Me.Moments(i - 1, l) > 0 Then
-                    Me.Moments(i - 1, l) = Me.Moments(i - 1, l) - y
+                    Me.Moments(i - 1, l) = Me.Moments(i - 1, l) + y
                     If Me.Moments(i - 1, l) < 0 Then
                         Me.Moments(i - 1, l) = 0
                     End If
@@ -521,12 +523,10 @@
         Dim fsd As Double = Me.mat.fys / Me.Saf_factors.gama_s
 
         cy = GeneralMethods.Classification(Me.Section, NEd, MEd, Me.mat, Me.Saf_factors)
-        ' Every call fills the whole D_plus/Z_plus/Z_minus row for this load from the current
-        ' station's MEd and NEd. After CheckBeam's station loop the row holds the values for the
-        ' last station's forces. Each call also overwrites Mrd before the choice below.
-        For i = 1 To Me.Stations
-            GeneralMethods.PlasticAnalysis(Nothing, Me.SlabSection.CompositeSlab, Me.Section, MEd, NEd, Me.mat, Me.Saf_factors, Mrd, False, Me.D_plus(load, i - 1), Me.Z_plus(load, i - 1), Me.Z_minus(load, i - 1))
-        Next
+        ' Each call fills this station's D_plus/Z_plus/Z_minus from its own MEd and NEd, and also
+        ' overwrites Mrd before the choice below.
+        i = data.Station
+        GeneralMethods.PlasticAnalysis(Nothing, Me.SlabSection.CompositeSlab, Me.Section, MEd, NEd, Me.mat, Me.Saf_factors, Mrd, False, Me.D_plus(load, i - 1), Me.Z_plus(load, i - 1), Me.Z_minus(load, i - 1))
         If cy > 2 Or cy = 0 Then
             GeneralMethods.ElasticAnalysis(Nothing, Me.SlabSection.CompositeSlab, Me.LongTermLoading, Me.Section, MEd < 0, NEd, MEd, Me.mat, Me.Saf_factors, Mrd, False)
         End If
@@ -595,8 +595,8 @@
 
         Tmax = Me.Section.Av * fyd / Math.Sqrt(3)
         Vrd = ky * Tmax
-        ' Negative or small shear always gives a ratio of 0 here, so the interaction check passes.
-        If VEd <= 0.5 * Vrd Then
+        ' Shear of either sign up to half of Vrd gives a ratio of 0, so the interaction check passes.
+        If Math.Abs(VEd) <= 0.5 * Vrd Then
             ShearMomentInteractionCapacity = 0
         Else
             Dim Mnd As Double
@@ -610,7 +610,7 @@
 
             ' At VEd/Vrd = 0.75 the factor is 1 - 0.5^2 = 0.75. At VEd = Vrd the resistance falls
             ' to Mrd1.
-            ShearMomentInteractionCapacity = MEd / (Mrd1 + (Mrd - Mrd1) * (1 - (2 * VEd / Vrd - 1) ^ 2))
+            ShearMomentInteractionCapacity = MEd / (Mrd1 + (Mrd - Mrd1) * (1 - (2 * Math.Abs(VEd) / Vrd - 1) ^ 2))
         End If
 
     End Sub
@@ -698,9 +698,9 @@
         For i = 1 To Me.Stations - 1
             SL = Me.StationLengths(i - 1)
             Vl = Me.Vl(i - 1)
-            ' Example: Vl 250, ratio 1, resistance 60 gives 4 + 1 = 5 studs. An exact multiple
-            ' such as 240 also gives 5.
-            Me.NeededStudsCount(i - 1) = (GeneralMethods.GetIntegerPart((Vl * Me.AnalysisParams.MaxStudRatio) / Me.Stud.Resistance)) + 1
+            ' Example: Vl 250 (or -250), ratio 1, resistance 60 gives 4 + 1 = 5 studs. An exact
+            ' multiple such as 240 also gives 5.
+            Me.NeededStudsCount(i - 1) = (GeneralMethods.GetIntegerPart((Math.Abs(Vl) / Me.AnalysisParams.MaxStudRatio) / Me.Stud.Resistance)) + 1
             If i < Me.Stations - 1 Then
                 total += Me.StationLengths(i - 1)
                 StationOne += StationLengths(i - 1 + 1)
@@ -788,8 +788,8 @@
         End If
 
         Dim FlagforColumns As Boolean = False
-        ' The loop ends only when the ratio reaches MaxStudRatio or when rows equal rowTest and
-        ' cols equal colTest. It adds columns while they fit at mine1 spacing and below max_cols,
+        ' The loop ends only when the ratio reaches MaxStudRatio or when rows reach rowTest and
+        ' cols reach colTest. It adds columns while they fit at mine1 spacing and below max_cols,
         ' and only then adds rows.
         While StudRatio(rows, cols, _Vl) > Me.AnalysisParams.MaxStudRatio
 
@@ -807,8 +807,8 @@
             If FlagforColumns And rowTest > rows Then
                 rows += 1
             End If
-            If rowTest = rows Then
-                If colTest = cols Then
+            If rowTest <= rows Then
+                If colTest <= cols Then
                     Exit While
                 End If
             End If
@@ -956,7 +956,7 @@
                 Case 20
                     Return 24
                 Case 25
-                    Return 10
+                    Return 20
                 Case 32
                     Return 16
             End Select

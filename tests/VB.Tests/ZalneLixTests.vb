@@ -62,6 +62,8 @@ Public Class ZalneLixTests
         Assert.Equal(0.9243 * 273.23, slenderWeb.ShearResistances(0, 1), 0)
         Assert.InRange(b.Vl(0), 250, 258)
         Assert.Equal({5, 5}, {b.StudRows(0) * b.StudColumns(0), b.StudRows(1) * b.StudColumns(1)})
+        ' The second half's shear flow is negative and needs as many studs.
+        Assert.Equal({5, 5}, b.NeededStudsCount)
         Assert.Equal(0.5025, b.d_construction_stage_ratio, 4)
         Assert.False(b.HasFailed)
         ' Ten times the live load breaks the deflection limit L/250.
@@ -77,6 +79,35 @@ Public Class ZalneLixTests
         b.CheckBeam()
         Assert.Equal(55.53, b.Stud.Resistance, 2)
         Assert.InRange(b.MomentResistances(0, 1), 34535 * 0.99, 34535 * 1.01)
+        ' A hogging start of -5000 on a class 3 section (a 0.6 bottom flange, c/t = 11.9) is cut by
+        ' 0.2 to -4000, which raises the line between the end moments, and the span moment, by 500 at
+        ' midspan. The first segment, from hogging to sagging, takes the steel tension of the span
+        ' section and the bar tension of the support section, each from its own moment.
+        b = NewBeam("C25", True)
+        b.Section.tfu = 0.6
+        b.Moments(0, 0) = -5000
+        b.CheckBeam()
+        Assert.Equal({-4000.0, 14000.0, 0.0}, {b.Moments(0, 0), b.Moments(0, 1), b.Moments(0, 2)})
+        Dim mrd, zPlus, zMinus As Double
+        GeneralMethods.PlasticAnalysis(Nothing, True, b.Section, 14000, 0, b.mat, b.Saf_factors, mrd, False, 0, zPlus, 0)
+        GeneralMethods.PlasticAnalysis(Nothing, True, b.Section, -4000, 0, b.mat, b.Saf_factors, mrd, False, 0, 0, zMinus)
+        Assert.Equal((zPlus + zMinus) * b.lamda, b.Vl(0), 6)
+        ' A shear of -200 at midspan is past half of VRd (273.23), so the moment there is checked
+        ' against a reduced resistance; 25 mm bars at a 0.3 mm crack width take σs = 20, so
+        ' ρmin = 0.8·0.9·0.3/20.
+        b = NewBeam("C25", True)
+        b.ShearForces(0, 1) = -200
+        b.Section.d_reinf = 2.5
+        b.CheckBeam()
+        Assert.True(b.ShearMomentInteractionCapacity(0, 1) > 13500 / 20497)
+        Assert.Equal(0.0108, b.rmin, 6)
+        ' Studs too weak for any layout, forced into three rows where two fit: the search ends when
+        ' no more columns fit, and the beam fails.
+        b = NewBeam("C25", True)
+        b.Stud.fu = 0.01
+        b.OverrideStudRows = True : b._StudRows = 3
+        b.CheckBeam()
+        Assert.True(b.HasFailed)
     End Sub
 
     ''' <summary>
