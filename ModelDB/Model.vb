@@ -590,13 +590,13 @@ counter:
                 End If
             Next
             Dim node1 As Node, node2 As Node, node3 As Node, node4 As Node
-            ' The slab edges taken are 1-2, 2-3, 3-4 and 4-1 of the area indexed by INode.Area, so
-            ' the area needs at least four corners.
+            ' The slab edges taken are 1-2, 2-3, 3-4 and 4-1 of the area indexed by INode.Area; a
+            ' three-corner area has no node4, and its third edge closes at node1.
             Dim areaElement As AreaElement = AreaElementList(beam.INode.Area)
             node1 = areaElement.NodesList(0)
             node2 = areaElement.NodesList(1)
             node3 = areaElement.NodesList(2)
-            node4 = areaElement.NodesList(3)
+            node4 = If(areaElement.NodesList.Count > 3, areaElement.NodesList(3), Nothing)
 
             Dim na As Double = node1.X
             Dim nb As Double = node1.Y
@@ -616,8 +616,8 @@ counter:
 
             Dim na3 As Double = node3.X
             Dim nb3 As Double = node3.Y
-            Dim nc3 As Double = node4.X
-            Dim nd3 As Double = node4.Y
+            Dim nc3 As Double = If(node4, node1).X
+            Dim nd3 As Double = If(node4, node1).Y
             beamAngle1 = 0
             Dim kEdge3 As Double, dEdge3 As Double
             Vectors.GetLineCoefficients(na3, nb3, nc3, nd3, kEdge3, dEdge3, beamAngle1)
@@ -667,7 +667,7 @@ counter:
                 node1 = areaElement.NodesList(0)
                 node2 = areaElement.NodesList(1)
                 node3 = areaElement.NodesList(2)
-                node4 = areaElement.NodesList(3)
+                node4 = If(areaElement.NodesList.Count > 3, areaElement.NodesList(3), Nothing)
 
                 na = node1.X
                 nb = node1.Y
@@ -685,8 +685,8 @@ counter:
 
                 na3 = node3.X
                 nb3 = node3.Y
-                nc3 = node4.X
-                nd3 = node4.Y
+                nc3 = If(node4, node1).X
+                nd3 = If(node4, node1).Y
                 beamAngle1 = 0
                 Vectors.GetLineCoefficients(na3, nb3, nc3, nd3, kEdge3, dEdge3, beamAngle1)
                 If Not node4 Is Nothing Then

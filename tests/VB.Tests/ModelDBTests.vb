@@ -139,5 +139,13 @@ Public Class ModelDBTests
             Dim w As Double = If(label = "B12", 200, 100)
             Assert.Equal({w, w, w}, lm.CompositeBeam.Beam.beff)
         Next
+        ' A three-corner slab closes at its first corner: on (0,0), (6,0), (0,8) B9 is still bound
+        ' by B12 at 3, the hypotenuse lying no nearer.
+        Dim b9 As LinearMember = TestModel.Member(m, "STORY1", "B9")
+        Dim triangle As New AreaElement
+        triangle.NodesList.AddRange({New Node With {.X = 0, .Y = 0}, New Node With {.X = 6, .Y = 0}, New Node With {.X = 0, .Y = 8}})
+        b9.INode.Area = m.AreaElementList.Add(triangle) : b9.JNode.Area = b9.INode.Area
+        m.SetEffectiveWidthForCompositeLinearMember(b9)
+        Assert.Equal({100.0, 100.0, 100.0}, b9.CompositeBeam.Beam.beff)
     End Sub
 End Class
