@@ -452,12 +452,12 @@ Partial Public Class MainForm
     Private Sub OpenECPFile(ByVal path As String)
         Dim i As Integer
         ' Bounds start at the opposite extremes so the first node sets both min and max.
-        Dim Xmax As Integer = Integer.MinValue
-        Dim Ymax As Integer = Integer.MinValue
-        Dim Zmax As Integer = Integer.MinValue
-        Dim Xmin As Integer = Integer.MaxValue
-        Dim Ymin As Integer = Integer.MaxValue
-        Dim Zmin As Integer = Integer.MaxValue
+        Dim Xmax As Double = Double.MinValue
+        Dim Ymax As Double = Double.MinValue
+        Dim Zmax As Double = Double.MinValue
+        Dim Xmin As Double = Double.MaxValue
+        Dim Ymin As Double = Double.MaxValue
+        Dim Zmin As Double = Double.MaxValue
 
         Me.Cursor = Cursors.WaitCursor
 
@@ -540,8 +540,11 @@ Partial Public Class MainForm
             Zmax = Math.Max(Zmax, nd.Z)
         Next
 
-        ' The length of the bounding-box diagonal; spans of 3, 4 and 12 give 13.
-        Model.MaxModelDistance = Math.Sqrt((Xmax - Xmin) ^ 2 + (Ymax - Ymin) ^ 2 + (Zmax - Zmin) ^ 2)
+        ' The length of the bounding-box diagonal; spans of 3, 4 and 12 give 13. A model with no
+        ' nodes keeps the previous value, as the import does.
+        If Xmax >= Xmin Then
+            Model.MaxModelDistance = Math.Sqrt((Xmax - Xmin) ^ 2 + (Ymax - Ymin) ^ 2 + (Zmax - Zmin) ^ 2)
+        End If
 
         '------------------------------------------- draw stories ------------------------------------------------
 

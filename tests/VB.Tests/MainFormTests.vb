@@ -246,10 +246,13 @@ Public Class MainFormTests
                 Dim demo As String = CStr(fileName.GetValue(Main)), saved As String = IO.Path.GetTempFileName()
                 fileName.SetValue(Main, saved)
                 Click("mnuItemBeams")
+                CType(Main.Model.Nodes(0), Node).X = -0.4
                 Click("mnuItemSave")
                 Click("mnuItemBeams")
                 open(saved)
                 Assert.DoesNotContain(Main.Model.LinearMemberList.Cast(Of LinearMember)(), Function(lm) lm.IsSelected)
+                ' With a joint moved to x = -0.4 the extent, 32.4 × 18 × 11, is measured as it is.
+                Assert.Equal(Math.Sqrt(32.4 ^ 2 + 18 ^ 2 + 11 ^ 2), Model.MaxModelDistance, 6)
                 ' A save that fails (here into a file, not a folder) keeps the changes marked.
                 Dim changed As FieldInfo = GetType(Global.MainForm.MainForm).GetField("ECPFileChanged", BindingFlags.NonPublic Or BindingFlags.Instance)
                 changed.SetValue(Main, True)
