@@ -1,5 +1,6 @@
 using System;
 using System.IO;
+using System.Globalization;
 using System.Drawing;
 using openglFramework.Standard;
 
@@ -152,11 +153,11 @@ namespace openglFramework
 			tw.WriteLine(" 62");
 			tw.WriteLine(BestMatch(realColor));
 			tw.WriteLine(" 10");
-			tw.WriteLine(p1[0]);
+			tw.WriteLine(p1[0].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 20");
-			tw.WriteLine(p1[1]);
+			tw.WriteLine(p1[1].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 30");
-			tw.WriteLine(p1[2]);
+			tw.WriteLine(p1[2].ToString(CultureInfo.InvariantCulture));
 		}
 
 		public void WriteLINE (float x1, float y1, float z1, float x2, float y2, float z2, Color realColor, TextWriter tw)
@@ -168,17 +169,17 @@ namespace openglFramework
 			tw.WriteLine(" 62");
 			tw.WriteLine(BestMatch(realColor));
 			tw.WriteLine(" 10");
-			tw.WriteLine(x1);
+			tw.WriteLine(x1.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 20");
-			tw.WriteLine(y1);
+			tw.WriteLine(y1.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 30");
-			tw.WriteLine(z1);
+			tw.WriteLine(z1.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 11");
-			tw.WriteLine(x2);
+			tw.WriteLine(x2.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 21");
-			tw.WriteLine(y2);
+			tw.WriteLine(y2.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 31");
-			tw.WriteLine(z2);
+			tw.WriteLine(z2.ToString(CultureInfo.InvariantCulture));
 		}
 
 		/// <summary>
@@ -194,23 +195,23 @@ namespace openglFramework
 			tw.WriteLine(" 62");
 			tw.WriteLine(BestMatch(realColor));
 			tw.WriteLine(" 10");
-			tw.WriteLine(xCenter);
+			tw.WriteLine(xCenter.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 20");
-			tw.WriteLine(yCenter);
+			tw.WriteLine(yCenter.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 30");
-			tw.WriteLine(zCenter);
+			tw.WriteLine(zCenter.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 40");
-			tw.WriteLine(radius);
+			tw.WriteLine(radius.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 50");
-			tw.WriteLine(startAngle);
+			tw.WriteLine(startAngle.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 51");
-			tw.WriteLine(endAngle);
+			tw.WriteLine(endAngle.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine("210");
-			tw.WriteLine(extrusionDir[0]);
+			tw.WriteLine(extrusionDir[0].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine("220");
-			tw.WriteLine(extrusionDir[1]);
+			tw.WriteLine(extrusionDir[1].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine("230");
-			tw.WriteLine(extrusionDir[2]);
+			tw.WriteLine(extrusionDir[2].ToString(CultureInfo.InvariantCulture));
 		}
 
 		public void WriteCIRCLE(float xCenter, float yCenter, float zCenter, float radius, float[] extrusionDir, Color realColor, TextWriter tw)
@@ -222,19 +223,19 @@ namespace openglFramework
 			tw.WriteLine(" 62");
 			tw.WriteLine(BestMatch(realColor));
 			tw.WriteLine(" 10");
-			tw.WriteLine(xCenter);
+			tw.WriteLine(xCenter.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 20");
-			tw.WriteLine(yCenter);
+			tw.WriteLine(yCenter.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 30");
-			tw.WriteLine(zCenter);
+			tw.WriteLine(zCenter.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 40");
-			tw.WriteLine(radius);
+			tw.WriteLine(radius.ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine("210");
-			tw.WriteLine(extrusionDir[0]);
+			tw.WriteLine(extrusionDir[0].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine("220");
-			tw.WriteLine(extrusionDir[1]);
+			tw.WriteLine(extrusionDir[1].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine("230");
-			tw.WriteLine(extrusionDir[2]);
+			tw.WriteLine(extrusionDir[2].ToString(CultureInfo.InvariantCulture));
 		}
 
 		public void Write3DFACE(float[] p1, float[] p2, float[] p3, float[] p4, Color realColor, TextWriter tw)
@@ -246,29 +247,29 @@ namespace openglFramework
 			tw.WriteLine(" 62");
 			tw.WriteLine(BestMatch(realColor));
 			tw.WriteLine(" 10");
-			tw.WriteLine(p1[0]);
+			tw.WriteLine(p1[0].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 20");
-			tw.WriteLine(p1[1]);
+			tw.WriteLine(p1[1].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 30");
-			tw.WriteLine(p1[2]);
+			tw.WriteLine(p1[2].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 11");
-			tw.WriteLine(p2[0]);
+			tw.WriteLine(p2[0].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 21");
-			tw.WriteLine(p2[1]);
+			tw.WriteLine(p2[1].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 31");
-			tw.WriteLine(p2[2]);
+			tw.WriteLine(p2[2].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 12");
-			tw.WriteLine(p3[0]);
+			tw.WriteLine(p3[0].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 22");
-			tw.WriteLine(p3[1]);
+			tw.WriteLine(p3[1].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 32");
-			tw.WriteLine(p3[2]);
+			tw.WriteLine(p3[2].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 13");
-			tw.WriteLine(p4[0]);
+			tw.WriteLine(p4[0].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 23");
-			tw.WriteLine(p4[1]);
+			tw.WriteLine(p4[1].ToString(CultureInfo.InvariantCulture));
 			tw.WriteLine(" 33");
-			tw.WriteLine(p4[2]);
+			tw.WriteLine(p4[2].ToString(CultureInfo.InvariantCulture));
 		}
 
 		/// <summary>
@@ -300,11 +301,11 @@ namespace openglFramework
 				tw.WriteLine("  0");
 				tw.WriteLine("VERTEX");
 				tw.WriteLine(" 10");
-				tw.WriteLine(points[i,0]);
+				tw.WriteLine(points[i,0].ToString(CultureInfo.InvariantCulture));
 				tw.WriteLine(" 20");
-				tw.WriteLine(points[i,1]);
+				tw.WriteLine(points[i,1].ToString(CultureInfo.InvariantCulture));
 				tw.WriteLine(" 30");
-				tw.WriteLine(points[i,2]);
+				tw.WriteLine(points[i,2].ToString(CultureInfo.InvariantCulture));
 			}
 
 			tw.WriteLine("  0");
@@ -338,13 +339,13 @@ namespace openglFramework
 						colorCode = Convert.ToInt32(tr.ReadLine().Trim());
 						break;
 					case "10":
-						x = Convert.ToSingle(tr.ReadLine().Trim());
+						x = Convert.ToSingle(tr.ReadLine().Trim(), CultureInfo.InvariantCulture);
 						break;
 					case "20":
-						y = Convert.ToSingle(tr.ReadLine().Trim());
+						y = Convert.ToSingle(tr.ReadLine().Trim(), CultureInfo.InvariantCulture);
 						break;
 					case "30":
-						z = Convert.ToSingle(tr.ReadLine().Trim());
+						z = Convert.ToSingle(tr.ReadLine().Trim(), CultureInfo.InvariantCulture);
 						break;
 					// Unknown codes still consume their value line, which keeps codes and values
 					// paired.
@@ -381,22 +382,22 @@ namespace openglFramework
 						colorCode = Convert.ToInt32(tr.ReadLine());
 						break;
 					case "10":
-						p1[0] = Convert.ToSingle(tr.ReadLine());
+						p1[0] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "20":
-						p1[1] = Convert.ToSingle(tr.ReadLine());
+						p1[1] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "30":
-						p1[2] = Convert.ToSingle(tr.ReadLine());
+						p1[2] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "11":
-						p2[0] = Convert.ToSingle(tr.ReadLine());
+						p2[0] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "21":
-						p2[1] = Convert.ToSingle(tr.ReadLine());
+						p2[1] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "31":
-						p2[2] = Convert.ToSingle(tr.ReadLine());
+						p2[2] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					default:
 						tr.ReadLine();
@@ -434,31 +435,31 @@ namespace openglFramework
 						colorCode = Convert.ToInt32(tr.ReadLine());
 						break;
 					case "10":
-						center[0] = Convert.ToSingle(tr.ReadLine());
+						center[0] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "20":
-						center[1] = Convert.ToSingle(tr.ReadLine());
+						center[1] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "30":
-						center[2] = Convert.ToSingle(tr.ReadLine());
+						center[2] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "40":
-						r = Convert.ToSingle(tr.ReadLine());
+						r = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "50":
-						sAngle = Convert.ToSingle(tr.ReadLine());
+						sAngle = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "51":
-						eAngle = Convert.ToSingle(tr.ReadLine());
+						eAngle = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "210":
-						extrusion[0] = Convert.ToDouble(tr.ReadLine());
+						extrusion[0] = Convert.ToDouble(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "220":
-						extrusion[1] = Convert.ToDouble(tr.ReadLine());
+						extrusion[1] = Convert.ToDouble(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "230":
-						extrusion[2] = Convert.ToDouble(tr.ReadLine());
+						extrusion[2] = Convert.ToDouble(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					default:
 						tr.ReadLine();
@@ -492,25 +493,25 @@ namespace openglFramework
 						colorCode = Convert.ToInt32(tr.ReadLine());
 						break;
 					case "10":
-						center[0] = Convert.ToSingle(tr.ReadLine());
+						center[0] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "20":
-						center[1] = Convert.ToSingle(tr.ReadLine());
+						center[1] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "30":
-						center[2] = Convert.ToSingle(tr.ReadLine());
+						center[2] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "40":
-						r = Convert.ToSingle(tr.ReadLine());
+						r = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "210":
-						extrusion[0] = Convert.ToDouble(tr.ReadLine());
+						extrusion[0] = Convert.ToDouble(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "220":
-						extrusion[1] = Convert.ToDouble(tr.ReadLine());
+						extrusion[1] = Convert.ToDouble(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "230":
-						extrusion[2] = Convert.ToDouble(tr.ReadLine());
+						extrusion[2] = Convert.ToDouble(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					default:
 						tr.ReadLine();
@@ -553,40 +554,40 @@ namespace openglFramework
 						colorCode = Convert.ToInt32(tr.ReadLine());
 						break;
 					case "10":
-						p1[0] = Convert.ToSingle(tr.ReadLine());
+						p1[0] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "20":
-						p1[1] = Convert.ToSingle(tr.ReadLine());
+						p1[1] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "30":
-						p1[2] = Convert.ToSingle(tr.ReadLine());
+						p1[2] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "11":
-						p2[0] = Convert.ToSingle(tr.ReadLine());
+						p2[0] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "21":
-						p2[1] = Convert.ToSingle(tr.ReadLine());
+						p2[1] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "31":
-						p2[2] = Convert.ToSingle(tr.ReadLine());
+						p2[2] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "12":
-						p3[0] = Convert.ToSingle(tr.ReadLine());
+						p3[0] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "22":
-						p3[1] = Convert.ToSingle(tr.ReadLine());
+						p3[1] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "32":
-						p3[2] = Convert.ToSingle(tr.ReadLine());
+						p3[2] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "13":
-						p4[0] = Convert.ToSingle(tr.ReadLine());
+						p4[0] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "23":
-						p4[1] = Convert.ToSingle(tr.ReadLine());
+						p4[1] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					case "33":
-						p4[2] = Convert.ToSingle(tr.ReadLine());
+						p4[2] = Convert.ToSingle(tr.ReadLine(), CultureInfo.InvariantCulture);
 						break;
 					default:
 						tr.ReadLine();
@@ -669,13 +670,13 @@ namespace openglFramework
 				switch (line.Trim())
 				{
 					case "10":
-						p[0] = Convert.ToSingle(tr.ReadLine().Trim());
+						p[0] = Convert.ToSingle(tr.ReadLine().Trim(), CultureInfo.InvariantCulture);
 						break;
 					case "20":
-						p[1] = Convert.ToSingle(tr.ReadLine().Trim());
+						p[1] = Convert.ToSingle(tr.ReadLine().Trim(), CultureInfo.InvariantCulture);
 						break;
 					case "30":
-						p[2] = Convert.ToSingle(tr.ReadLine().Trim());
+						p[2] = Convert.ToSingle(tr.ReadLine().Trim(), CultureInfo.InvariantCulture);
 						break;
 					default:
 						tr.ReadLine();
@@ -687,9 +688,10 @@ namespace openglFramework
 		//converts from a colour ID to a system.drawing.Color.
 		public Color GetStandardColor (int id)
 		{
-			// Throws IndexOutOfRangeException for ids outside 0..255, including negative colour
-			// numbers.
-			return AutocadColorTable[id];
+			// A negative number (layer off) gives the colour of its absolute value, and 256 (by
+			// layer) gives 7, the colour of an entity with no code 62.
+			id = Math.Abs(id);
+			return AutocadColorTable[id == 256 ? 7 : id];
 		}
 
 		//determine the closest Autocad colour id for our color.

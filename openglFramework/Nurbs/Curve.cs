@@ -1036,7 +1036,8 @@ namespace openglFramework.Nurbs
 			float r = 0;
 			float rr = 0;
 			float rrr = 0;
-			float[] NJ = new float[(p + 1) * (p + 1)];
+			// Three rows of p + 1 values: the basis functions and their first and second derivatives.
+			float[] NJ = new float[3 * (p + 1)];
 			int span = FindSpan(n, p, u, U);
 
 			DersBasisFuns(span, u, p, 2, U, ref NJ);

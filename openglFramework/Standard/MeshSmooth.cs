@@ -85,13 +85,13 @@ namespace openglFramework.Standard
         public bool Welded { get { return weld; } }
         public float WeldThresold { get { return weldThreshold; } }
         /// <summary>
-        /// Setting this always runs the by-angle computation and recompiles the display lists,
-        /// whatever the current mode.
+        /// Setting this recomputes the normals for the current mode and recompiles the display
+        /// lists; only the by-angle mode uses the angle.
         /// </summary>
         public float SmoothingAngle { 
             set { 
                 smoothingAngle = value;
-                CalculateAveragedNormalsByAngle();
+                CalculateNormals();
                 BuildDisplayLists();            
             } 
             get { 
@@ -150,8 +150,8 @@ namespace openglFramework.Standard
 
         #region Assembly
         /// <summary>
-        /// Expects "v x y z" with single spaces between the values. Parsing follows the current
-        /// culture's decimal separator.
+        /// Expects "v x y z" with single spaces between the values, with a point as the decimal
+        /// separator whatever the culture.
         /// </summary>
         public void ReadVertex(string line)
         {
@@ -162,10 +162,10 @@ namespace openglFramework.Standard
             int lastIndex = s.IndexOf(' ', index + 1);
             
             //Read vertex coordinates:
-            float xValue = float.Parse(s.Substring(0, index));
-            float yValue = float.Parse(s.Substring(index + 1, lastIndex - index - 1));
+            float xValue = float.Parse(s.Substring(0, index), System.Globalization.CultureInfo.InvariantCulture);
+            float yValue = float.Parse(s.Substring(index + 1, lastIndex - index - 1), System.Globalization.CultureInfo.InvariantCulture);
             // The substring keeps its leading space, which float.Parse accepts.
-            float zValue = float.Parse(s.Substring(lastIndex));
+            float zValue = float.Parse(s.Substring(lastIndex), System.Globalization.CultureInfo.InvariantCulture);
 
             vertices[vIndex, 0] = xValue;
             vertices[vIndex, 1] = yValue;
@@ -181,9 +181,9 @@ namespace openglFramework.Standard
             int lastIndex = s.IndexOf(' ', index + 1);
 
             //Read normal coordinates:
-            float nxValue = float.Parse(s.Substring(0, index));
-            float nyValue = float.Parse(s.Substring(index + 1, lastIndex - index - 1));
-            float nzValue = float.Parse(s.Substring(lastIndex));
+            float nxValue = float.Parse(s.Substring(0, index), System.Globalization.CultureInfo.InvariantCulture);
+            float nyValue = float.Parse(s.Substring(index + 1, lastIndex - index - 1), System.Globalization.CultureInfo.InvariantCulture);
+            float nzValue = float.Parse(s.Substring(lastIndex), System.Globalization.CultureInfo.InvariantCulture);
 
             vertexNormals[nIndex, 0] = nxValue;
             vertexNormals[nIndex, 1] = nyValue;
@@ -508,11 +508,12 @@ namespace openglFramework.Standard
         #region Private
 
         /// <summary>
-        /// Always requests a fresh list name, replacing any name already held in drawList.
+        /// Requests a list name only when drawList holds none, and compiles into it.
         /// </summary>
         protected virtual void BuildDrawDisplayList()
         {            
-            drawList = OpenGL.gl.GenLists(1);
+            if (drawList == 0)
+                drawList = OpenGL.gl.GenLists(1);
 
             OpenGL.gl.NewList(drawList, OpenGL.gl.GL_COMPILE);
             
@@ -570,8 +571,7 @@ namespace openglFramework.Standard
         }
 
         /// <summary>
-        /// Unlike the untextured path, this compiles into the existing drawList name.
-        /// BuildDisplayLists therefore allocates that name first.
+        /// This compiles into the existing drawList name, which BuildDisplayLists allocates first.
         /// </summary>
         protected void BuildDrawWithTextureDisplayList()
         {
@@ -642,7 +642,7 @@ namespace openglFramework.Standard
         /// </summary>
         public void BuildDisplayLists()
         {
-            // Generated once and then reused by the textured path.
+            // Generated once and then reused by both paths.
             if (drawList == 0)
             {
                 drawList = OpenGL.gl.GenLists(1);
@@ -657,8 +657,9 @@ namespace openglFramework.Standard
                 BuildDrawDisplayList();
             }
 
-            // A new list name is requested on every call.
-            drawForShadowList = OpenGL.gl.GenLists(1);
+            // Generated once and then recompiled on every call.
+            if (drawForShadowList == 0)
+                drawForShadowList = OpenGL.gl.GenLists(1);
             OpenGL.gl.NewList(drawForShadowList, OpenGL.gl.GL_COMPILE);
 
             // Running totals rebuilt from scratch on every rebuild.
@@ -876,11 +877,8 @@ namespace openglFramework.Standard
             numNormals = numTriangles * 3;
             float[,] normalsMax = new float[numNormals, 3];
  
-            // Existing face normals are reused as they are, not recomputed.
-            if (faceNormals == null)
-            {
-                CalculateNormalsWithoutAveraging();
-            }
+            // Face normals are recomputed, so vertices moved since the last call are followed.
+            CalculateNormalsWithoutAveraging();
 
             // Per-vertex singly linked lists of the triangles that use that vertex.
             Node[] nodes = new Node[numVertices];

@@ -1,6 +1,7 @@
 using System;
 using System.Collections;
 using System.Drawing;
+using System.Globalization;
 using System.IO;
 using System.Windows.Forms;
 using openglFramework;
@@ -95,6 +96,23 @@ namespace CSharp.Tests
             Assert.Equal(Color.Yellow.ToArgb(), ((Entity)read[1]).Color.ToArgb());
             // slot 13 is the tint at 11, (255, 127, 127), scaled by 0.8
             Assert.Equal(Color.FromArgb(204, 101, 101).ToArgb(), dxf.GetStandardColor(13).ToArgb());
+            Assert.Equal(dxf.GetStandardColor(13), dxf.GetStandardColor(-13));
+
+            // under the Greek culture, whose decimal separator is a comma: a line as other programs
+            // write it, by layer (256), is read with its point, and written with one
+            CultureInfo culture = CultureInfo.CurrentCulture;
+            CultureInfo.CurrentCulture = new CultureInfo("el-GR");
+            try
+            {
+                read.Clear();
+                dxf.ReadLINE(new StringReader(" 62\n256\n 10\n0.5\n 20\n0\n 30\n0\n 11\n1\n 21\n1\n 31\n1\n  0\n"), read);
+                Assert.Equal(new openglFramework.Standard.Line(0.5f, 0, 0, 1, 1, 1, Color.White).Vertices, ((Entity)read[0]).Vertices);
+                Assert.Equal(dxf.GetStandardColor(7), ((Entity)read[0]).Color);
+                tw = new StringWriter();
+                dxf.WriteLINE(0.5f, 0, 0, 1, 1, 1, Color.Red, tw);
+                Assert.Contains("0.5", tw.ToString());
+            }
+            finally { CultureInfo.CurrentCulture = culture; }
         }
 
         // Entities, their D and P sections written as a file writer would.
@@ -166,6 +184,11 @@ namespace CSharp.Tests
                 }
                 Assert.InRange(nearest, 0, 0.1f);
             }
+            // a point projected onto a curve of degree one
+            float u = 0;
+            float[] foot = new float[3];
+            new openglFramework.Nurbs.Line(0, 0, 0, 10, 0, 0, Color.Blue).ProjectOn(new float[] { 4, 3, 0 }, 0.5f, ref u, ref foot, 1e-4f, 1e-4f, 20);
+            Near(new float[] { 4, 0, 0 }, foot, 1e-3f);
             // revolved, its six control points over degree 4, the surface starts on the curve
             openglFramework.Nurbs.Surface turned = curve.Revolve(new float[] { 100, 0, 0 }, new float[] { 0, 1, 0 }, 90, 8);
             for (int k = 0; k <= 20; k++)
@@ -191,13 +214,20 @@ namespace CSharp.Tests
         [Fact]
         public void MeshSmoothMeasuresItsAreaAndVolume()
         {
-            string[] obj = { "v 0 0 0", "v 1 0 0", "v 0 1 0", "v 0 0 1", "f 1 3 2", "f 1 2 4", "f 1 4 3", "f 2 3 4" };
+            string[] obj = { "v 0 0 0", "v 1 0 0", "v 0 1 0", "v 0 0 1.0", "f 1 3 2", "f 1 2 4", "f 1 4 3", "f 2 3 4" };
             MeshSmooth mesh = new MeshSmooth();
             foreach (string line in obj)
                 if (line.StartsWith("v")) mesh.IncreaseNumVertices(); else mesh.IncreaseNumTriangles();
             mesh.AllocateMemory();
-            foreach (string line in obj)
-                if (line.StartsWith("v")) mesh.ReadVertex(line); else mesh.ReadTriangle(line, 0, 0);
+            // read under the Greek culture, whose decimal separator is a comma
+            CultureInfo culture = CultureInfo.CurrentCulture;
+            CultureInfo.CurrentCulture = new CultureInfo("el-GR");
+            try
+            {
+                foreach (string line in obj)
+                    if (line.StartsWith("v")) mesh.ReadVertex(line); else mesh.ReadTriangle(line, 0, 0);
+            }
+            finally { CultureInfo.CurrentCulture = culture; }
             mesh.SetMaterial(new MeshSmoothMaterial { diffuse = new float[] { 1, 0.5f, 0 } });
             // read without normals, it duplicates before any are calculated
             Assert.Equal(4, ((MeshSmooth)mesh.Duplicate()).nVertices);
@@ -206,6 +236,13 @@ namespace CSharp.Tests
             {
                 Assert.InRange(mesh.Area, 1.5f + Math.Sqrt(3) / 2 - 1e-4, 1.5f + Math.Sqrt(3) / 2 + 1e-4);
                 Assert.InRange(mesh.Volume, 1 / 6f - 1e-5, 1 / 6f + 1e-5);
+                // averaged, one normal a vertex whatever the smoothing angle; rebuilt, the lists
+                // are compiled again under the names they have
+                uint next = gl.GenLists(1);
+                mesh.NormalsAveraging = MeshSmooth.normalAveragingType.Averaged;
+                mesh.SmoothingAngle = 30;
+                Assert.Equal(4, mesh.nNormals);
+                Assert.Equal(next + 1, gl.GenLists(1));
             });
         }
 
