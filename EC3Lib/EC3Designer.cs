@@ -696,7 +696,7 @@ namespace EC3Lib
 					{
 						SectionGeometryHollow sec = Member.Section as SectionGeometryHollow ;
 						res = ( Member.Inertia.Wply - rhoz * Math.Pow (
-							Avy,2 ) / (8 * sec.tw)) * (StressParams.fy / StressParams.gammaM0);
+							Avz,2 ) / (8 * sec.tw)) * (StressParams.fy / StressParams.gammaM0);
 					}
 					else if ( Member.Section is SectionGeometryHollowCircular )
 					{
@@ -3221,9 +3221,10 @@ BucklingResistanceBendingAxial_Ratio23;}
 			}
 			catch
 			{
-				// Any failure, including the circular-section exception, deletes the file. The
-				// method still returns true.
+				// Any failure, including the circular-section exception, deletes the file and
+				// returns false.
 				File.Delete (FileName);
+				return false;
 			}
 			return true;
 		}

@@ -70,6 +70,18 @@ namespace CSharp.Tests
             // the net section in tension: 0.9 Anet fu / γM2
             designer.Anet = 4000;
             Assert.Equal(0.9 * 4000 * 430 / 1.25, designer.Nurd, 6);
+            // a 200 × 100 × 10 hollow section under 450 kN along z: ρ of the web shear area
+            // Avz = A h / (b + h) comes off the plastic modulus about y
+            designer.Member.Section = new SectionGeometryHollow(200, 100, 10, 10);
+            designer.Member.Inertia = new SectionInertia { A = 5600, Iy = 2.8e7, Iz = 9.4e6, Wely = 2.8e5, Welz = 1.88e5, Wply = 3.4e5, Wplz = 2.1e5, It = 2e7 };
+            designer.Loads.Vz = 450e3;
+            double avz = 5600 * 200 / 300.0, rho = Math.Pow(2 * 450e3 / (avz * 275 / Math.Sqrt(3)) - 1, 2);
+            Assert.Equal((3.4e5 - rho * avz * avz / 80) * 275, designer.Myvrd, 0);
+            // a circular one has no text file: the one begun is deleted and false returned
+            designer.Member.Section = new SectionGeometryHollowCircular(200, 10);
+            string file = Path.GetTempFileName();
+            Assert.False(designer.CreateTextFile(file));
+            Assert.False(File.Exists(file));
         }
 
         [Fact]
