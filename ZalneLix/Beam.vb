@@ -750,8 +750,8 @@
             se = Me.Section.DeckSection.hp
         End If
 
-        ' The stud must leave at least MinCover below the top of d + hp.
-        Me.StudHeightCheckOK = (Me.Section.d + Me.Section.DeckSection.hp - Me.Stud.h_stud >= Me.Stud.MinCover)
+        ' The stud must leave at least MinCover below the slab top: d, plus hp on a composite slab.
+        Me.StudHeightCheckOK = (Me.Section.d + se - Me.Stud.h_stud >= Me.Stud.MinCover)
     End Sub
 
     Private Function CalcRowsAndColumns(ByVal _Vl As Double, ByVal lk As Double, ByRef rows As Integer, ByRef cols As Integer) As Double
@@ -793,7 +793,7 @@
         ' and only then adds rows.
         While StudRatio(rows, cols, _Vl) > Me.AnalysisParams.MaxStudRatio
 
-            Dim colTest As Integer = CInt((lk / (Me.Stud.mine1)) + 1)
+            Dim colTest As Integer = Math.Min(CInt((lk / (Me.Stud.mine1)) + 1), max_cols)
             If colTest > cols Then
                 cols += 1
             Else

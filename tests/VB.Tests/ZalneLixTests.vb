@@ -108,6 +108,13 @@ Public Class ZalneLixTests
         b.OverrideStudRows = True : b._StudRows = 3
         b.CheckBeam()
         Assert.True(b.HasFailed)
+        ' The ribs across the beam leave (300 − 15·5)/20 = 11 columns, below the 16 that fit at mine1.
+        Assert.Equal(11, b.StudColumns(0))
+        ' An 11 cm stud in a 12 cm solid slab leaves 1 cm of cover, below 2: the deck is not counted.
+        b = NewBeam("C25", False)
+        b.Stud.h_stud = 11
+        b.CheckBeam()
+        Assert.False(b.StudHeightCheckOK)
     End Sub
 
     ''' <summary>
