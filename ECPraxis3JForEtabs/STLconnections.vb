@@ -558,23 +558,23 @@ Public Class STLconnections
 
             connection.Data.FlangePlate.Rows = plate2.Columns
             connection.Data.FlangePlate.Columns = plate2.Rows
+            connection.Data.FlangePlate.width = plate2.height
+            connection.Data.FlangePlate.height = plate2.width
             ' At least two bolt rows are kept across the flange.
             If connection.Data.FlangePlate.Rows = 1 Then
                 connection.Data.FlangePlate.Rows = 2
                 connection.Data.FlangePlate.height = Math.Round(1.5 * connection.Data.FlangePlate.height, 0)
 
             End If
+            ConvertToIXLATOTypes.GetBolt(bolt2.Type, bolt2.Quality).CopyTo(connection.Data.FlangeBolts)
             connection.Data.FlangePlate.e1 = plate2.e2
             connection.Data.FlangePlate.e1tonos = plate2.e2tonos
             connection.Data.FlangePlate.e2 = 1.3 * connection.Data.FlangeBolts.d0
             connection.Data.FlangePlate.e2tonos = 1.3 * connection.Data.FlangeBolts.d0
-            connection.Data.FlangePlate.width = plate2.height
-            connection.Data.FlangePlate.height = plate2.width
             connection.Data.FlangePlate.thickness = plate2.thickness
             connection.Data.aplate_flange = (2 * connection.Data.FlangePlate.width) + Params.UserOptions.GapBetweenMembers
             ' The flange plate is never wider than the beam flange.
             connection.Data.bplate_flange = Math.Min(connection.Data.FlangePlate.height, connection.Data.Beam.b)
-            ConvertToIXLATOTypes.GetBolt(bolt2.Type, bolt2.Quality).CopyTo(connection.Data.FlangeBolts)
 
             connection.Data.gamaM0 = 1.0
             connection.Data.gamaM2 = 1.25

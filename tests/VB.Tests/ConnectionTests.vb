@@ -105,6 +105,11 @@ Public Class ConnectionTests
         Dim cleat As Integer = row("HEB240 - IPE300 [double cleat]"), endplate As Integer = row("HEB240 - IPE300 - IPE300 [endplate beam column]")
         Assert.Equal({"-3. COMB1-6. COMB1-9. COMB1", "6"}, {params.Connections(cleat, 2), params.Connections(cleat, 4)})
         Assert.Equal({"", "12"}, {params.Connections(endplate, 2), params.Connections(endplate, 4)})
+        ' The splice's flange plate is predesigned with one M12 bolt across 40: it takes a second row
+        ' on 1.5 · 40 = 60, and edge distances of 1.3 · d0 = 16.9.
+        Dim splice = params.ConnectionTable.OfType(Of ECPraxis3JSolver.FlangeWebPlatesBeamsConnection).Single()
+        Assert.Equal(60.0, splice.Data.FlangePlate.height)
+        Assert.Equal(16.9, splice.Data.FlangePlate.e2, 6)
     End Sub
 
     <Fact> Public Sub CancellingTheLoadCasesStopsTheDesign()
